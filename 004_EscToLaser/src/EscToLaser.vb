@@ -1,0 +1,18 @@
+''' <summary>
+''' PrnPreview under the name and calls that 005 and 006 use: print ESC/P bytes on a laser
+''' printer, or lay them out as a preview. The 6th argument of PrintPreview is True where the
+''' caller only takes Document into its own preview control.
+''' </summary>
+Public Class EscToLaser
+    Inherits PrnPreview
+
+    Public Sub PrintToLaser(ByVal PrinterName As String, ByVal data As Byte(), ByVal path As String, ByVal cpgG As Integer)
+        SetDataToPrint(PrinterName, data, path, cpgG)
+    End Sub
+
+    Public Sub PrintPreview(ByVal PrinterName As String, ByVal data As Byte(), ByVal path As String, ByVal LoadEnglish As Boolean, ByVal cpgG As Integer, ByVal DocumentOnly As Boolean)
+        SetLanguage(LoadEnglish)
+        SetDataToPreview(PrinterName, data, path, cpgG)
+        If Not DocumentOnly Then Show()
+    End Sub
+End Class

@@ -1,0 +1,58 @@
+#!/usr/bin/env bash
+# The root entry of the build.
+#   ./build.sh          build every part that is in the build
+#   ./build.sh test     build, start the services the tests need, run every test project
+#   ./build.sh signer   build and start the signer (005) under Xvfb
+#   ./build.sh viewer   build and start the viewer (006) under Xvfb
+set -u
+cd "$(dirname "$0")"
+ROOT=$(pwd)
+# The parts in the build, in build order (a part not listed is left out: see README.md).
+PARTS="002_CheckBuffers/src/CheckBuffers.csproj 004_EscToLaser/src/EscToLaser.vbproj"
+TESTS="tests/EscToLaser.Tests/EscToLaser.Tests.vbproj"
+export MONO_IOMAP=all LANG=el_GR.UTF-8 LC_ALL=el_GR.UTF-8
+export PDF_QUEUE=${PDF_QUEUE:-PDF} PDF_OUT=${PDF_OUT:-/var/spool/cups-pdf/out}
+export DISPLAY=${DISPLAY:-:99}
+
+build() {
+  for n in stubs/native/*.c; do
+    [ -e "$n" ] && gcc -shared -fPIC -O2 -o "stubs/native/lib$(basename "$n" .c).so" "$n"
+  done
+  for p in $PARTS $TESTS; do
+    dotnet build "$p" -nologo -v q -clp:ErrorsOnly || return 1
+  done
+}
+
+services() {
+  # Xvfb for the windows, cupsd with one PDF queue whose printouts land in $PDF_OUT.
+  if ! xdpyinfo -display "$DISPLAY" >/dev/null 2>&1; then
+    Xvfb "$DISPLAY" -screen 0 1280x1024x24 >/dev/null 2>&1 &
+    sleep 2
+  fi
+  mkdir -p "$PDF_OUT"; chmod 777 "$PDF_OUT"
+  sed -i -e "s|^#\?Out .*|Out $PDF_OUT|" -e "s|^#\?AnonDirName .*|AnonDirName $PDF_OUT|" /etc/cups/cups-pdf.conf
+  grep -q "^AnonDirName" /etc/cups/cups-pdf.conf || echo "AnonDirName $PDF_OUT" >> /etc/cups/cups-pdf.conf
+  pgrep -x cupsd >/dev/null || { cupsd; sleep 2; }
+  lpstat -p "$PDF_QUEUE" >/dev/null 2>&1 || lpadmin -p "$PDF_QUEUE" -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
+  lpadmin -d "$PDF_QUEUE"
+}
+
+runtests() {
+  local pass=0 fail=0 x
+  for t in $TESTS; do
+    local dll="$(dirname "$t")/bin/Debug/$(basename "$t" .vbproj).dll"
+    mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe "$dll" -noshadow -xml /tmp/xunit-result.xml
+    x=$(grep -o 'passed="[0-9]*"' /tmp/xunit-result.xml | head -1 | tr -dc 0-9); pass=$((pass + ${x:-0}))
+    x=$(grep -o 'failed="[0-9]*"' /tmp/xunit-result.xml | head -1 | tr -dc 0-9); fail=$((fail + ${x:-0}))
+    [ -z "$x" ] && fail=$((fail + 1))
+  done
+  echo "$pass passed, $fail failed"
+  [ "$fail" = 0 ]
+}
+
+case "${1:-build}" in
+  build) build ;;
+  test) build || { echo "0 passed, 1 failed"; exit 1; }; services; runtests ;;
+  signer) build && services && cd 005_XPSSIGNER/src/bin/Debug && exec mono XPSSIGNER.exe ;;
+  viewer) build && services && cd 006_XPSVIEWER/src/bin/Debug && exec mono XPSVIEWER.exe ;;
+esac
