@@ -1,7 +1,7 @@
 Partial Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Friend WithEvents ElementHost1 As System.Windows.Forms.Integration.ElementHost
+    Friend WithEvents ElementHost1 As Object
     Friend WithEvents LayoutControlGroup1 As DevExpress.XtraLayout.LayoutControlGroup
     Friend WithEvents layPreview As DevExpress.XtraLayout.LayoutControlGroup
     Friend WithEvents LayoutControlItem1 As DevExpress.XtraLayout.LayoutControlItem

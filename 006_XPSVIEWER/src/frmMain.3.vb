@@ -414,7 +414,7 @@ Partial Public Class frmMain
                 Dt = I_OLE.DB_GetFromOleStr("Select * FROM SignData ORDER BY ID DESC", "SignData")
                 SignDataGridControl.DataSource = Dt
                 SetGridviewBestFit(Me.GridView1)
-                UserControl12.DocumentViewer1.Document = Nothing
+                If UserControl12 IsNot Nothing Then UserControl12.DocumentViewer1.Document = Nothing
             Else
                 If IsGreekLanguage Then
                     XtraMessageBox.Show("Παρακαλώ ορίστε έγκυρη διαδρομή για τη βάση δεδομένων", Me.Text,

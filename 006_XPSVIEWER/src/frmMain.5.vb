@@ -531,7 +531,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             ' A process that fails to start still returns an empty string, which callers read as
             ' success.
-            System.Windows.MessageBox.Show(Err.Description, "I_IO", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Exclamation)
+            ShowWpfMessage(Err.Description, "I_IO")
             Return Res
         End Try
 
@@ -585,7 +585,7 @@ Partial Public Class frmMain
             Return Rtrn
 
         Catch ex As Exception
-            System.Windows.MessageBox.Show(Err.Description, Text, System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Exclamation)
+            ShowWpfMessage(Err.Description, Text)
             Return Nothing
         End Try
     End Function

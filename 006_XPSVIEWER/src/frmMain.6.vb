@@ -52,7 +52,7 @@ Partial Public Class frmMain
                                 File.Delete(_file.FullName)
                             End If
                         Catch ex As Exception
-                            System.Windows.MessageBox.Show(ex.Message & vbCrLf & If(ex.InnerException IsNot Nothing, ex.InnerException.ToString(), ""))
+                            ShowWpfMessage(ex.Message & vbCrLf & If(ex.InnerException IsNot Nothing, ex.InnerException.ToString(), ""))
                         End Try
                     Next
                     ' Shown whenever any .txt file was found this tick, even if no insert
@@ -61,6 +61,16 @@ Partial Public Class frmMain
                 End If
             End If
         Next
+    End Sub
+    ''' <summary>
+    ''' WPF's message boxes, in methods of their own so that their callers also run where WPF is
+    ''' missing (Mono); there they fail when reached.
+    ''' </summary>
+    Private Sub ShowWpfMessage(ByVal Message As String)
+        System.Windows.MessageBox.Show(Message)
+    End Sub
+    Private Sub ShowWpfMessage(ByVal Message As String, ByVal Caption As String)
+        System.Windows.MessageBox.Show(Message, Caption, System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Exclamation)
     End Sub
     Enum ElectronicInvoicing
         [On]
@@ -113,7 +123,7 @@ Partial Public Class frmMain
             DB_ExecuteOLE = True
         Catch ex As Exception
             Trans.Rollback()
-            System.Windows.MessageBox.Show(Err.Description, "I_OLE", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Exclamation)
+            ShowWpfMessage(Err.Description, "I_OLE")
             DB_ExecuteOLE = False
         Finally
             If myConn.State = ConnectionState.Open Then
@@ -142,6 +152,8 @@ Partial Public Class frmMain
         DAS
         KAR
         [CYPOS]
+        LANRERO
+        BRAVOLIA
     End Enum
     Structure Crlf
         Dim Characters As String

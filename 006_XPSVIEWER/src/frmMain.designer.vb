@@ -94,8 +94,6 @@ Partial Class frmMain
         Me.LayoutControl2 = New DevExpress.XtraLayout.LayoutControl()
         Me.XtraTabControl1 = New DevExpress.XtraTab.XtraTabControl()
         Me.tabGraphic = New DevExpress.XtraTab.XtraTabPage()
-        Me.ElementHost1 = New System.Windows.Forms.Integration.ElementHost()
-        Me.UserControl12 = New XPS_VIEWER.g()
         Me.tabRaw = New DevExpress.XtraTab.XtraTabPage()
         Me.txtRawData = New System.Windows.Forms.TextBox()
         Me.tabEmf = New DevExpress.XtraTab.XtraTabPage()
@@ -853,15 +851,13 @@ Partial Class frmMain
         '
         'tabGraphic
         '
-        Me.tabGraphic.Controls.Add(Me.ElementHost1)
+        Try
+            InitializeXpsViewer(resources)
+        Catch ex As IO.FileNotFoundException
+            ' No WPF here (Mono): the XPS tab stays empty.
+        End Try
         Me.tabGraphic.Name = "tabGraphic"
         resources.ApplyResources(Me.tabGraphic, "tabGraphic")
-        '
-        'ElementHost1
-        '
-        resources.ApplyResources(Me.ElementHost1, "ElementHost1")
-        Me.ElementHost1.Name = "ElementHost1"
-        Me.ElementHost1.Child = Me.UserControl12
         '
         'tabRaw
         '
@@ -1341,6 +1337,22 @@ Partial Class frmMain
         CType(Me.PdfBarController1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
+    End Sub
+
+    ''' <summary>
+    ''' The WPF host of the XPS viewer on tabGraphic, in a method of its own so that the rest of
+    ''' InitializeComponent also runs where WPF is missing.
+    ''' </summary>
+    Private Sub InitializeXpsViewer(ByVal resources As System.ComponentModel.ComponentResourceManager)
+        Me.ElementHost1 = New System.Windows.Forms.Integration.ElementHost()
+        Me.UserControl12 = New XPS_VIEWER.g()
+        Me.tabGraphic.Controls.Add(Me.ElementHost1)
+        '
+        'ElementHost1
+        '
+        resources.ApplyResources(Me.ElementHost1, "ElementHost1")
+        Me.ElementHost1.Name = "ElementHost1"
+        Me.ElementHost1.Child = Me.UserControl12
     End Sub
 
 End Class

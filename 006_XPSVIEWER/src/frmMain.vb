@@ -22,8 +22,8 @@ Partial Public Class frmMain
     ''' Declared without WithEvents, so no Handles clause can bind to events of UserControl11 or
     ''' UserControl12. Handlers would have to be attached with AddHandler.
     ''' </summary>
-    Friend UserControl11 As XPS_VIEWER.g
-    Friend UserControl12 As XPS_VIEWER.g
+    Friend UserControl11 As Object
+    Friend UserControl12 As Object
 
     Private IsRaw As Boolean
     Private Is737 As Boolean
@@ -67,15 +67,15 @@ Partial Public Class frmMain
     ''' stays open until they are closed, so moving, deleting or reopening that file fails in the
     ''' meantime.
     ''' </summary>
-    Dim XpsDocument As System.Windows.Xps.Packaging.XpsDocument
+    Dim XpsDocument As Object
     Dim PackageUri As Uri
     Dim XpsPackage As System.IO.Packaging.Package
-    Dim Ixps As System.Windows.Xps.Packaging.IXpsFixedDocumentSequenceReader
+    Dim Ixps As Object
     ''' <summary>
     ''' Starts at 0 until a document has been read.
     ''' </summary>
     Dim PagesInXPSFile As Integer
-    Dim IReader As System.Windows.Xps.Packaging.IXpsFixedDocumentReader
+    Dim IReader As Object
     Dim PageUri As Uri
     Dim PagePkg As System.IO.Packaging.PackagePart
     Dim XRead As XmlReader
