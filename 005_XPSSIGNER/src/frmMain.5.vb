@@ -348,9 +348,7 @@ Partial Public Class frmMain
 
                 Else
                     RawPro = Nothing
-                    XpsDocument = New XpsDocument(FilePath, FileAccess.ReadWrite)
-                    PackageUri = New Uri(FilePath, UriKind.Absolute)
-                    XpsPackage = IO.Packaging.PackageStore.GetPackage(PackageUri)
+                    OpenXpsDocument()
 
                     Ixps = XpsDocument.FixedDocumentSequenceReader
 
@@ -431,6 +429,16 @@ Partial Public Class frmMain
         End If
         Return False
     End Function
+
+    ''' <summary>
+    ''' Opens FilePath as an XPS document and its package (WPF, in a method of its own so that the
+    ''' other formats pass PerformExportOutputForSign where WPF is missing).
+    ''' </summary>
+    Private Sub OpenXpsDocument()
+        XpsDocument = New XpsDocument(FilePath, FileAccess.ReadWrite)
+        PackageUri = New Uri(FilePath, UriKind.Absolute)
+        XpsPackage = IO.Packaging.PackageStore.GetPackage(PackageUri)
+    End Sub
 
     Private Sub MessageFile(ByVal Path As String, ByVal Xpos As Decimal, ByVal Ypos As Decimal)
         ' A zero offset on both axes leaves the page files untouched.

@@ -336,6 +336,15 @@ Partial Public Class frmMain
         Return False
     End Function
 
+    ''' <summary>
+    ''' Closes the XPS document and drops its package from the PackageStore (WPF, in a method of its
+    ''' own so that PerformOnFailedDocument runs for the other formats where WPF is missing).
+    ''' </summary>
+    Private Sub CloseXpsPackage()
+        XpsDocument.Close()
+        System.IO.Packaging.PackageStore.RemovePackage(PackageUri)
+    End Sub
+
     Private Sub PerformOnFailedDocument()
 
         ' For the original or chemical paper the extracted folder and the package are released
@@ -350,8 +359,7 @@ Partial Public Class frmMain
             PackageUri = New Uri(FilePath, UriKind.Absolute)
             ' Raw jobs skip closing the XPS package.
             If Not IsRawData Then
-                XpsDocument.Close()
-                System.IO.Packaging.PackageStore.RemovePackage(PackageUri)
+                CloseXpsPackage()
             End If
 
         Else

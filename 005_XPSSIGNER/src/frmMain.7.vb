@@ -151,7 +151,7 @@ Partial Public Class frmMain
                             If FILE_EXT_LOCAL = ".pdf" Then
                             Else
 
-                                Dim PrintXps As New PrintXPSClass(Prototipo, My.Settings.txtReadFromDir & "PrintQueue\" & "preview" & ".xps", -1, MyFileProperties.ForwardPrinter, GetSettingsFromPrinter, v_chkLandscape, rdRollo.Checked, spPageScalingFactor.Value)
+                                Dim PrintXps = NewPrintXPS(Prototipo, My.Settings.txtReadFromDir & "PrintQueue\" & "preview" & ".xps", -1, MyFileProperties.ForwardPrinter, GetSettingsFromPrinter, v_chkLandscape, rdRollo.Checked, spPageScalingFactor.Value)
                                 PrintXps.PrintXPS()
 
 
@@ -223,7 +223,7 @@ Partial Public Class frmMain
                                                 End If
                                             End If
 
-                                            Dim PrintXps As New PrintXPSClass(Prototipo, FinalPdfDocument, -1, MyFileProperties.ForwardPrinter, GetSettingsFromPrinter, v_chkLandscape, rdRollo.Checked, spPageScalingFactor.Value)
+                                            Dim PrintXps = NewPrintXPS(Prototipo, FinalPdfDocument, -1, MyFileProperties.ForwardPrinter, GetSettingsFromPrinter, v_chkLandscape, rdRollo.Checked, spPageScalingFactor.Value)
                                             ' An empty default printer stops the print, even when
                                             ' a keyword has already chosen a printer.
                                             If My.Settings.txtDefaultPrinter = "" Then
@@ -242,7 +242,7 @@ Partial Public Class frmMain
                                                 End If
                                             End If
 
-                                            Dim PrintXps As New PrintXPSClass(Prototipo, My.Settings.txtReadFromDir & "PrintQueue\" & SaveAsXps.Replace(".xps", "") & ".xps", -1, MyFileProperties.ForwardPrinter, GetSettingsFromPrinter, v_chkLandscape, rdRollo.Checked, spPageScalingFactor.Value)
+                                            Dim PrintXps = NewPrintXPS(Prototipo, My.Settings.txtReadFromDir & "PrintQueue\" & SaveAsXps.Replace(".xps", "") & ".xps", -1, MyFileProperties.ForwardPrinter, GetSettingsFromPrinter, v_chkLandscape, rdRollo.Checked, spPageScalingFactor.Value)
                                             PrintXps.PrintXPS()
                                     End Select
 
@@ -269,7 +269,7 @@ Partial Public Class frmMain
                                         Case SignMethod.SignDocument, SignMethod.SignByKeyword, SignMethod.SignByBatch
                                             ' Copies pass i - 1 as their index, while the original
                                             ' passes -1.
-                                            Dim PrintXps As New PrintXPSClass(Prototipo, My.Settings.txtReadFromDir & "PrintQueue\" & SaveAsXps.Replace(".xps", "") & "_" & i & ".xps", i - 1, MyFileProperties.ForwardPrinter, GetSettingsFromPrinter, v_chkLandscape, rdRollo.Checked, spPageScalingFactor.Value)
+                                            Dim PrintXps = NewPrintXPS(Prototipo, My.Settings.txtReadFromDir & "PrintQueue\" & SaveAsXps.Replace(".xps", "") & "_" & i & ".xps", i - 1, MyFileProperties.ForwardPrinter, GetSettingsFromPrinter, v_chkLandscape, rdRollo.Checked, spPageScalingFactor.Value)
 
                                             PrintXps.PrintXPS()
                                         Case SignMethod.SignEveryPage
@@ -277,7 +277,7 @@ Partial Public Class frmMain
                                             ' FORCE_TO_PRINTER against the descriptions in
                                             ' PrintListTv1.
                                             Dim PptPrinterName As String = GetPrinterNameFromList(FORCE_TO_PRINTER)
-                                            Dim PrintXps As New PrintXPSClass(Prototipo, My.Settings.txtReadFromDir & "PrintQueue\" & SaveAsXps.Replace(".xps", "") & ".xps", i - 1, PptPrinterName, GetSettingsFromPrinter, v_chkLandscape, rdRollo.Checked, spPageScalingFactor.Value)
+                                            Dim PrintXps = NewPrintXPS(Prototipo, My.Settings.txtReadFromDir & "PrintQueue\" & SaveAsXps.Replace(".xps", "") & ".xps", i - 1, PptPrinterName, GetSettingsFromPrinter, v_chkLandscape, rdRollo.Checked, spPageScalingFactor.Value)
                                             PrintXps.PrintXPS()
                                     End Select
                                 End If
@@ -296,6 +296,14 @@ Partial Public Class frmMain
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' A PrintXPSClass for one print of an XPS file (WPF printing, in a method of its own so that
+    ''' PerformPrint prints the other formats where WPF is missing).
+    ''' </summary>
+    Private Function NewPrintXPS(JobN As String, Doc As String, PrinterInd As Integer, ForwardPrinter As String, MATPrinterName As String, chkLandscape As Boolean, isRollo As Boolean, PageScalingFactor As Integer) As Object
+        Return New PrintXPSClass(JobN, Doc, PrinterInd, ForwardPrinter, MATPrinterName, chkLandscape, isRollo, PageScalingFactor)
+    End Function
 
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
 

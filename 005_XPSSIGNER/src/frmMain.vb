@@ -103,15 +103,15 @@ Partial Public Class frmMain
     ''' An XpsDocument keeps its package and file open until Close is called, so the file cannot be
     ''' reopened for writing, or replaced, in the meantime.
     ''' </summary>
-    Private XpsDocument As XpsDocument
+    Private XpsDocument As Object
     Private PackageUri As Uri
     Private XpsPackage As Package
     ''' <summary>
     ''' These readers read from the open XpsDocument and cannot be used once it is closed.
     ''' </summary>
-    Private Ixps As IXpsFixedDocumentSequenceReader
+    Private Ixps As Object
     Private PagesInXPSFile As Integer
-    Private IReader As IXpsFixedDocumentReader
+    Private IReader As Object
     Private PageUri As Uri
     Private PagePkg As PackagePart
     ''' <summary>
@@ -313,16 +313,16 @@ Partial Public Class frmMain
     ''' These WPF document objects belong to the thread that created them and throw if touched from
     ''' another thread, including the BackgroundWorker below.
     ''' </summary>
-    Private fixedDocumentSequence As FixedDocumentSequence
-    Private docReference As DocumentReference
-    Private doc As FixedDocument
-    Private content As PageContent
-    Private fixedPage As FixedPage
+    Private fixedDocumentSequence As Object
+    Private docReference As Object
+    Private doc As Object
+    Private content As Object
+    Private fixedPage As Object
     ''' <summary>
     ''' An XpsDocumentWriter writes into the XpsDocument it was created for, so that document must
     ''' stay open until writing ends.
     ''' </summary>
-    Private writter As XpsDocumentWriter
+    Private writter As Object
     Private Ypos As Integer
     Private QR_LATEST_YPOS As Integer
     Private Var As Integer
