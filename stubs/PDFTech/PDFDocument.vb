@@ -41,6 +41,7 @@ Namespace PDFTech
         Public Property CurrentPage As PDFPage
         Friend Options As PDFCreationOptions
         Friend Doc As New PS.PdfDocument
+        Friend ActiveFont As XFont
 
         Public Sub New(FileName As String, Options As PDFCreationOptions)
             Me.FileName = FileName
@@ -114,7 +115,6 @@ Namespace PDFTech
     Public Class Canvas
         Private ReadOnly Owner As PDFDocument
         Private ReadOnly Page As PS.PdfPage
-        Private Shared ActiveFont As XFont
         Private CursorY As Double = -1
 
         Friend Sub New(Owner As PDFDocument, Page As PS.PdfPage)
@@ -123,7 +123,7 @@ Namespace PDFTech
         End Sub
 
         Public Sub SetActiveFont(Name As String, Style As PDFFontStyles, Size As Double)
-            ActiveFont = New XFont(Name, Size, XFontStyleEx.Regular, New XPdfFontOptions(PS.PdfFontEncoding.Unicode))
+            Owner.ActiveFont = New XFont(Name, Size, XFontStyleEx.Regular, New XPdfFontOptions(PS.PdfFontEncoding.Unicode))
         End Sub
 
         ''' <summary>Writes Text with its baseline at (X, Y), turned Angle degrees anticlockwise.</summary>
@@ -160,8 +160,8 @@ Namespace PDFTech
 
         Private ReadOnly Property Font As XFont
             Get
-                If ActiveFont Is Nothing Then SetActiveFont("verdana", PDFFontStyles.Regular, 10)
-                Return ActiveFont
+                If Owner.ActiveFont Is Nothing Then SetActiveFont("verdana", PDFFontStyles.Regular, 10)
+                Return Owner.ActiveFont
             End Get
         End Property
     End Class
