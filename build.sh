@@ -12,6 +12,7 @@ PARTS="002_CheckBuffers/src/CheckBuffers.csproj 004_EscToLaser/src/EscToLaser.vb
 TESTS="tests/EscToLaser.Tests/EscToLaser.Tests.vbproj"
 export MONO_IOMAP=all LANG=el_GR.UTF-8 LC_ALL=el_GR.UTF-8
 export PDF_QUEUE=${PDF_QUEUE:-PDF} PDF_OUT=${PDF_OUT:-/var/spool/cups-pdf/out}
+export CONNECTOR_OUTBOX=${CONNECTOR_OUTBOX:-/tmp/connector-outbox}
 export DISPLAY=${DISPLAY:-:99}
 
 build() {
@@ -53,6 +54,6 @@ runtests() {
 case "${1:-build}" in
   build) build ;;
   test) build || { echo "0 passed, 1 failed"; exit 1; }; services; runtests ;;
-  signer) build && services && cd 005_XPSSIGNER/src/bin/Debug && exec mono XPSSIGNER.exe ;;
+  signer) build && services && mkdir -p /var/lib/xpssigner/{capture,signed,esd,esd-backup} && cd 005_XPSSIGNER/src/bin/Debug && exec mono XPSSIGNER.exe ;;
   viewer) build && services && cd 006_XPSVIEWER/src/bin/Debug && exec mono XPSVIEWER.exe ;;
 esac
