@@ -39,7 +39,7 @@ Public Class EMF
     Public SetKeyword As Boolean = False
     Public Keyword As String = ""
 
-    Public SignaturePosition As Single = 0
+    Public Property SignaturePosition As Single = 0
 
     Public Event DataForSign(ByVal data As String, ByVal buffpos As Integer)
 
@@ -126,8 +126,8 @@ Public Class EMF
 
     Public Sub ProcessViewer(ByVal FilePath As String, ByVal PrinterName As String)
 
-        ' Each call adds another PrintPage handler, and only EndEmf removes one. Calling this
-        ' twice without EndEmf draws every page twice.
+        ' The handler from an earlier call is dropped first, so a page is drawn once.
+        RemoveHandler pd.PrintPage, AddressOf pd_PrintPage
         AddHandler pd.PrintPage, AddressOf pd_PrintPage
         pd.PrinterSettings.PrinterName = PrinterName
 
@@ -222,6 +222,7 @@ Public Class EMF
     ''' </summary>
     Public Sub ProcessSPL(ByVal FilePath As String, ByVal Capture_PrinterName As String, ByVal Forward_PrinterName As String, Optional ByVal Training As Boolean = True)
 
+        RemoveHandler pd.PrintPage, AddressOf pd_PrintPage
         AddHandler pd.PrintPage, AddressOf pd_PrintPage
         ' Page settings are copied from the capture printer so the forwarded copy keeps its paper
         ' size, orientation, margins, colour, source and resolution.
@@ -316,7 +317,9 @@ Public Class EMF
     ''' are drawn over the page at their stored positions, in the page Graphics units.
     ''' </summary>
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
-        ev.Graphics.DrawImage(_metafilePage, 0, 0)
+        ' At the page's own size in the page's 1/100 inch units (libgdiplus would draw one device
+        ' pixel per unit).
+        ev.Graphics.DrawImage(_metafilePage, 0, 0, _metafilePage.Width * 100.0F / _metafilePage.HorizontalResolution, _metafilePage.Height * 100.0F / _metafilePage.VerticalResolution)
         ev.Graphics.DrawString(Dscr, ButtonTxtFnt, BBrush, IOX, IOY)
         ev.Graphics.DrawString(SGG, ButtonTxtFnt, BBrush, SGX, SGY)
 
@@ -369,10 +372,10 @@ Public Class EMF
 
     End Sub
     Private Sub prv_OpenFile(ByVal FileName As String) Handles prv.OpenFile
-        ' Drops the current PrintPage handler first, because ProcessSPL adds its own and the page
-        ' would otherwise be drawn twice.
-        RemoveHandler pd.PrintPage, AddressOf pd_PrintPage
-        ProcessSPL(FileName, "", True, True)
+        ' Starts the new file on its first page, with the capture and forward printers of the last
+        ' ProcessSPL.
+        EndEmf()
+        ProcessSPL(FileName, pd.DefaultPageSettings.PrinterSettings.PrinterName, pd.PrinterSettings.PrinterName, True)
 
     End Sub
     Private Sub prv_PreviousPage() Handles prv.PreviousPage
