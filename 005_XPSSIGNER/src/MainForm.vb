@@ -17,6 +17,9 @@ Partial Public Class frmMain
         KAR = 2
         CYPOS = 3
         LILL = 4
+        RALLETRA = 5
+        BRIRENIX = 6
+        LANRERO = 7
     End Enum
 
     ''' <summary>
@@ -141,6 +144,10 @@ Partial Public Class frmMain
         SignEveryPage = 1
         SignByKeyword = 2
         SignByBatch = 3
+        KeywordThenSpString = 4
+        KeywordThenSpChar = 5
+        SpecialKeywordPrefix = 6
+        SpecialKeywordBetween = 7
     End Enum
 
     Public Enum SignaturePosition As Integer

@@ -465,7 +465,7 @@ Partial Public Class frmMain
     ' counter to 0. An unchanged serial keeps the counter.
     If str Is Nothing OrElse str <> Me.txtSerialNumber.Text Then
       I_REGISTRY.WriteRegKey(Microsoft.Win32.Registry.LocalMachine, "SOFTWARE", "MICDRVREG", "dec", Me.txtSerialNumber.Text)
-      Me.ESDC.SignaturesCounter = 0
+      ESDC.SignaturesCounter = 0
     End If
   End Sub
 

@@ -422,7 +422,7 @@ Partial Public Class frmMain
                 Else
 
                     If rdRollo.Checked Then
-                        v_spSignPositionY = emem.SignaturePosition()
+                        v_spSignPositionY = emem.SignaturePosition
                         ' Each line of Output adds 4.9 to the recorded position. Ten line feeds
                         ' give 11 parts, which adds 53.9. An empty Output still splits into one
                         ' part and adds 4.9.
@@ -456,7 +456,7 @@ Partial Public Class frmMain
                     Else
 
                         If rdRollo.Checked Then
-                            v_spSignPositionY = emem.SignaturePosition()
+                            v_spSignPositionY = emem.SignaturePosition
                             emem.SetSignature(SignGlyph, v_spSignPositionX, v_spSignPositionY + Output.Split(vbLf).Count * 4.9)
                         Else
                             emem.SetSignature(SignGlyph, v_spSignPositionX, v_spSignPositionY)

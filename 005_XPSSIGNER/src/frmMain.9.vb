@@ -407,7 +407,7 @@ Partial Public Class frmMain
     Private Sub UpdateProsima(ByRef Output As FieldName)
         DoNotUpload = False
         Select Case INV.GetProsimoByCode(Output.InvoiceCode)
-            Case Invoices._P.ΠΙΣΤΩΤΙΚΟ
+            Case Invoices._P.Minus ' ΠΙΣΤΩΤΙΚΟ
                 With Output.Vat
 
 
@@ -445,7 +445,7 @@ Partial Public Class frmMain
                     .TotalSynolo = .TotalKatharo + .TotalFpa
                 End With
 
-            Case Invoices._P.ΧΡΕΩΣΤΙΚΟ
+            Case Invoices._P.Plus ' ΧΡΕΩΣΤΙΚΟ
                 With Output.Vat
                     If .FpaA < 0 _
                          Or .FpaB < 0 _
@@ -478,7 +478,7 @@ Partial Public Class frmMain
                     .TotalSynolo = .TotalKatharo + .TotalFpa
                 End With
 
-            Case Invoices._P.ΛΟΙΠΟ
+            Case Invoices._P.Toggle ' ΛΟΙΠΟ
                 With Output.Vat
                     ' No check here. Each amount is negated, so 100 becomes -100 and -5 becomes 5,
                     ' and a second call would restore the input.
@@ -498,7 +498,7 @@ Partial Public Class frmMain
 
                     .TotalSynolo = .TotalKatharo + .TotalFpa
                 End With
-            Case Invoices._P.ΔΙΑΦΟΡΕΣ_ΜΕΤΡΗΤΑ
+            Case Invoices._P.Zero ' ΔΙΑΦΟΡΕΣ_ΜΕΤΡΗΤΑ
                 With Output.Vat
                     ' Any non-zero amount is flagged. Everything is then zeroed, so TotalSynolo
                     ' always ends at 0.
@@ -535,7 +535,7 @@ Partial Public Class frmMain
                     .TotalKatharo = .KatharoA + .KatharoB + .KatharoC + .KatharoD + .KatharoE
                     .TotalSynolo = .TotalKatharo + .TotalFpa
                 End With
-            Case Invoices._P.ΛΡΣΓΔ
+            Case Invoices._P.Code329 ' ΛΡΣΓΔ
                 With Output.Vat
                     If .KatharoA < 0 _
                       Or .KatharoB < 0 _
