@@ -36,6 +36,15 @@ services() {
   pgrep -x cupsd >/dev/null || { cupsd; sleep 2; }
   lpstat -p "$PDF_QUEUE" >/dev/null 2>&1 || lpadmin -p "$PDF_QUEUE" -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
   lpadmin -d "$PDF_QUEUE"
+  # Postfix (SMTP on 127.0.0.1:25; mail to any local address lands in ~xpsmail/Maildir), vsftpd
+  # (FTP on 127.0.0.1:21, user xpsftp) and the tunnel service stand-in (stubs/Tunnel) for 005.
+  id xpsmail >/dev/null 2>&1 || useradd -m xpsmail
+  id xpsftp >/dev/null 2>&1 || { useradd -m xpsftp; echo xpsftp:xpsftp | chpasswd; }
+  postconf -e inet_interfaces=loopback-only inet_protocols=ipv4 home_mailbox=Maildir/ luser_relay=xpsmail local_recipient_maps=
+  postfix status >/dev/null 2>&1 || postfix start >/dev/null 2>&1
+  mkdir -p /var/run/vsftpd/empty
+  pgrep -x vsftpd >/dev/null || vsftpd -olisten=YES -olisten_ipv6=NO -olisten_address=127.0.0.1 -owrite_enable=YES -obackground=YES
+  (exec 3<>/dev/tcp/127.0.0.1/49754) 2>/dev/null || { python3 stubs/Tunnel/tunnel.py >/dev/null 2>&1 & }
 }
 
 runtests() {
