@@ -357,14 +357,30 @@ Namespace DevExpress.XtraEditors
             FixedPanel = FixedPanel.Panel1
         End Sub
 
+        Private Pending As Integer = -1
+
+        ''' <summary>Panel1's width; set while the container is still too small, it waits until it fits.</summary>
         Public Property SplitterPosition As Integer
             Get
                 Return SplitterDistance
             End Get
             Set(value As Integer)
-                SplitterDistance = value
+                Pending = value
+                ApplyPosition()
             End Set
         End Property
+
+        Private Sub ApplyPosition()
+            If Pending >= 0 AndAlso Width > Pending + Panel2MinSize + SplitterWidth Then
+                SplitterDistance = Pending
+                Pending = -1
+            End If
+        End Sub
+
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            ApplyPosition()
+        End Sub
 
         Private Sub BeginInitSplit() Implements ISupportInitialize.BeginInit
         End Sub
@@ -566,7 +582,9 @@ Namespace DevExpress.XtraEditors.Repository
                 Return If(Owner.DropDownStyle = ComboBoxStyle.DropDownList, Controls.TextEditStyles.DisableTextEditor, Controls.TextEditStyles.Standard)
             End Get
             Set(value As Controls.TextEditStyles)
+                Dim Text As String = Owner.Text
                 Owner.DropDownStyle = If(value = Controls.TextEditStyles.Standard, ComboBoxStyle.DropDown, ComboBoxStyle.DropDownList)
+                If Owner.SelectedIndex < 0 Then Owner.SelectedIndex = Owner.Items.IndexOf(Text)
             End Set
         End Property
     End Class

@@ -106,6 +106,7 @@ Namespace DevExpress.XtraGrid.Columns
             Set(value As String)
                 _Caption = value
                 If Shown IsNot Nothing Then Shown.HeaderText = HeaderText
+                If Summary.Count > 0 Then View?.UpdateFooter()
             End Set
         End Property
 
@@ -346,9 +347,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Return Table.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) r.Index).OrderBy(Function(i) i).ToArray()
         End Function
 
+        ''' <summary>The data row shown at RowHandle (rows follow the table's default view, as sorted).</summary>
         Public Function GetDataRow(ByVal RowHandle As Integer) As DataRow
-            If RowHandle < 0 OrElse RowHandle >= Table.Rows.Count Then Return Nothing
-            Return TryCast(Table.Rows(RowHandle).DataBoundItem, DataRowView)?.Row
+            Dim dt As DataTable = TryCast(GridControl.DataSource, DataTable)
+            If dt Is Nothing OrElse RowHandle < 0 OrElse RowHandle >= dt.DefaultView.Count Then Return Nothing
+            Return dt.DefaultView(RowHandle).Row
         End Function
 
         ''' <summary>The focused row's cell of FieldName as shown, or "" with no focused row.</summary>

@@ -203,7 +203,7 @@ Namespace DevExpress.XtraLayout
 
         Friend ReadOnly Property HasFrame As Boolean
             Get
-                Return RootOf Is Nothing AndAlso GroupBordersVisible
+                Return GroupBordersVisible AndAlso (RootOf Is Nothing OrElse TextVisible)
             End Get
         End Property
 
