@@ -108,7 +108,8 @@ Namespace DevExpress.XtraPdfViewer
                     If p.ExitCode <> 0 Then Throw New IOException("pdftoppm: " & Err.Trim)
                 End Using
                 For Each f As String In Directory.GetFiles(Dir, "*.png").OrderBy(Function(x) x.Length).ThenBy(Function(x) x)
-                    Pages.Controls.Add(New PictureBox With {.Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(f))), .SizeMode = PictureBoxSizeMode.AutoSize, .Margin = New Padding(10)})
+                    Dim Page As New Bitmap(Image.FromStream(New MemoryStream(File.ReadAllBytes(f))))
+                    Pages.Controls.Add(New PictureBox With {.Image = Page, .Size = Page.Size, .Margin = New Padding(10)})
                 Next
             Finally
                 Directory.Delete(Dir, True)
