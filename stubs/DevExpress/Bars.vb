@@ -55,7 +55,6 @@ Namespace DevExpress.XtraBars
         Public Property ItemShortcut As BarShortcut
         Public Property Visibility As BarItemVisibility
         Public Property PaintStyle As BarItemPaintStyle
-        Public Property Enabled As Boolean = True
         Public Event ItemClick As ItemClickEventHandler
 
         Public Property Caption As String
@@ -88,7 +87,6 @@ Namespace DevExpress.XtraBars
 
     Public Class BarCheckItem
         Inherits BarItem
-        Public Property Checked As Boolean
     End Class
 
     Public Class BarEditItem

@@ -273,7 +273,6 @@ Namespace DevExpress.XtraEditors
         Public Property StyleController As Object
         Public Property MenuManager As Object
         Public Event SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
-        Public Event EditValueChanged(ByVal sender As Object, ByVal e As EventArgs)
         Private ReadOnly Buttons As New List(Of RadioButton)
         Private _SelectedIndex As Integer = -1
 
@@ -323,7 +322,6 @@ Namespace DevExpress.XtraEditors
                 _SelectedIndex = value
                 If value >= 0 AndAlso value < Buttons.Count Then Buttons(value).Checked = True
                 If value < 0 Then Buttons.ForEach(Sub(b) b.Checked = False)
-                RaiseEvent EditValueChanged(Me, EventArgs.Empty)
                 RaiseEvent SelectedIndexChanged(Me, EventArgs.Empty)
             End Set
         End Property
