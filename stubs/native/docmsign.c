@@ -35,7 +35,7 @@ static const char *ERR[][2] = {
 typedef struct {
     char conn[96], last[160], zfile[1024], header[6][64];
     long z, total, daily, rcount;
-    double vat[6], rtot, rvat;
+    long vat[6], rtot, rvat; /* amounts in cents */
 } DEV;
 
 static DEV dev;
@@ -59,6 +59,26 @@ static void fixpath(char *out, const char *in, size_t n)
     while (l > 1 && out[l - 1] == '/') out[--l] = 0;
 }
 
+/* Amounts as the signer sends them ("-12.50": a dot and two decimals, whatever the locale), kept in cents. */
+static int amount(const char *s, long *v)
+{
+    while (*s == ' ') s++;
+    const char *p = s + (*s == '-');
+    size_t d = strspn(p, "0123456789");
+    if (!d || p[d] != '.' || strspn(p + d + 1, "0123456789") != 2 || p[d + 3]) return 0;
+    *v = (atol(p) * 100 + atol(p + d + 1)) * (*s == '-' ? -1 : 1);
+    return 1;
+}
+
+static const char *money(long v)
+{
+    static char s[4][32];
+    static int i;
+    i = (i + 1) % 4;
+    snprintf(s[i], sizeof s[i], "%s%ld.%02ld", v < 0 ? "-" : "", labs(v) / 100, labs(v) % 100);
+    return s[i];
+}
+
 static int load(const char *dir, DEV *d)
 {
     char path[1100], line[1200];
@@ -78,9 +98,9 @@ static int load(const char *dir, DEV *d)
         else if (!strcmp(line, "total")) d->total = atol(v);
         else if (!strcmp(line, "daily")) d->daily = atol(v);
         else if (!strcmp(line, "receipts")) d->rcount = atol(v);
-        else if (!strcmp(line, "receipts_total")) d->rtot = atof(v);
-        else if (!strcmp(line, "receipts_vat")) d->rvat = atof(v);
-        else if (!strncmp(line, "vat", 3) && line[3] >= 'A' && line[3] <= 'F' && !line[4]) d->vat[line[3] - 'A'] = atof(v);
+        else if (!strcmp(line, "receipts_total")) amount(v, &d->rtot);
+        else if (!strcmp(line, "receipts_vat")) amount(v, &d->rvat);
+        else if (!strncmp(line, "vat", 3) && line[3] >= 'A' && line[3] <= 'F' && !line[4]) amount(v, &d->vat[line[3] - 'A']);
         else if (!strncmp(line, "header", 6) && line[6] >= '1' && line[6] <= '6' && !line[7])
             snprintf(d->header[line[6] - '1'], 64, "%s", v);
     }
@@ -95,8 +115,8 @@ static int save(void)
     FILE *f = fopen(path, "w");
     if (!f) return 0;
     fprintf(f, "conn=%s\nz=%ld\ntotal=%ld\ndaily=%ld\nlast=%s\nzfile=%s\n", dev.conn, dev.z, dev.total, dev.daily, dev.last, dev.zfile);
-    for (int i = 0; i < 6; i++) fprintf(f, "vat%c=%.2f\n", 'A' + i, dev.vat[i]);
-    fprintf(f, "receipts=%ld\nreceipts_total=%.2f\nreceipts_vat=%.2f\n", dev.rcount, dev.rtot, dev.rvat);
+    for (int i = 0; i < 6; i++) fprintf(f, "vat%c=%s\n", 'A' + i, money(dev.vat[i]));
+    fprintf(f, "receipts=%ld\nreceipts_total=%s\nreceipts_vat=%s\n", dev.rcount, money(dev.rtot), money(dev.rvat));
     for (int i = 0; i < 6; i++) fprintf(f, "header%d=%s\n", i + 1, dev.header[i]);
     return fclose(f) == 0;
 }
@@ -139,15 +159,6 @@ static int put(const char *dir, const char *name, const char *data, size_t n, in
     return 1;
 }
 
-static int amount(const char *s, double *v)
-{
-    while (*s == ' ') s++;
-    const char *p = s + (*s == '-');
-    size_t d = strspn(p, "0123456789");
-    if (!d || p[d] != '.' || strspn(p + d + 1, "0123456789") != 2 || p[d + 3]) return 0;
-    *v = atof(s);
-    return 1;
-}
 
 static short select_device(const char *sn, int type, const char *ip, const char *bdir, int port)
 {
@@ -218,11 +229,11 @@ short CVB_FSL_IssueZreport(void)
              g ? "Υπογραφές συνολικά" : "Signatures in total", dev.total);
     strcat(text, line);
     for (int i = 0; i < 5; i++) {
-        snprintf(line, sizeof line, "%s %c %.2f\r\n", g ? "ΦΠΑ" : "VAT", 'A' + i, dev.vat[i]);
+        snprintf(line, sizeof line, "%s %c %s\r\n", g ? "ΦΠΑ" : "VAT", 'A' + i, money(dev.vat[i]));
         strcat(text, line);
     }
-    snprintf(line, sizeof line, "%s %.2f\r\n%s %ld %.2f %.2f\r\n", g ? "Σύνολο ΦΠΑ" : "VAT total", dev.vat[5],
-             g ? "Αποδείξεις" : "Receipts", dev.rcount, dev.rtot, dev.rvat);
+    snprintf(line, sizeof line, "%s %s\r\n%s %ld %s %s\r\n", g ? "Σύνολο ΦΠΑ" : "VAT total", money(dev.vat[5]),
+             g ? "Αποδείξεις" : "Receipts", dev.rcount, money(dev.rtot), money(dev.rvat));
     strcat(text, line);
     snprintf(day, sizeof day, "%s/%s", devdir, ymd);
     snprintf(name, sizeof name, "%s%s%04ld_c.txt", serial, ymd + 2, z);
@@ -286,7 +297,7 @@ void FSL_SetBackup(const char *bk) { fixpath(backup, bk, sizeof backup); }
 short CVB_FSL_SetDeviceTotals(const char *a, const char *b, const char *c, const char *d, const char *e, const char *tot)
 {
     const char *in[6] = {a, b, c, d, e, tot};
-    double v[6];
+    long v[6];
     char msg[256];
     if (!selected) return fail(E_NOSEL);
     for (int i = 0; i < 6; i++) if (!in[i] || !amount(in[i], &v[i])) return fail(E_DATA);
@@ -300,7 +311,7 @@ short CVB_FSL_SetDeviceTotals(const char *a, const char *b, const char *c, const
 /* The totals of the receipt about to be signed, added to the day's receipts. */
 short CVB_FSL_SetReceiptTotals(const char *synolo, const char *vat)
 {
-    double s, v;
+    long s, v;
     char msg[256];
     if (!selected) return fail(E_NOSEL);
     if (!synolo || !vat || !amount(synolo, &s) || !amount(vat, &v)) return fail(E_DATA);
@@ -435,7 +446,7 @@ short CVB_FSL_InvData(const char *f0, const char *f1, const char *f2, const char
     const char *f[17] = {f0, f1, f2, f3, f4, f5, f6, f7, f8, f9, f10, f11, f12, f13, f14, f15, f16};
     static const size_t max[17] = {12, 12, 19, 20, 10, 10, 22, 22, 22, 22, 22, 22, 22, 22, 22, 22, 5};
     char data[1024] = "", hex[41], out[256];
-    double v;
+    long v;
     if (!selected) return fail(E_NOSEL);
     for (int i = 0; i < 17; i++) {
         if (!f[i] || (strlen(f[i]) > max[i] && !(i == 3 && strchr(f[i], '#'))) || (i >= 6 && i <= 15 && !amount(f[i], &v)))
