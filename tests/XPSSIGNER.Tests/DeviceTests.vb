@@ -89,6 +89,16 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
+    Public Sub TheDeviceSpeaksTheLanguageOfTheLanguageButton()
+        Main.btnChangeLanguage.Text = "gr"
+        ESDC.GetESDSettings(False, New frmMain.FileProperties)
+        Click("IssueZ", Main.cmbComPort.Text, False, "", True, Main.btnIssueZReport)
+        Main.btnChangeLanguage.Text = "EN"
+        ESDC.GetESDSettings(False, New frmMain.FileProperties)
+        Assert.StartsWith("ΑΝΑΦΟΡΑ Ζ 0001", File.ReadAllText(Kept("ABC12345678", "zfile"), Text.Encoding.GetEncoding(1253)))
+    End Sub
+
+    <Fact>
     Public Sub ZimbabweDeviceTotalsReachTheDeviceBeforeTheZReport()
         Main.MARKET = frmMain._Markt.ZIMBABUE
         Main.rdOutOutputZw.Checked = True
