@@ -21,7 +21,15 @@ Partial Public Class frmMain
     ''' </summary>
     Private LastSendDay As Date
 
+    ''' <summary>
+    ''' Mono raises Load again each time the window gets a new handle (ShowMe's ShowInTaskbar makes
+    ''' one), so the start runs only the first time.
+    ''' </summary>
+    Private Started As Boolean
+
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        If Started Then Exit Sub
+        Started = True
         ' The product as shipped here: the Greek market with electronic invoicing, its upload and
         ' the e-mail to the customer; a document without its data line asks for training.
         MARKET = _Markt.GREEK
@@ -61,6 +69,7 @@ Partial Public Class frmMain
         myConn = New OleDbConnection
         watcher = New FileSystemWatcher With {.SynchronizingObject = Me}
         OutputParse = New FieldName
+        OutputParse.VATRates = New _VATRates(My.Settings.decVATAPercent, My.Settings.decVATBPercent, My.Settings.decVATCPercent, My.Settings.decVATDPercent, My.Settings.decVATEPercent, My.Settings.decVATAPercentSm, My.Settings.decVATBPercentSm, My.Settings.decVATCPercentSm, My.Settings.decVATDPercentSm, My.Settings.decVATEPercentSm)
         MyFileProperties = New FileProperties
         Cap = New Capture.Capture
         INV = New Invoices
@@ -119,6 +128,8 @@ Partial Public Class frmMain
             Locale = Global.Capture.Capture.Language.Greek
         End If
 
+        ' SignDB brought up to this version's tables and columns before anything reads it.
+        UpShchema = New UpdateSchemaDB("V" & My.Application.Info.Version.ToString(2))
         LoadSettings()
         LoadList()
         MainRefresh()
