@@ -225,6 +225,10 @@ End Class
             NULL
             AlphaNumeric
             Numeric
+            ' The names Capture's field table uses; templates are written with the names above.
+            TypeString = NULL
+            TypeAlphaNumeric = AlphaNumeric
+            TypeNumeric = Numeric
         End Enum
         Public FieldTyEnu As FTypeEnum
         Public FieldImage As Image

@@ -215,7 +215,7 @@ Public Class Parser
             If EachLine1(0).Contains(";") Then
                 Dim Fields() As String = EachLine1(0).Split(";")
                 DebugOutput = ""
-                If Not Fields.Length > 18 Then
+                If Fields.Length > 21 Then
                     DebugOutput &= If(Locale = Language.Greek, "Α.Φ.Μ. Εκδότη: ", " ") & vbTab & Fields(0) & vbNewLine
                     Output.ekd_TaxRegistryVATVATNr_27 = Fields(0)
 
@@ -278,7 +278,7 @@ Public Class Parser
 
 
                     DebugOutput &= If(Locale = Language.Greek, "Κωδικός νομίσματος: ", " ") & vbTab & Fields(21)
-                    Output.InvoiceCode = Fields(21)
+                    Output.CurrencyCode = Fields(21)
 
                     Exit Sub
                 End If
@@ -460,17 +460,17 @@ Public Class Parser
 
                 ' Without both block markers, parsing stops here unless the sign rule is Zero.
                 ' Zero documents go on to totals with no items.
-                If (STARTBLOCK_OC Is Nothing Or ENDBLOCK_OC Is Nothing) And oListC(0).DocProperties._Invoice.Prosimo <> Invoices._P.Zero Then Exit Sub
+                If (STARTBLOCK_OC Is Nothing Or ENDBLOCK_OC Is Nothing) And oListC(0).DocProperties._Invoice.Prosimo <> Global.Capture.Invoices._P.Zero Then Exit Sub
 
                 ' The minimum item-line length is calculated only when the template does not
                 ' already have one.
                 If DocProperties._MinimumDetailsLength = 0 Then
-                    If oListC(0).DocProperties._Invoice.Prosimo <> Invoices._P.Zero Then
+                    If oListC(0).DocProperties._Invoice.Prosimo <> Global.Capture.Invoices._P.Zero Then
                         DocProperties._MinimumDetailsLength = SetMinimumDetailsLength(EachLine, STARTBLOCK_OC, ENDBLOCK_OC)
                     End If
                 End If
 
-                If oListC(0).DocProperties._Invoice.Prosimo <> Invoices._P.Zero Then
+                If oListC(0).DocProperties._Invoice.Prosimo <> Global.Capture.Invoices._P.Zero Then
                     ExtractDetails(Input, oListC, STARTBLOCK_OC, ENDBLOCK_OC, Output, Locale)
                 End If
                 ' Summarize also runs for documents without items. Their totals stay zero, which
@@ -678,7 +678,7 @@ Public Class Parser
     ''' </summary>
     Private Sub UpdateProsima(ByRef Output As FieldName, OCList() As OC)
         Select Case OCList(1).DocProperties._Invoice.Prosimo
-            Case Invoices._P.Minus
+            Case Global.Capture.Invoices._P.Minus
                 With Output.Vat
                     If .FpaA > 0 Or .FpaB > 0 Or .FpaC > 0 Or .FpaD > 0 Or .FpaE > 0 Or _
                      .KatharoA > 0 Or .KatharoB > 0 Or .KatharoC > 0 Or .KatharoD > 0 Or .KatharoE > 0 Then
@@ -702,7 +702,7 @@ Public Class Parser
 
                 End With
 
-            Case Invoices._P.Plus
+            Case Global.Capture.Invoices._P.Plus
                 With Output.Vat
                     If .FpaA < 0 Or .FpaB < 0 Or .FpaC < 0 Or .FpaD < 0 Or .FpaE < 0 Or _
  .KatharoA < 0 Or .KatharoB < 0 Or .KatharoC < 0 Or .KatharoD < 0 Or .KatharoE < 0 Then
@@ -725,7 +725,7 @@ Public Class Parser
                     .TotalKatharo = Math.Abs(.TotalKatharo)
                 End With
 
-            Case Invoices._P.Toggle
+            Case Global.Capture.Invoices._P.Toggle
                 With Output.Vat
                     .FpaA = -1 * .FpaA
                     .FpaB = -1 * .FpaB
@@ -744,7 +744,7 @@ Public Class Parser
 
                 End With
 
-            Case Invoices._P.Zero
+            Case Global.Capture.Invoices._P.Zero
                 With Output.Vat
                     If .FpaA <> 0 Or .FpaB <> 0 Or .FpaC <> 0 Or .FpaD <> 0 Or .FpaE <> 0 Or _
  .KatharoA <> 0 Or .KatharoB <> 0 Or .KatharoC <> 0 Or .KatharoD <> 0 Or .KatharoE <> 0 Then
@@ -771,7 +771,7 @@ Public Class Parser
             ' Every bucket is made positive except net E, which is made negative. The totals are
             ' then rebuilt from the buckets. For example, net A 10 and net E 4 give a net total of
             ' 6.
-            Case Invoices._P.Code329
+            Case Global.Capture.Invoices._P.Code329
                 With Output.Vat
                     .FpaA = Math.Abs(.FpaA)
                     .FpaB = Math.Abs(.FpaB)
@@ -791,7 +791,7 @@ Public Class Parser
                 End With
 
             ' This exception ends up in the constructor's outer handler and is shown as a message.
-            Case Invoices._P.ThrowExceprion
+            Case Global.Capture.Invoices._P.ThrowExceprion
                 Throw New ArgumentOutOfRangeException("Value UpdateProsima is out of range")
 
             Case Else
@@ -931,23 +931,23 @@ ExitHere:
 
                                     Case OC.EnumFields.ItmCode
                                         _OutLine.ItmCode = BufferValue
-                                        If OCItem.FieldType.FieldTyEnu = _FieldType.FTypeEnum.AlphaNumeric Then
-                                            ' An alphanumeric code goes through StringToNumber, so
-                                            ' text that does not parse as a number becomes "0".
+                                        If OCItem.FieldType.FieldTyEnu = _FieldType.FTypeEnum.Numeric Then
+                                            ' A numeric code goes through StringToNumber, so text
+                                            ' that does not parse as a number becomes "0".
                                             _OutLine.ItmCode = StringToNumber(_OutLine.ItmCode).ToString
                                         End If
                                         DebugOutput &= OCItem.Description & ":" & vbTab & _OutLine.ItmCode & vbNewLine
 
                                     Case OC.EnumFields.ItmDescription
                                         _OutLine.ItmDescription = BufferValue
-                                        If OCItem.FieldType.FieldTyEnu = _FieldType.FTypeEnum.AlphaNumeric Then
+                                        If OCItem.FieldType.FieldTyEnu = _FieldType.FTypeEnum.Numeric Then
                                             _OutLine.ItmDescription = StringToNumber(_OutLine.ItmDescription).ToString
                                         End If
                                         DebugOutput &= OCItem.Description & ":" & vbTab & _OutLine.ItmDescription & vbNewLine
 
                                     Case OC.EnumFields.ItmIndex
                                         _OutLine.ItmAA = BufferValue
-                                        If OCItem.FieldType.FieldTyEnu = _FieldType.FTypeEnum.AlphaNumeric Then
+                                        If OCItem.FieldType.FieldTyEnu = _FieldType.FTypeEnum.Numeric Then
                                             _OutLine.ItmAA = StringToNumber(_OutLine.ItmAA).ToString
                                         End If
                                         DebugOutput &= OCItem.Description & ":" & vbTab & _OutLine.ItmAA & vbNewLine
@@ -1030,9 +1030,9 @@ ExitHere:
     ''' </summary>
     Private Function Calc215(OO As OC, Value As Decimal) As Decimal
         Select Case OO.DocProperties._Invoice.Prosimo
-            Case Invoices._P.TwoFifteenSame : Return Value
-            Case Invoices._P.TwoFifteenSetToZero : Return 0
-            Case Invoices._P.TwoFifteenToggle : Return Value * -1
+            Case Global.Capture.Invoices._P.TwoFifteenSame : Return Value
+            Case Global.Capture.Invoices._P.TwoFifteenSetToZero : Return 0
+            Case Global.Capture.Invoices._P.TwoFifteenToggle : Return Value * -1
             Case Else : Return Value
         End Select
     End Function

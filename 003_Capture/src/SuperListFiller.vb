@@ -84,7 +84,7 @@ Public Class SuperListFiller : Implements IDisposable
                 End Try
             Next
             ' Overwrites the outdated file under its own name in _Path.
-            Save = New XmlFileSave(cp.ListArray, _Path, F.FullName.Replace(F.DirectoryName + "\", ""))
+            Save = New XmlFileSave(cp.ListArray, _Path, F.Name)
             RAW.FileInfo = F
             RAW.List = cp.ListArray
             SuperList.Add(RAW)

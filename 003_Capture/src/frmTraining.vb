@@ -75,8 +75,8 @@ Public Class frmTraining : Implements System.Collections.IEnumerable
 
     Function MovePrevious() As Boolean
         _index -= 1
-        ' Returns False at 1 or below, and DoPrevious then wraps to the last field.
-        If _index <= 1 Then Return False
+        ' Returns False before the first field, and DoPrevious then wraps to the last field.
+        If _index < 0 Then Return False
         Return True
     End Function
 
@@ -211,7 +211,7 @@ Public Class frmTraining : Implements System.Collections.IEnumerable
 
     Private Function FillInvoiceTypes() As List(Of Invoices.InvoiceType)
         Dim I As Invoices = New Invoices
-        Return I.Invoices
+        Return I.Invoice
     End Function
 
     Private Function FillCurrencies() As List(Of Currency.CurrencyStruct)

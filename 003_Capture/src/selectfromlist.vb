@@ -26,7 +26,7 @@ Public Class SelectFromList
                 Text = lblChoose.Text
                 _PrivateList.Clear()
                 Dim Inv As New Invoices
-                For Each p As Invoices.InvoiceType In Inv(Invoices.SortBy.Description)
+                For Each p As Invoices.InvoiceType In Inv.Invoice(Invoices.SortBy.Description)
                     ' Code 502 is left out of both the list and the combo, which keeps their
                     ' indexes aligned.
                     If Not p.Code = 502 Then
