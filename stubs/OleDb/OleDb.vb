@@ -670,8 +670,9 @@ Namespace Global.System.Data.OleDb
 
     ''' <summary>
     ''' Jet SQL in SQLite's form, for the forms the project's SQL uses: "double-quoted" strings,
-    ''' @name parameters (bound by position), COUNTER keys, NUMBER columns, "UPDATE T SET T.Col",
-    ''' a CREATE TABLE with no columns and an ADD COLUMN of a COUNTER key.
+    ''' @name parameters (bound by position), COUNTER keys, NUMBER columns, YESNO columns (never
+    ''' Null, No by default), "UPDATE T SET T.Col", a CREATE TABLE with no columns and an ADD
+    ''' COLUMN of a COUNTER key.
     ''' </summary>
     Friend Module JetSql
         ''' <summary>
@@ -714,6 +715,7 @@ Namespace Global.System.Data.OleDb
             Dim R As String = S.ToString
             R = Regex.Replace(R, "\bCOUNTER(\s+CONSTRAINT\s+\w+)?\s+PRIMARY\s+KEY\b", "INTEGER PRIMARY KEY AUTOINCREMENT", RegexOptions.IgnoreCase)
             R = Regex.Replace(R, "(\bADD\s+(?:COLUMN\s+)?\[?\w+\]?\s+)NUMBER\b", "$1DOUBLE", RegexOptions.IgnoreCase)
+            If Regex.IsMatch(R, "^\s*(CREATE|ALTER)\s+TABLE\b", RegexOptions.IgnoreCase) Then R = Regex.Replace(R, "\b(YESNO|BIT)\b", "BIT NOT NULL DEFAULT 0", RegexOptions.IgnoreCase)
             R = Regex.Replace(R, "^(\s*CREATE\s+TABLE\s+\[?\w+\]?)\s*;?\s*$", "$1 (" & NoColumns & ")", RegexOptions.IgnoreCase)
             Dim U As Match = Regex.Match(R, "^\s*UPDATE\s+\[?(\w+)\]?\s", RegexOptions.IgnoreCase)
             If U.Success Then R = Regex.Replace(R, "\b" & U.Groups(1).Value & "\.(?=\w)", "", RegexOptions.IgnoreCase)
@@ -739,7 +741,7 @@ Namespace Global.System.Data.OleDb
                 While R.Read()
                     If R.GetString(1) <> NoColumns Then
                         Cols.Add("[" & R.GetString(1) & "]")
-                        Defs.Add(", [" & R.GetString(1) & "] " & R.GetString(2))
+                        Defs.Add(", [" & R.GetString(1) & "] " & R.GetString(2) & If(R.GetInt32(3) = 1, " NOT NULL", "") & If(R.IsDBNull(4), "", " DEFAULT " & R.GetString(4)))
                     End If
                 End While
             End Using
