@@ -250,6 +250,8 @@ Partial Public Class frmMain
                         LoadXpsDocument(My.Settings.txtSpoolPath & UnSignedFile & XPS_Extension)
                     Else
                         If (chkEscToLaser.Checked) Then
+                            ' Reprint then takes the laser route, also after a raw row.
+                            IsRaw = False
                             XtraTabControl1.SelectedTabPageIndex = 4
                             Dim escLaser As New EscToLaser.EscToLaser()
                             Dim RawData As String = ""

@@ -292,8 +292,7 @@ Partial Public Class frmMain
                         End If
                     Else
                         If Market = _Market.Greek Then
-                            Dim PrintXPS As New PrintXps("test", FileToPrint, PrintDialog1.PrinterSettings.PrinterName, CBool(Filez.SelSig.PortraitLandscape))
-                            PrintXPS.PrintXPS()
+                            PrintXpsDocument(FileToPrint)
 
                         Else
 
@@ -335,13 +334,13 @@ Partial Public Class frmMain
                             File.Delete(TargetFile)
                             File.Move(TargetFile & ".zip", TargetFile)
 
-                            Dim PrintXPS As New PrintXps("test", TargetFile, PrintDialog1.PrinterSettings.PrinterName, CBool(Filez.SelSig.PortraitLandscape))
-                            PrintXPS.PrintXPS()
+                            PrintXpsDocument(TargetFile)
 
                         End If
                     End If
 
-                    If Market = _Market.Greek Then
+                    ' PrintRaw has already printed the signature file beside the raw body.
+                    If Market = _Market.Greek And Not IsRaw Then
                         PrintTextFiles(True, True)
                     End If
 
@@ -359,6 +358,15 @@ Partial Public Class frmMain
         End Select
 
 
+    End Sub
+
+    ''' <summary>
+    ''' PrintXps needs WPF (System.Printing), in a method of its own so that the other routes of
+    ''' btnReprint_Click also run where WPF is missing (Mono); there it fails when reached.
+    ''' </summary>
+    Private Sub PrintXpsDocument(ByVal File As String)
+        Dim PrintXPS As New PrintXps("test", File, PrintDialog1.PrinterSettings.PrinterName, CBool(Filez.SelSig.PortraitLandscape))
+        PrintXPS.PrintXPS()
     End Sub
 
     Private Sub UpdateContent_Types()

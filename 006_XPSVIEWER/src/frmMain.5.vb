@@ -543,7 +543,11 @@ Partial Public Class frmMain
         For Each p As Process In Process.GetProcesses
             ' The match is a case-insensitive substring, so longer process names containing the
             ' text also match.
-            If p.ProcessName.ToLower.Contains(FormName.ToLower) Then Return True
+            Try
+                If p.ProcessName.ToLower.Contains(FormName.ToLower) Then Return True
+            Catch ex As InvalidOperationException
+                ' The process has exited since the list was taken.
+            End Try
         Next
         Return False
     End Function
