@@ -24,6 +24,8 @@ Public Class Daemon
 
 
     Public WithEvents Timer As New System.Windows.Forms.Timer
+    ' The thread that made the daemon (the window's), where its timer ticks.
+    Private ReadOnly Owner As SynchronizationContext = SynchronizationContext.Current
     Private Dt As DataTable
     Public Sub New()
     End Sub
@@ -80,6 +82,8 @@ Public Class Daemon
         WorkThread.Start(T)
     End Sub
     Public Sub OnDayEnd(T As Daemon.Tropos)
+        ' The documents of this pass only, not the ones selected in the window.
+        Dim SelectedDocs As New List(Of Selected)
         ' Selects only rows with Sent = 0 whose InvoiceType is one of the two literal values.
         Dt = DB_GetFromOleStr("Select * From SignData WHERE Sent = 0 AND (InvoiceType = ""ΠΡΩΤΟΤΥΠΟ"" OR InvoiceType = ""ORIGINAL"")", "SignData")
 
@@ -89,9 +93,9 @@ Public Class Daemon
                 Temp = New Selected
                 Temp.FileName = Dt.Rows(i)("FileID")
                 Temp.Ypografi = Dt.Rows(i)("Sign")
-                ' FileName is rebuilt from the FileID into the spool path, e.g. FileID 42 gives
-                ' "Un42.xps" under the spool folder.
-                Temp.FileName = ATs(My.Settings.txtSpoolPath) & "Un" & Temp.FileName & ".xps"
+                ' FileName is rebuilt from the FileID into the spool path as the window does, e.g.
+                ' FileID 42 gives "Un42.xps" under the spool folder, "42.SPL" "Emf\Un42.SPL".
+                Temp.FileName = ATs(My.Settings.txtSpoolPath) & If(Temp.FileName.EndsWith(".SPL"), "Emf\", "") & "Un" & Temp.FileName & If(Temp.FileName.EndsWith(".SPL") Or Temp.FileName.EndsWith(".pdf"), "", ".xps")
                 Dim tmp As Selected = GetAbFiles(Temp.Ypografi, Temp.FileName)
 
                 ' A document is queued only when all three files exist. Rows left out keep Sent =
@@ -116,11 +120,12 @@ Public Class Daemon
                 SplitStr = SplitSelectedSignature(SelectedDocs(i).Ypografi)
                 ' This runs after Save because it works on the archive file already written. It
                 ' renames the main XPS entry to the signature part.
-                RenameFileInZip(ATs(My.Settings.txtSpoolPath) & SelectedDocs(i).ZipName & ".zip", SelectedDocs(i).FileName, SplitStr.TheSignature & ".xps")
+                RenameFileInZip(ATs(My.Settings.txtSpoolPath) & SelectedDocs(i).ZipName & ".zip", SelectedDocs(i).FileName, SplitStr.TheSignature & If(SelectedDocs(i).FileName.EndsWith(".xps"), ".xps", SelectedDocs(i).FileName.Substring(SelectedDocs(i).FileName.LastIndexOf("."))))
             Next
 
             TransferFiles(SelectedDocs, T)
-            Timer.Start()
+            ' Started again on the window's thread, and only where it waits for the day end.
+            If Timer.Tag IsNot Nothing Then Owner.Post(Sub(s) Timer.Start(), Nothing)
 
         End If
     End Sub

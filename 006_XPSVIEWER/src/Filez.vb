@@ -242,7 +242,7 @@ Friend Module Filez
     ''' Shorter names throw.
     ''' </summary>
     Private Function GetZFromA(SearchPath As String, Sl As Selected) As String
-        Dim X As String = Sl.FileA.Replace(SearchPath, "").Replace("_a.txt", "")
+        Dim X As String = Sl.FileA.Substring(Sl.FileA.LastIndexOfAny({"\"c, "/"c}) + 1).Replace("_a.txt", "")
 
         X = X.Substring(17, 4)
 
@@ -272,21 +272,13 @@ Friend Module Filez
     End Structure
 
     ''' <summary>
-    ''' Gives the OldName entry the name of the first "_a.txt" entry, with ".xps" in place of that
-    ''' suffix. OldName minus the spool path must name an entry in the archive.
+    ''' Gives the OldName entry the name NewName. The entries were added at the archive root, so
+    ''' the entry is found by the file name of OldName.
     ''' </summary>
     Public Sub RenameFileInZip(File As String, OldName As String, NewName As String)
         Using zip = Ionic.Zip.ZipFile.Read(File)
-            Dim NewZipFileName As String = ""
-            For I As Integer = 0 To zip.Entries.Count - 1
-                If zip.Entries(I).FileName.EndsWith("_a.txt") Then
-                    NewZipFileName = zip.Entries(I).FileName.Replace("_a.txt", "") & ".xps"
-                    Exit For
-                End If
-            Next
-
-            Dim e As Ionic.Zip.ZipEntry = zip(OldName.Replace(My.Settings.txtSpoolPath, ""))
-            e.FileName = NewZipFileName
+            Dim e As Ionic.Zip.ZipEntry = zip(OldName.Substring(OldName.LastIndexOfAny({"\"c, "/"c}) + 1))
+            e.FileName = NewName
             ' Rewrites the archive file in place.
             zip.Save()
         End Using

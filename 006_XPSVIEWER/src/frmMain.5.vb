@@ -672,6 +672,8 @@ Partial Public Class frmMain
         ChangeLanguage(rdLanguage.EditValue)
         frmSettings.ChangeLanguage(rdLanguage.EditValue)
         My.Settings.IsGreekLanguage = rdLanguage.EditValue
+        ' The messages read the shared flag.
+        IsGreekLanguage = rdLanguage.EditValue
         My.Settings.Save()
     End Sub
 #End Region

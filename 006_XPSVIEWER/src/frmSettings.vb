@@ -2,10 +2,10 @@ Imports DevExpress.XtraEditors
 Imports DevExpress.XtraEditors.Controls
 Public Class frmSettings
     Private Sub frmSettings_Load(sender As Object, e As EventArgs) Handles Me.Load
-        ' Both groups start hidden whatever the saved settings. The handlers run from LoadSettings
-        ' do not change their visibility.
-        layEmailGroup.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
-        laySentFiles.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
+        ' Both groups are shown, so that the sending and its e-mail account can be set; the e-mail
+        ' group is enabled only for sending by e-mail (EnableDisableEmailSettingsGroup).
+        layEmailGroup.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
+        laySentFiles.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
         LoadSettings()
         ' EditValue is converted to Boolean, and True selects the Greek labels.
         ChangeLanguage(frmMain.rdLanguage.EditValue)

@@ -105,7 +105,7 @@ Namespace DevExpress.XtraGrid.Columns
             End Get
             Set(value As String)
                 _Caption = value
-                If Shown IsNot Nothing Then Shown.HeaderText = HeaderText
+                If Shown IsNot Nothing Then Shown.HeaderText = HeaderText : Shown.DataGridView?.Invalidate()
                 If Summary.Count > 0 Then View?.UpdateFooter()
             End Set
         End Property

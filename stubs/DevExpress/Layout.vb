@@ -223,7 +223,7 @@ Namespace DevExpress.XtraLayout
                                        r.Width - Padding.Left - Padding.Right - 2 * Frame, r.Height - Padding.Top - Padding.Bottom - Caption - Frame)
             Dim Shown As List(Of BaseLayoutItem) = Items.FindAll(Function(i) i.IsShown)
             For Each i As BaseLayoutItem In Items
-                If Not i.IsShown AndAlso TypeOf i Is LayoutControlItem AndAlso DirectCast(i, LayoutControlItem).Control IsNot Nothing Then DirectCast(i, LayoutControlItem).Control.Visible = False
+                If Not i.IsShown Then HideControls(i)
             Next
             If Shown.Count = 0 Then Exit Sub
             Dim mx As Func(Of Integer, Integer) = AxisMap(Shown, True, Inner.Width)
@@ -234,6 +234,16 @@ Namespace DevExpress.XtraLayout
                 If TypeOf i Is LayoutControlItem AndAlso DirectCast(i, LayoutControlItem).Control IsNot Nothing Then DirectCast(i, LayoutControlItem).Control.Visible = True
                 i.Arrange(New Rectangle(Inner.Left + x1, Inner.Top + y1, Math.Max(0, x2 - x1), Math.Max(0, y2 - y1)))
             Next
+        End Sub
+
+        ''' <summary>The controls of a hidden item, and of every item of a hidden group.</summary>
+        Private Shared Sub HideControls(ByVal i As BaseLayoutItem)
+            If TypeOf i Is LayoutControlItem AndAlso DirectCast(i, LayoutControlItem).Control IsNot Nothing Then DirectCast(i, LayoutControlItem).Control.Visible = False
+            If TypeOf i Is LayoutControlGroup Then
+                For Each c As BaseLayoutItem In DirectCast(i, LayoutControlGroup).Items
+                    HideControls(c)
+                Next
+            End If
         End Sub
 
         Private Shared Function AxisMap(ByVal Shown As List(Of BaseLayoutItem), ByVal Across As Boolean, ByVal Actual As Integer) As Func(Of Integer, Integer)
