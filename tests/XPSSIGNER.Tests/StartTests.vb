@@ -26,6 +26,7 @@ Public Class StartTests
             Assert.Equal(Dir, Main.txtReadFromDir.Text)
             Assert.True(Directory.Exists(Dir & "PrintQueue"))
             Assert.True(Main.TimerSign.Enabled)
+            Assert.True(Main.ntIcon.Visible)
         End Using
     End Sub
 
