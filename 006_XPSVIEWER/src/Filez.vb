@@ -238,7 +238,7 @@ Friend Module Filez
     End Function
 
     ''' <summary>
-    ''' Takes 4 characters at offset 17 of the name left after removing SearchPath and "_a.txt".
+    ''' Takes 4 characters at offset 17 of the _a file's name without "_a.txt".
     ''' Shorter names throw.
     ''' </summary>
     Private Function GetZFromA(SearchPath As String, Sl As Selected) As String

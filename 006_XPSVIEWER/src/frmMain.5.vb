@@ -701,8 +701,9 @@ Partial Public Class frmMain
         PrintPreviewControl2.Zoom = CDbl(cmbZoomEscape.Text) / 100
         PrintPreviewControl2.Refresh()
     End Sub
-    Private Sub GridControl2_DoubleClick(sender As Object, e As EventArgs)
-        XtraTabControl1.SelectedTabPage = XtraTabPage1
+    Private Sub GridControl2_DoubleClick(sender As Object, e As EventArgs) Handles gridE_Files.DoubleClick
+        ' A double click on an electronic invoice goes back to the signed documents.
+        XtraTabElectronic.SelectedTabPage = XtraTabPage1
     End Sub
 
     Private Sub btnDoTrain_Click(sender As Object, e As EventArgs)

@@ -26,11 +26,11 @@ Partial Public Class frmMain
                         Try
                             If _file.Name.EndsWith("_e.txt") Then 'E.txt
                                 S = ReadEFile(_file.FullName)
-                                ' Exit For leaves the file loop, so this file and the remaining
-                                ' ones stay in place until the next tick.
-                                If S.Contains(";") = False Then Exit For 'LM Logic Manager Desktop Scanner e-file
+                                ' A file that is not an e-file is deleted like the other files, so
+                                ' that the files after it are still read.
+                                If S.Contains(";") = False Then File.Delete(_file.FullName) : Continue For 'LM Logic Manager Desktop Scanner e-file
                                 A = S.Split(";"c)
-                                If A.Length < 23 Then Exit For
+                                If A.Length < 23 Then File.Delete(_file.FullName) : Continue For
                                 ' A(4) is expected as yyyyMMddHHmm, for example "202403150930"
                                 ' becomes "15/03/2024 09:30". It is parsed with the current
                                 ' culture, and a field shorter than 12 characters throws into the

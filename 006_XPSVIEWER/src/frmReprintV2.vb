@@ -97,7 +97,7 @@ Public Class frmReprintV2
         cmbSelectedPrinter.SelectedValue = My.Settings.DefaultPrinter
     End Sub
 
-    Private Sub cmbSelectedPrinter_SelectedValueChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub cmbSelectedPrinter_SelectedValueChanged(sender As System.Object, e As System.EventArgs) Handles cmbSelectedPrinter.SelectedValueChanged
         My.Settings.DefaultPrinter = cmbSelectedPrinter.Text
         My.Settings.Save()
     End Sub

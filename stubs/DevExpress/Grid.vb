@@ -23,6 +23,8 @@ Namespace DevExpress.XtraGrid
             Table.AutoGenerateColumns = False
             Controls.Add(Table)
             Controls.Add(Footer)
+            ' A double click on the rows is one on the grid, as in DevExpress.
+            AddHandler Table.DoubleClick, Sub(sender As Object, e As EventArgs) OnDoubleClick(e)
         End Sub
 
         Public Property MainView As Views.Base.BaseView
@@ -70,7 +72,7 @@ Namespace DevExpress.XtraGrid
                     End Using
                     e.HasMorePages = Row < Table.Rows.Count
                 End Sub
-            Using Dlg As New PrintPreviewDialog With {.Document = Doc}
+            Using Dlg As New PrintPreviewDialog With {.Document = Doc, .WindowState = FormWindowState.Maximized}
                 Dlg.ShowDialog()
             End Using
         End Sub
