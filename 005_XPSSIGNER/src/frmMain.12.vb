@@ -100,7 +100,7 @@ Partial Public Class frmMain
   ''' The cast assumes this handler is attached to an event that passes MouseEventArgs. Right click
   ''' toggles the menu for everyone, left click only for LANRERO, and any other click hides it.
   ''' </summary>
-  Private Sub NotifyIcon1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub NotifyIcon1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ntIcon.MouseClick
     Dim Args As System.Windows.Forms.MouseEventArgs = e
     If (Args.Button = System.Windows.Forms.MouseButtons.Right) Or _
        (Args.Button = System.Windows.Forms.MouseButtons.Left And CUST = CUSTOMER.LANRERO) Then

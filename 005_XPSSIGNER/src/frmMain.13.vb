@@ -4,7 +4,7 @@ Imports System.Runtime.InteropServices
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private Sub TreeView1_BeforeCheck(sender As Object, e As System.Windows.Forms.TreeViewCancelEventArgs)
+    Private Sub TreeView1_BeforeCheck(sender As Object, e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView1.BeforeCheck
 
         Select Case e.Action
             Case TreeViewAction.ByKeyboard, TreeViewAction.ByMouse
@@ -89,7 +89,7 @@ Partial Public Class frmMain
             HALT = False
         End If
     End Function
-    Private Sub TreeView1_AfterSelect(sender As Object, e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub TreeView1_AfterSelect(sender As Object, e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
         PROTOTIPOExists(e.Node.Text)
         Try
             If e.Node.Parent IsNot Nothing Then
@@ -168,7 +168,7 @@ Partial Public Class frmMain
             FindRecursive(tn)
         Next
     End Sub
-    Private Sub TextBox1_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox1_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         ' Typed characters are upper-cased, so descriptions are stored in upper case.
         e.KeyChar = Char.ToUpper(e.KeyChar)
         If e.KeyChar = vbCr Then
@@ -176,7 +176,7 @@ Partial Public Class frmMain
             btnAddNode_Click(Nothing, Nothing)
         End If
     End Sub
-    Private Sub TextBox1_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TextBox1_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyUp
         ' ORIGINAL cannot be added or saved as a typed description.
         If TextBox1.Text.Length > 0 And TextBox1.Text <> "ΠΡΩΤΟΤΥΠΟ" And TextBox1.Text <> "ORIGINAL" Then
             btnAddNode.Enabled = True
@@ -184,7 +184,7 @@ Partial Public Class frmMain
             btnAddNode.Enabled = False
         End If
     End Sub
-    Private Sub btnAddNode_Click(sender As Object, e As EventArgs)
+    Private Sub btnAddNode_Click(sender As Object, e As EventArgs) Handles btnAddNode.Click
         Dim Copy_Original As String = ""
         ' sender.text is late-bound. A Set or Unset default caption means this call adds or
         ' removes ORIGINAL rather than the typed text.
@@ -315,7 +315,7 @@ Partial Public Class frmMain
             End If
         Next
     End Sub
-    Private Sub btnDeleteNode_Click(sender As Object, e As EventArgs)
+    Private Sub btnDeleteNode_Click(sender As Object, e As EventArgs) Handles btnDeleteNode.Click
         Dim Language As String
         If btnChangeLanguage.Text = "EN" Then
             Language = "Να γίνει διαγραφή της περιγραφής " & Me.TreeView1.SelectedNode.Text & ";"
@@ -344,7 +344,7 @@ Partial Public Class frmMain
         End Select
 
     End Sub
-    Private Sub btnAddCustomPrinter1_Click(sender As Object, e As EventArgs)
+    Private Sub btnAddCustomPrinter1_Click(sender As Object, e As EventArgs) Handles btnAddCustomPrinter1.Click
         If chkUseExtraDevice.Checked = True Then
             If txtSerialNumber1.Text.Length < 1 Then
                 If btnChangeLanguage.Text = "EN" Then

@@ -195,7 +195,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnRemoveCustomPrinter1_Click(sender As Object, e As EventArgs)
+    Private Sub btnRemoveCustomPrinter1_Click(sender As Object, e As EventArgs) Handles btnRemoveCustomPrinter1.Click
         If gridPrinters1.RowCount > 0 Then
 
             ' The row index is captured before any change, so the same row is removed from the
@@ -204,7 +204,7 @@ Partial Public Class frmMain
             Dim prn As String = gridPrinters1.Item(0, i).Value.ToString
             Dim prnDeviceOutputFile As String = gridPrinters1.Item(2, i).Value.ToString
 
-            Dim fwdPort As String = gridPrinters1.Item(6, i).Value.ToString
+            Dim fwdPort As String = gridPrinters1.Item("ForwardPort", i).Value.ToString
             Dim msg As String = ""
             If btnChangeLanguage.Text = "EN" Then
                 msg = String.Format("Θέλετε να αφαιρέσετε τον εκτυπωτή {0}{1}{0};", Chr(34), prn)
@@ -248,7 +248,7 @@ Partial Public Class frmMain
         Return CStr(I_IO.ExecuteCommand(cmd, True))
     End Function
 
-    Private Sub gridPrinters1_SelectionChanged(sender As Object, e As EventArgs)
+    Private Sub gridPrinters1_SelectionChanged(sender As Object, e As EventArgs) Handles gridPrinters1.SelectionChanged
         If gridPrinters1.CurrentRow Is Nothing Then Exit Sub
 
         Dim i As Integer = gridPrinters1.CurrentRow.Index
@@ -284,7 +284,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub gridPrinters1_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub gridPrinters1_DoubleClick(sender As Object, e As EventArgs) Handles gridPrinters1.DoubleClick
 
         ' The group's Enabled state is the sign of an administrator login. Without it, no edit can
         ' start.

@@ -257,7 +257,7 @@ Partial Public Class frmMain
         lblPageScalingFactor.Enabled = Not lock
         spPageScalingFactor.Enabled = Not lock
     End Sub
-    Private Sub txtUnlock_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub txtUnlock_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtUnlock.KeyPress
         ' Enter in the unlock box acts like clicking the lock button.
         If e.KeyChar = vbCr Then btnLockUnlock_Click(Nothing, Nothing)
     End Sub
@@ -343,7 +343,7 @@ Partial Public Class frmMain
         Next
     End Sub
 
-    Private Sub btnSetDefault_Click(sender As Object, e As EventArgs)
+    Private Sub btnSetDefault_Click(sender As Object, e As EventArgs) Handles btnSetDefault.Click
         SetDefaultPrinterV1 = Me.TreeView1.SelectedNode.Text
         btnAddNode_Click(sender, e)
     End Sub
@@ -370,13 +370,13 @@ nx:
         Next
     End Sub
 
-    Private Sub rdRollo_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub rdRollo_CheckedChanged(sender As Object, e As EventArgs) Handles rdRollo.CheckedChanged
         grpEscapeCommands.Enabled = rdRollo.Checked
 
 
     End Sub
 
-    Private Sub chkPrintThem_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkPrintThem_CheckedChanged(sender As Object, e As EventArgs) Handles chkPrintThem.CheckedChanged
         chkLandscape.Enabled = chkPrintThem.Checked
     End Sub
 
@@ -387,7 +387,7 @@ nx:
         If txtEkdotis.TextLength = 0 Then chkEkdotisEnergo.Checked = False
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnChangeLanguage.Click
         ' The toggle runs first so the grid and tree refreshes read the new caption.
         ToggleLanguage()
 
@@ -487,27 +487,27 @@ nx:
         End Try
     End Sub
 
-    Private Sub chkRolloOffset_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkRolloOffset_CheckedChanged(sender As Object, e As EventArgs) Handles chkRolloOffset.CheckedChanged
 
     End Sub
 
-    Private Sub rdA4_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub rdA4_CheckedChanged(sender As Object, e As EventArgs) Handles rdA4.CheckedChanged
 
     End Sub
 
-    Private Sub rdA4Cust1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub rdA4Cust1_CheckedChanged(sender As Object, e As EventArgs) Handles rdA4Cust1.CheckedChanged
 
     End Sub
 
 
-    Private Sub rdRoloCust1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub rdRoloCust1_CheckedChanged(sender As Object, e As EventArgs) Handles rdRoloCust1.CheckedChanged
 
 
         lblCustSignaturePositionY.Enabled = Not rdRoloCust1.Checked
         spSignPositionCust1Y.Enabled = Not rdRoloCust1.Checked
     End Sub
 
-    Private Sub txtFiliki1_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub txtFiliki1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtFiliki1.KeyPress
         Dim Quotes As Char = """"c
         If e.KeyChar = " "c Then
             ' Marking the key handled drops the space from the friendly name.
@@ -526,7 +526,7 @@ nx:
 
     End Sub
 
-    Private Sub rdOutOff_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub rdOutOff_CheckedChanged(sender As Object, e As EventArgs) Handles rdOutOff.CheckedChanged
         lblEkdoti.Enabled = rdOutOff.Checked = False
         lblEftPos.Enabled = rdOutOff.Checked = False
         txtAfmEkdoti.Enabled = rdOutOff.Checked = False

@@ -41,7 +41,7 @@ Partial Public Class frmMain
     End Sub
 
     'Activate Work as ....
-    Private Sub tabControl1_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub tabControl1_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles tabControl1.KeyDown
         ' Str keeps only the last ScretCode.Length characters typed, carried across key presses.
         ' For a four-character code, after five keys only the last four remain, so the match can
         ' come on any key.
@@ -218,7 +218,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Cancelling keeps focus in the box until a serial number is typed.
     ''' </summary>
-    Private Sub txtSerialNumber_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtSerialNumber_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtSerialNumber.Validating
         If txtSerialNumber.TextLength = 0 Then
             e.Cancel = True
             ErrorProvider1.SetError(txtSerialNumber, "The Serial number field cannot be empty")
@@ -345,7 +345,7 @@ Partial Public Class frmMain
         rdKeyword.Checked = (txtMasterKeyword.TextLength > 0)
     End Sub
 
-    Private Sub chkCarbonPaper_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkCarbonPaper_CheckedChanged(sender As Object, e As EventArgs) Handles chkCarbonPaper.CheckedChanged
         grpEkdotis.Enabled = chkCarbonPaper.Checked
     End Sub
 
@@ -375,7 +375,7 @@ Partial Public Class frmMain
         txtSpoolFiles.Enabled = chkSpoolFiles.Checked
     End Sub
 
-    Private Sub txtKeyword_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub txtKeyword_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtKeyword.TextChanged, txtCopyDescriptions.TextChanged
 
         If TreeView2.SelectedNode Is Nothing = False Then
 
@@ -421,7 +421,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAdd.Click
         Dim S_Keyword As String = txtKeyword.Text
         Dim S_Descr As String = txtCopyDescriptions.Text
         If txtKeyword.Text = "" Then
@@ -502,7 +502,7 @@ Partial Public Class frmMain
         Next
     End Sub
 
-    Private Sub btnRemove_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnRemove_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRemove.Click
         Dim Txt As String = ""
         ' A grandparent named as the keyword root means the selection is a description; otherwise
         ' it is a keyword. Either way the node needs a grandparent.
@@ -529,7 +529,7 @@ Partial Public Class frmMain
         End Select
     End Sub
 
-    Private Sub TreeView2_AfterCheck_1(ByVal sender As Object, ByVal e As TreeViewEventArgs)
+    Private Sub TreeView2_AfterCheck_1(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles TreeView2.AfterCheck
         Select Case e.Action
             ' Only user changes are copied into PrintListTv2, and only into the first entry whose
             ' Description matches the node text.
@@ -552,7 +552,7 @@ Partial Public Class frmMain
         End Select
     End Sub
 
-    Private Sub TreeView2_AfterSelect(ByVal sender As Object, ByVal e As TreeViewEventArgs)
+    Private Sub TreeView2_AfterSelect(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles TreeView2.AfterSelect
         If e.Node.Parent Is Nothing = False Then
             If e.Node.Parent.Text = "Λέξη κλειδί" Or e.Node.Parent.Text = "Keyword" Then
                 txtKeyword.Text = e.Node.Text
@@ -608,7 +608,7 @@ Partial Public Class frmMain
         txtCopyDescriptions.Enabled = Boo
     End Sub
 
-    Private Sub TreeView2_BeforeCheck_1(ByVal sender As Object, ByVal e As TreeViewCancelEventArgs)
+    Private Sub TreeView2_BeforeCheck_1(ByVal sender As Object, ByVal e As TreeViewCancelEventArgs) Handles TreeView2.BeforeCheck
         Select Case e.Action
             Case TreeViewAction.ByKeyboard, TreeViewAction.ByMouse
                 ' Users can toggle only nodes at level 4 or deeper, and never ORIGINAL. Checks set
@@ -623,7 +623,7 @@ Partial Public Class frmMain
 #End Region
 
 
-    Private Sub cmbPriority_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cmbPriority_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbPriority.SelectedIndexChanged
         ' Matched on display text. Any other text leaves the priority as it is.
         Select Case cmbPriority.Text
             Case "Real Time"

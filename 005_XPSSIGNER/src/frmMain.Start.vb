@@ -139,7 +139,11 @@ Partial Public Class frmMain
         GetCustomerData()
         If File.Exists(Application.StartupPath & "\" & KeywordsFile) Then
             SaveLoadXML.DeserializeTreeView(TreeView2, Application.StartupPath & "\" & KeywordsFile)
+        Else
+            ' No keywords saved yet: the forward printers, each with its keyword branch.
+            AddPrintersToNode(TreeView2, TreeView2.Nodes.Add(TreeView1.Nodes(0).Text).Text)
         End If
+        LoadBlackList()
         LockUnlockControls(True)
         ShowMe(False)
 

@@ -178,7 +178,7 @@ Partial Public Class frmMain
     ''' This field hides the VB runtime function Str inside this class, so a bare Str here reads the
     ''' field.
     ''' </summary>
-    Private Str As String
+    Private Str As String = ""
     ''' <summary>
     ''' Keys.D0 and the character "0" are both 48. Subtracting this from a numeric keypad key code
     ''' gives the matching digit's character code: NumPad5 is 101, and 101 - 48 = 53, the code of
