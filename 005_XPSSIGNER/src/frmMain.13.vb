@@ -399,8 +399,9 @@ Partial Public Class frmMain
             End If
         Next
         pornames.Sort()
-        ' The list is sorted, so the last item is the highest number. With no matching port the
-        ' list is empty and this index throws ArgumentOutOfRangeException.
+        ' The list is sorted, so the last item is the highest number. With no matching port yet
+        ' the number is 0, and the grid's row count decides.
+        If pornames.Count = 0 Then Return 0
         Return pornames(pornames.Count - 1)
     End Function
     Private Sub AddPrinter(Operation As AdvancedOperation)

@@ -144,8 +144,6 @@ Partial Public Class frmMain
             ' the existing ones.
             doc.Element("configuration").Add(newNode)
 
-            LoadPrintersToGrid()
-
             ' Only a new mapping gets this call. Every occurrence of the read directory is cut
             ' from the path, e.g. "C:\In\" and "C:\In\a.xps" give "a.xps".
             If Operation = AdvancedOperation.Add Then CheckCreateMATPrinter(CapturePrinter, OutputFile.Replace(My.Settings.txtReadFromDir, ""))

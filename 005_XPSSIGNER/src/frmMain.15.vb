@@ -216,11 +216,10 @@ Partial Public Class frmMain
 
             If res <> DialogResult.Yes Then Exit Sub
 
-            ' With no forward port, only the Windows printer is deleted. Otherwise the LPT port
-            ' and the printers.xml entry are removed only when the removal command returns empty
-            ' output, which is treated as success.
+            ' The printers.xml entry, and the LPT port where there is a forward port, are removed
+            ' only when the removal command returns empty output, which is treated as success.
             If fwdPort = "" Then
-                RemovePrinter(prn)
+                If RemovePrinter(prn) = "" Then RemoveNodeFromPrintersFile(prnDeviceOutputFile, "OutputFile")
             Else
 
                 If RemovePrinter(prn) = "" Then

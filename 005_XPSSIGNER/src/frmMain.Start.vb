@@ -103,9 +103,10 @@ Partial Public Class frmMain
         MaxiY = "0"
         FailZipFileName = My.Settings.txtReadFromDir & "OnFail\OnFail.zip"
 
-        ' The working folders under the read-from folder, and an empty printers.xml.
+        ' The working folders under the read-from folder (the raw jobs' queue is spelled Printqueue,
+        ' another folder where names are case-sensitive), and an empty printers.xml.
         If Directory.Exists(My.Settings.txtReadFromDir) Then
-            For Each SubDir As String In {"Emf\tmp\", "Xps\tmp\", "PrintQueue\", "OnFail\"}
+            For Each SubDir As String In {"Emf\tmp\", "Xps\tmp\", "PrintQueue\", "Printqueue\", "OnFail\"}
                 Directory.CreateDirectory(My.Settings.txtReadFromDir & SubDir)
             Next
         End If
@@ -131,8 +132,9 @@ Partial Public Class frmMain
         ' SignDB brought up to this version's tables and columns before anything reads it.
         UpShchema = New UpdateSchemaDB("V" & My.Application.Info.Version.ToString(2))
         LoadSettings()
-        LoadList()
+        ' The forward printers first: LoadList puts the saved copies under them.
         MainRefresh()
+        LoadList()
         LoadPrintersToGrid()
         populateCombo()
         PopulatePorts()
