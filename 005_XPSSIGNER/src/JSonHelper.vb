@@ -35,9 +35,9 @@ Public Class JSonHelper
         Dim Serializer As DataContractJsonSerializer = New DataContractJsonSerializer(GetType(T))
         Using m As MemoryStream = New MemoryStream()
             Serializer.WriteObject(m, input)
-            ' WriteObject produces UTF-8 bytes, which are decoded here with the chosen single-byte
-            ' code page. Only ASCII text reads the same either way.
-            Dim JSon_Text As String = Encoding.GetEncoding(Codepage).GetString(m.ToArray())
+            ' WriteObject produces UTF-8 bytes, so they are read back as UTF-8 (a single-byte code
+            ' page would garble the Greek text).
+            Dim JSon_Text As String = Encoding.UTF8.GetString(m.ToArray())
             m.Close()
             Return JSon_Text
         End Using

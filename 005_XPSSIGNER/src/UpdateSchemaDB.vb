@@ -98,6 +98,8 @@ Public Class UpdateSchemaDB
         If ColumnExists("PendingTraining", "TrainingCompleted") = False Then AddColumnV2("PendingTraining", "TrainingCompleted", "YESNO")
         If ColumnExists("PendingTraining", "InvoiceName") = False Then AddColumnV2("PendingTraining", "InvoiceName", "TEXT(250)")
         If ColumnExists("PendingTraining", "TrainingCompletedDate") = False Then AddColumnV2("PendingTraining", "TrainingCompletedDate", "DATETIME")
+        ' Marks the rows whose e-files went out by FTP or e-mail (GetFilesToSEND); FileSent marks the mail to the customer.
+        If ColumnExists("CaptureDataV2", "FileSentEfile") = False Then AddColumnV2("CaptureDataV2", "FileSentEfile", "YESNO")
 
         If TableExists("DAILY_FILES") = False Then
             AddTable("DAILY_FILES")

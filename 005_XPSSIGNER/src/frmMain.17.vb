@@ -644,7 +644,7 @@ Partial Public Class frmMain
 
 #Region "Send Settings"
 
-    Private Sub chkSendElectronic_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkSendElectronic_CheckedChanged(sender As Object, e As EventArgs) Handles chkSendElectronic.CheckedChanged
         btnSendNowElectronic.Enabled = chkSendElectronic.Checked
         chkSentAtTimeElectronic.Enabled = chkSendElectronic.Checked
         If chkSendElectronic.Checked = False Then chkSentAtTimeElectronic.Checked = False
@@ -655,7 +655,7 @@ Partial Public Class frmMain
         grpSendSettingsAT.Enabled = chkSendElectronic.Checked
     End Sub
 
-    Private Sub btnSendNowElectronic_Click(sender As Object, e As EventArgs)
+    Private Sub btnSendNowElectronic_Click(sender As Object, e As EventArgs) Handles btnSendNowElectronic.Click
         If SendThem() Then
             GetFilesToSEND()
         End If

@@ -40,6 +40,7 @@ Module I_EMAIL
             UserState.Priority = Priority
             UserState.FilesToSend = FilesToSend
             UserState.Ft = Ft
+            UserState.Customer = OutputParse IsNot Nothing
 
             If Attachments IsNot Nothing Then
                 If Attachments.Count > 0 Then
@@ -116,7 +117,8 @@ Module I_EMAIL
                     FN = f.Substring(0, f.Length - 6)
                     ' Doubling single quotes keeps a quote in the name inside the SQL string
                     ' literal.
-                    DB_ExecuteOLE("UPDATE CaptureDataV2 SET FileSent = 1 WHERE (RTPATH='" & FN.Replace("'", "''") & "')")
+                    ' The mail to the customer marks FileSent, the e-files sent to the receiver FileSentEfile.
+                    DB_ExecuteOLE("UPDATE CaptureDataV2 SET " & If(mailMsg.Customer, "FileSent", "FileSentEfile") & " = 1 WHERE (RTPATH='" & FN.Replace("'", "''") & "')")
                 Case SendFiles.FileType.Daily_File
                     FN = f
                     DB_ExecuteOLE("UPDATE DAILY_FILES SET FileSent = 1 WHERE (Filename='" & FN.Replace("'", "''") & "')")
@@ -129,5 +131,6 @@ Module I_EMAIL
         Inherits MailMessage
         Public Property FilesToSend As List(Of String)
         Public Property Ft As SendFiles.FileType
+        Public Property Customer As Boolean
     End Class
 End Module
