@@ -17,7 +17,7 @@ Module Lexicon
                                    61479, 61508, 61507, 61506, 61505, 61476, 61475, 61474}
     ''' <summary>
     ''' Each character is looked up in WinOpera by its UTF-16 code and replaced by the Win1253
-    ''' character at that index.
+    ''' character at that index; a character not in WinOpera (a space, a digit) is kept as it is.
     ''' </summary>
     Public Function OperaToWin(ByRef str As String) As String
 
@@ -30,7 +30,7 @@ Module Lexicon
             If i <> -1 Then
                 OperaToWin &= Win1253.Substring(i, 1)
             Else
-                OperaToWin = str
+                OperaToWin &= str.Substring(pos, 1)
             End If
         Next
     End Function

@@ -181,7 +181,7 @@ Partial Public Class frmMain
         End Select
     End Sub
 
-    Private Sub btnLockUnlock_Click(sender As Object, e As EventArgs)
+    Private Sub btnLockUnlock_Click(sender As Object, e As EventArgs) Handles btnUnlock.Click
         frmPassword.ShowDialog()
     End Sub
     ''' <summary>
@@ -520,7 +520,7 @@ nx:
         End If
     End Sub
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs)
+    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Button1.Click
 
         original_frmEducate.ShowDialog()
 

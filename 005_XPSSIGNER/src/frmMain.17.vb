@@ -80,14 +80,15 @@ Partial Public Class frmMain
             ' Each Item in cmbEMFCapturePrinter
             On Error Resume Next
             If ImaginaryVariableRegistry = cmbEMFCapturePrinter.SelectedItem Then
-                key = ObjReg.OpenSubKey("SYSTEM\CurrentControlSet\Control\Print\Printers\" & cmbEMFCapturePrinter.SelectedItem & "\", True)
+                ' The printer's key is made where no spooler keeps it (Mono's registry holds none).
+                key = ObjReg.CreateSubKey("SYSTEM\CurrentControlSet\Control\Print\Printers\" & cmbEMFCapturePrinter.SelectedItem & "\")
                 ' txtReadFromDir is joined to "Emf\tmp" with no separator, so it must end with a
                 ' backslash.
                 key.SetValue("SpoolDirectory", My.Settings.txtReadFromDir & "Emf\tmp")
             Else
                 If ImaginaryVariableRegistry = "" Then
                 Else
-                    key = ObjReg.OpenSubKey("SYSTEM\CurrentControlSet\Control\Print\Printers\" & ImaginaryVariableRegistry & "\", True)
+                    key = ObjReg.CreateSubKey("SYSTEM\CurrentControlSet\Control\Print\Printers\" & ImaginaryVariableRegistry & "\")
                     key.SetValue("SpoolDirectory", "")
                 End If
 

@@ -25,7 +25,9 @@ Namespace PDFTech
         Private Doc As Pig.PdfDocument
 
         Public Sub New(FileName As String, Password As String)
-            Doc = Pig.PdfDocument.Open(FileName, New Pig.ParsingOptions With {.Password = Password})
+            ' Read here, so that a Windows path (C:\...\x.pdf) is found as Mono's IOMAP finds it;
+            ' PdfPig's own File.Exists check does not map it.
+            Doc = Pig.PdfDocument.Open(File.ReadAllBytes(FileName), New Pig.ParsingOptions With {.Password = Password})
         End Sub
 
         Public ReadOnly Property PagesCount As Integer
