@@ -27,7 +27,12 @@ Public Class RawPrinterHelper
     ''' </summary>
     Public Shared Function SendFileToPrinter(ByVal PrinterName As String, ByVal FileName As String) As Boolean
         If Environment.OSVersion.Platform = PlatformID.Unix Then
-            Dim Lp As Process = Process.Start(New ProcessStartInfo("lp", String.Format("-d ""{0}"" -o raw ""{1}""", PrinterName, FileName)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            ' The bytes go to lp on its standard input, so that a Windows path (as Mono's IOMAP maps
+            ' it) is found.
+            Dim Lp As Process = Process.Start(New ProcessStartInfo("lp", String.Format("-d ""{0}"" -o raw", PrinterName)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardInput = True})
+            Dim Data As Byte() = File.ReadAllBytes(FileName)
+            Lp.StandardInput.BaseStream.Write(Data, 0, Data.Length)
+            Lp.StandardInput.Close()
             Lp.WaitForExit()
             Return Lp.ExitCode = 0
         End If

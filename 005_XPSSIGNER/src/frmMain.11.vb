@@ -196,12 +196,11 @@ Partial Public Class frmMain
         ''GET SystemDirectory
         Dim SystemDriverInfo As System.IO.DirectoryInfo
 
-        ' The parent of the system folder is the Windows folder, whose Fonts subfolder
-        ' supplies "verdana".
-        SystemDriverInfo = System.IO.Directory.GetParent(System.Environment.GetFolderPath(Environment.SpecialFolder.System))
+        ' The system's font folder (Windows\Fonts; ~/.fonts under Mono, where the system folder is
+        ' empty) supplies "verdana".
 
         'BASE FONT DIRECTORY
-        Dim FontDirectory As String = Path.Combine(SystemDriverInfo.FullName, "Fonts")
+        Dim FontDirectory As String = Environment.GetFolderPath(Environment.SpecialFolder.Fonts)
 
         ''2. Adding text to existing page
         Dim options As New PDFCreationOptions()

@@ -32,9 +32,16 @@ Namespace DevExpress.Pdf
         ''' <summary>Sends the loaded file to the printer's queue (the default queue without a name).</summary>
         Public Sub Print(ByVal Settings As PrinterSettings)
             If FileName Is Nothing Then Throw New InvalidOperationException("No document is loaded.")
-            Dim Args As String = If(String.IsNullOrEmpty(Settings.PrinterName), "", "-d """ & Settings.PrinterName & """ ") & """" & FileName & """"
-            Dim psi As New ProcessStartInfo("lp", Args) With {.UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True}
+            ' The file goes to lp on its standard input: a Windows path (C:\...\x.pdf) is found as
+            ' Mono's IOMAP finds it, where lp would not find it by name. Poppler's cairo renders the
+            ' pages (Ghostscript's renderer loses the letters of embedded Unicode fonts).
+            Dim Args As String = If(String.IsNullOrEmpty(Settings.PrinterName), "", "-d """ & Settings.PrinterName & """ ") & "-o pdftops-renderer=pdftocairo -t """ & IO.Path.GetFileName(FileName.Replace("\", "/")) & """"
+            Dim psi As New ProcessStartInfo("lp", Args) With {.UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True, .RedirectStandardInput = True}
             Using p As Process = Process.Start(psi)
+                Using fs As New FileStream(FileName, FileMode.Open, FileAccess.Read)
+                    fs.CopyTo(p.StandardInput.BaseStream)
+                End Using
+                p.StandardInput.Close()
                 Dim Err As String = p.StandardError.ReadToEnd()
                 p.WaitForExit()
                 If p.ExitCode <> 0 Then Throw New IOException("lp: " & Err.Trim)

@@ -76,6 +76,9 @@ Namespace PDFTech
         End Sub
 
         Public Sub Save()
+            ' PDFsharp marks every page it draws on as a transparency group, and CUPS then prints the
+            ' page as one picture (no text); nothing drawn here is transparent.
+            Doc.Options.ColorMode = PS.PdfColorMode.Undefined
             Doc.Save(FileName)
         End Sub
     End Class
