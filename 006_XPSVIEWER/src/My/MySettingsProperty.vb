@@ -32,7 +32,9 @@ Namespace My
                 If P.Attributes.Contains(GetType(Global.System.Configuration.UserScopedSettingAttribute)) Then Section.Add(New XElement("setting", New XAttribute("name", P.Name), New XAttribute("serializeAs", "String"), New XElement("value", Convert.ToString(Me(P.Name)))))
             Next
             IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(File))
-            Call New XElement("configuration", New XElement("userSettings", Section)).Save(File)
+            Dim Declared As New XElement("sectionGroup", New XAttribute("name", "userSettings"), New XAttribute("type", GetType(Global.System.Configuration.UserSettingsGroup).AssemblyQualifiedName),
+                                         New XElement("section", New XAttribute("name", Section.Name.LocalName), New XAttribute("type", GetType(Global.System.Configuration.ClientSettingsSection).AssemblyQualifiedName), New XAttribute("allowExeDefinition", "MachineToLocalUser"), New XAttribute("requirePermission", "false")))
+            Call New XElement("configuration", New XElement("configSections", Declared), New XElement("userSettings", Section)).Save(File)
             e.Cancel = True
         End Sub
     End Class
