@@ -139,6 +139,9 @@ Partial Public Class frmMain
         Filez.SelSig.PrinterNameEMF = GridView1.GetFocusedRowCellDisplayText("PrinterName")
         Filez.SelSig.Z = GridView1.GetFocusedRowCellDisplayText("Z")
         Filez.SelSig.PortraitLandscape = GridView1.GetFocusedRowCellDisplayText("PortraitLandscape")
+        ' IsRollo is a Yes/No column; rows written before it existed have none.
+        Dim Rollo As Object = GridView1.GetFocusedRowCellValue("IsRollo")
+        Filez.SelSig.IsRollo = Rollo IsNot Nothing AndAlso Not IsDBNull(Rollo) AndAlso CBool(Rollo)
         ' Rows with no Ypos stored fall back to 900.
         If GridView1.GetFocusedRowCellDisplayText("Ypos") = "" Then
             Filez.SelSig.Ypos = 900

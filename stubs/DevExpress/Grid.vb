@@ -363,6 +363,12 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Return If(Row.Cells(FieldName).FormattedValue, "").ToString
         End Function
 
+        Public Function GetFocusedRowCellValue(ByVal FieldName As String) As Object
+            Dim Row As DataGridViewRow = Table.CurrentRow
+            If Row Is Nothing OrElse Not Table.Columns.Contains(FieldName) Then Return Nothing
+            Return Row.Cells(FieldName).Value
+        End Function
+
         Public Sub ClearSelection()
             Table.ClearSelection()
         End Sub
