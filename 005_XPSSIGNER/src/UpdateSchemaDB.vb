@@ -38,7 +38,7 @@ Public Class UpdateSchemaDB
                     If ColumnExists("SignData", "PrinterName") = False Then AddColumnV2("SignData", "PrinterName", "TEXT(250)")
                     If ColumnExists("SignData", "Sent") = False Then AddColumnV2("SignData", "Sent", "YESNO")
 
-                    If ColumnExists("Training", "IsVatBlock") = False Then AddColumnV2("Training", "VATBlockIdx", "TEXT(250)")
+                    If ColumnExists("Training", "IsVATBlock") = False Then AddColumnV2("Training", "IsVATBlock", "YESNO")
                     If ColumnExists("Training", "VATBlockIdx") = False Then AddColumnV2("Training", "VATBlockIdx", "TEXT(250)")
 
                     If ColumnExists("Training", "InvIncludesVAT") = False Then AddColumnV2("Training", "InvIncludesVAT", "YESNO")

@@ -65,12 +65,14 @@ Public Class SchemaTrainingTests
     <Fact>
     Public Sub TheStartBringsAnOlderSignDBUpToTheSignersTables()
         Dim Dir = NewFolder()
-        ' A database of version 2.5 gets its backup before the column changes.
+        ' A database of version 2.5, whose rules have no VAT block yet, gets its backup before the column changes.
+        I_OLE.DB_ExecuteOLE("DROP TABLE Training")
+        I_OLE.DB_ExecuteOLE("CREATE TABLE Training (ID COUNTER PRIMARY KEY, TyposPar TEXT(250))")
         Dim Older As New UpdateSchemaDB("V2.5")
         Assert.True(File.Exists(Dir & "SignDB.2-5.bak"))
         Started().Dispose()
         Assert.Equal(0, I_OLE.DB_GetFromOleStr("SELECT E_FILE_PATH, Uploaded FROM E_Files").Rows.Count)
-        Assert.Equal(0, I_OLE.DB_GetFromOleStr("SELECT txtInvoiceEnd, PureVAT, cmbVatRate FROM Training").Rows.Count)
+        Assert.Equal(0, I_OLE.DB_GetFromOleStr("SELECT IsVATBlock, VATBlockIdx, txtInvoiceEnd, PureVAT, cmbVatRate FROM Training").Rows.Count)
         ' The signer's record of a document that needs training (frmMain.9.vb).
         Assert.True(I_OLE.DB_ExecuteOLE("INSERT INTO PendingTraining (FileName, TrainingFileCaptured, TrainingCompleted) VALUES ('UnSignedDoc_1.pdf','0','0')"))
     End Sub
