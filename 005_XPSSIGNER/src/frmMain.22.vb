@@ -106,13 +106,20 @@ Partial Public Class frmMain
         Dim Reader As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\AcroRd32.exe", "", Nothing))
         Dim Info As ProcessStartInfo
         If String.IsNullOrEmpty(Reader) Then
-            Info = New ProcessStartInfo("lp", "-d " & QuoteArg(My.Settings.txtDefaultPrinter) & " " & QuoteArg(PdfFile))
+            ' lp reads the PDF on its standard input, so that a Windows path (as Mono's IOMAP maps it)
+            ' is found.
+            Info = New ProcessStartInfo("lp", "-d " & QuoteArg(My.Settings.txtDefaultPrinter)) With {.RedirectStandardInput = True}
         Else
             Info = New ProcessStartInfo(Reader, "/n /s /h /t " & QuoteArg(PdfFile) & " " & QuoteArg(My.Settings.txtDefaultPrinter))
         End If
         Info.UseShellExecute = False
         Info.CreateNoWindow = True
         Using Printing As Process = Process.Start(Info)
+            If Info.RedirectStandardInput Then
+                Dim Data As Byte() = File.ReadAllBytes(PdfFile)
+                Printing.StandardInput.BaseStream.Write(Data, 0, Data.Length)
+                Printing.StandardInput.Close()
+            End If
             ' Acrobat stays open after printing, so it is closed once the job has been handed over.
             If Not Printing.WaitForExit(30000) Then Printing.Kill()
         End Using
