@@ -263,7 +263,9 @@ short CVB_FSL_PopupControl(void)
         int n = 0;
         while (n < 6 && fgets(line, sizeof line, f)) {
             line[strcspn(line, "\r\n")] = 0;
-            if (strlen(line) > 48) { fclose(f); return fail(E_DATA); }
+            int chars = 0;
+            for (char *c = line; *c; c++) chars += (*c & 0xC0) != 0x80;
+            if (chars > 48 || strlen(line) >= 64) { fclose(f); return fail(E_DATA); }
             strcpy(h[n++], line);
         }
         fclose(f);

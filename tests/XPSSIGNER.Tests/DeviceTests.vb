@@ -59,18 +59,24 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub TrayAndDaemonZReportsCloseTheDayOnTheMainDevice()
-        Click("StripMenuItemClick", New ToolStripMenuItem("Issue Z"), EventArgs.Empty)
+    Public Sub ButtonTrayAndDaemonZReportsCloseTheDayOnTheMainDevice()
+        Main.txtSerialNumber.Text = "demo"
+        Click("btnIssueZReport_Click", Main.btnIssueZReport, EventArgs.Empty)
+        Assert.Null(Kept("ABC12345678", "z"))
+        Main.txtSerialNumber.Text = ""
+        Click("btnIssueZReport_Click", Main.btnIssueZReport, EventArgs.Empty)
         Assert.Equal("1", Kept("ABC12345678", "z"))
-        Assert.Equal({"The Z report was issued."}, Shown)
+        Assert.Equal("The Z report was issued.", Shown.Last)
         Assert.True(File.Exists(Kept("ABC12345678", "zfile")))
+        Click("StripMenuItemClick", New ToolStripMenuItem("Issue Z"), EventArgs.Empty)
+        Assert.Equal("2", Kept("ABC12345678", "z"))
         Dim Daemon = Path.Combine(Base, "zreport.txt")
         File.WriteAllText(Daemon, "")
         Dim Help = GetType(frmMain).GetField("HelpList", BindingFlags.NonPublic Or BindingFlags.Instance)
         Help.SetValue(Main, Activator.CreateInstance(Help.FieldType))
         GetType(frmMain).GetField("InvoicesInBuffer", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Main, New List(Of String) From {Daemon})
         Click("ProcessSign", frmMain._TrainingFileCaptured.Deamon)
-        Assert.Equal("2", Kept("ABC12345678", "z"))
+        Assert.Equal("3", Kept("ABC12345678", "z"))
         Assert.False(File.Exists(Daemon))
     End Sub
 
@@ -96,6 +102,15 @@ Public Class DeviceTests
         Main.btnChangeLanguage.Text = "EN"
         ESDC.GetESDSettings(False, New frmMain.FileProperties)
         Assert.StartsWith("ΑΝΑΦΟΡΑ Ζ 0001", File.ReadAllText(Kept("ABC12345678", "zfile"), Text.Encoding.GetEncoding(1253)))
+    End Sub
+
+    <Fact>
+    Public Sub ChangeHeaderProgramsTheLinesGivenInTheControlWindow()
+        File.WriteAllLines(Path.Combine(Base, "ABC12345678", "header.txt"), {"ΕΤΑΙΡΕΙΑ ΑΕ", "ΑΦΜ 123456789"})
+        Click("btnChangeHeader_Click", Main.btnChangeHeader, EventArgs.Empty)
+        Assert.Equal("ΕΤΑΙΡΕΙΑ ΑΕ", Kept("ABC12345678", "header1"))
+        Assert.Equal("ΑΦΜ 123456789", Kept("ABC12345678", "header2"))
+        Assert.Empty(Shown)
     End Sub
 
     <Fact>
