@@ -176,6 +176,7 @@ Public Class SchemaTrainingTests
                 Mat.ClosePort()
             Finally
                 Socat.Kill()
+                File.Delete(Port)
             End Try
         End Using
         Assert.Equal({"1/RECEIPT/12.40", "LCD2: ΣΥΝΟΛΟ 12,40    "}, File.ReadAllLines(Journal))
