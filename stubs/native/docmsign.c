@@ -33,7 +33,7 @@ static const char *ERR[][2] = {
     {"The files of the last Z report are missing", "Λείπουν τα αρχεία της τελευταίας αναφοράς Ζ"}};
 
 typedef struct {
-    char conn[96], last[160], zfile[1024], header[6][64];
+    char conn[96], last[160], zfile[1024], header[6][100];
     long z, total, daily, rcount;
     long vat[6], rtot, rvat; /* amounts in cents */
 } DEV;
@@ -102,7 +102,7 @@ static int load(const char *dir, DEV *d)
         else if (!strcmp(line, "receipts_vat")) amount(v, &d->rvat);
         else if (!strncmp(line, "vat", 3) && line[3] >= 'A' && line[3] <= 'F' && !line[4]) amount(v, &d->vat[line[3] - 'A']);
         else if (!strncmp(line, "header", 6) && line[6] >= '1' && line[6] <= '6' && !line[7])
-            snprintf(d->header[line[6] - '1'], 64, "%s", v);
+            snprintf(d->header[line[6] - '1'], 100, "%s", v);
     }
     fclose(f);
     return 1;
@@ -259,13 +259,13 @@ short CVB_FSL_PopupControl(void)
     snprintf(path, sizeof path, "%s/header.txt", devdir);
     FILE *f = fopen(path, "r");
     if (f) {
-        char h[6][64] = {{0}};
+        char h[6][100] = {{0}};
         int n = 0;
         while (n < 6 && fgets(line, sizeof line, f)) {
             line[strcspn(line, "\r\n")] = 0;
             int chars = 0;
             for (char *c = line; *c; c++) chars += (*c & 0xC0) != 0x80;
-            if (chars > 48 || strlen(line) >= 64) { fclose(f); return fail(E_DATA); }
+            if (chars > 48 || strlen(line) >= 100) { fclose(f); return fail(E_DATA); }
             strcpy(h[n++], line);
         }
         fclose(f);
