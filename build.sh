@@ -8,7 +8,7 @@ set -u
 cd "$(dirname "$0")"
 ROOT=$(pwd)
 # The parts in the build, in build order (a part not listed is left out: see README.md).
-PARTS="002_CheckBuffers/src/CheckBuffers.csproj 004_EscToLaser/src/EscToLaser.vbproj 001_EMF/src/EMF.vbproj 003_Capture/src/Capture.vbproj 006_XPSVIEWER/src/XPSVIEWER.vbproj"
+PARTS="002_CheckBuffers/src/CheckBuffers.csproj 004_EscToLaser/src/EscToLaser.vbproj 001_EMF/src/EMF.vbproj 003_Capture/src/Capture.vbproj 005_XPSSIGNER/src/XPSSIGNER.vbproj 006_XPSVIEWER/src/XPSVIEWER.vbproj"
 TESTS="tests/EscToLaser.Tests/EscToLaser.Tests.vbproj tests/EMF.Tests/EMF.Tests.vbproj tests/Capture.Tests/Capture.Tests.vbproj tests/XPSVIEWER.Tests/XPSVIEWER.Tests.vbproj"
 export MONO_IOMAP=all LANG=el_GR.UTF-8 LC_ALL=el_GR.UTF-8
 export PDF_QUEUE=${PDF_QUEUE:-PDF} PDF_OUT=${PDF_OUT:-/var/spool/cups-pdf/out}
