@@ -9,7 +9,7 @@ cd "$(dirname "$0")"
 ROOT=$(pwd)
 # The parts in the build, in build order (a part not listed is left out: see README.md).
 PARTS="002_CheckBuffers/src/CheckBuffers.csproj 004_EscToLaser/src/EscToLaser.vbproj 001_EMF/src/EMF.vbproj 003_Capture/src/Capture.vbproj 005_XPSSIGNER/src/XPSSIGNER.vbproj 006_XPSVIEWER/src/XPSVIEWER.vbproj"
-TESTS="tests/EscToLaser.Tests/EscToLaser.Tests.vbproj tests/EMF.Tests/EMF.Tests.vbproj tests/Capture.Tests/Capture.Tests.vbproj tests/XPSVIEWER.Tests/XPSVIEWER.Tests.vbproj"
+TESTS="tests/EscToLaser.Tests/EscToLaser.Tests.vbproj tests/EMF.Tests/EMF.Tests.vbproj tests/Capture.Tests/Capture.Tests.vbproj tests/XPSVIEWER.Tests/XPSVIEWER.Tests.vbproj tests/XPSSIGNER.Tests/XPSSIGNER.Tests.vbproj"
 export MONO_IOMAP=all LANG=el_GR.UTF-8 LC_ALL=el_GR.UTF-8
 export PDF_QUEUE=${PDF_QUEUE:-PDF} PDF_OUT=${PDF_OUT:-/var/spool/cups-pdf/out}
 export CONNECTOR_OUTBOX=${CONNECTOR_OUTBOX:-/tmp/connector-outbox}
@@ -48,13 +48,17 @@ services() {
 }
 
 runtests() {
-  local pass=0 fail=0 x
+  # Each test class runs in a runner of its own: Mono's Windows Forms keeps state between windows.
+  local pass=0 fail=0 x c
   for t in $TESTS; do
     local dll="$(dirname "$t")/bin/Debug/$(basename "$t" .vbproj).dll"
-    mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe "$dll" -noshadow -xml /tmp/xunit-result.xml
-    x=$(grep -o 'passed="[0-9]*"' /tmp/xunit-result.xml | head -1 | tr -dc 0-9); pass=$((pass + ${x:-0}))
-    x=$(grep -o 'failed="[0-9]*"' /tmp/xunit-result.xml | head -1 | tr -dc 0-9); fail=$((fail + ${x:-0}))
-    [ -z "$x" ] && fail=$((fail + 1))
+    for c in $(grep -l "<Fact" "$(dirname "$t")"/*.vb | xargs grep -ho "^Public Class [A-Za-z0-9_]*" | cut -d' ' -f3); do
+      rm -f /tmp/xunit-result.xml
+      timeout 900 mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe "$dll" -noshadow -class "Tests.$c" -class "$c" -xml /tmp/xunit-result.xml
+      x=$(grep -o 'passed="[0-9]*"' /tmp/xunit-result.xml 2>/dev/null | head -1 | tr -dc 0-9); pass=$((pass + ${x:-0}))
+      x=$(grep -o 'failed="[0-9]*"' /tmp/xunit-result.xml 2>/dev/null | head -1 | tr -dc 0-9); fail=$((fail + ${x:-0}))
+      [ -z "$x" ] && fail=$((fail + 1))
+    done
   done
   echo "$pass passed, $fail failed"
   [ "$fail" = 0 ]
