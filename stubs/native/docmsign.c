@@ -42,7 +42,7 @@ static DEV dev;
 static int selected, lang, debug_on, progress_on, errors_ui, checkz = 1;
 static char devdir[1024], serial[32], backup[1024];
 
-static void trace(const char *what) { if (debug_on) fprintf(stderr, "DocMsign: %s\n", what); }
+static void trace(const char *what) { if (debug_on || progress_on) fprintf(stderr, "DocMsign: %s\n", what); }
 
 static short fail(short code)
 {
