@@ -619,6 +619,17 @@ Namespace Global.System.Data.OleDb
         Protected Overrides Sub OnRowUpdating(value As RowUpdatingEventArgs)
             RaiseEvent RowUpdating(Me, value)
         End Sub
+
+        ''' <summary>Jet's Yes/No columns are never Null: a new row of a filled schema starts at No.</summary>
+        Protected Overrides Function FillSchema(dataSet As DataSet, schemaType As SchemaType, command As IDbCommand, srcTable As String, behavior As CommandBehavior) As DataTable()
+            Dim Tables = MyBase.FillSchema(dataSet, schemaType, command, srcTable, behavior)
+            For Each T In Tables
+                For Each C As DataColumn In T.Columns
+                    If C.DataType Is GetType(Boolean) AndAlso Not C.AllowDBNull Then C.DefaultValue = False
+                Next
+            Next
+            Return Tables
+        End Function
     End Class
 
     ''' <summary>
