@@ -402,13 +402,14 @@ nx:
 
             Dim zCoalaInports As New Coala(Coala.Language.Greek)
             btnChangeLanguage.Text = "EN"
-            ' Persisted so the chosen language is kept after a restart.
-            My.Settings.txtLanguage = "EN"
+            ' Persisted so the chosen language is kept after a restart (the language shown, as
+            ' SaveSettings stores it).
+            My.Settings.txtLanguage = "GR"
         Else
             btnIssueZReportAdvanced.Text = "Issue Z"
             Dim zCoalaInports As New Coala(Coala.Language.English)
             btnChangeLanguage.Text = "GR"
-            My.Settings.txtLanguage = "GR"
+            My.Settings.txtLanguage = "EN"
 
         End If
         My.Settings.Save()

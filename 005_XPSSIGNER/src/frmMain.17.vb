@@ -533,10 +533,10 @@ Partial Public Class frmMain
     Private Sub TreeView2_AfterCheck_1(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles TreeView2.AfterCheck
         Select Case e.Action
             ' Only user changes are copied into PrintListTv2, and only into the first entry whose
-            ' Description matches the node text.
+            ' Description (stored with a trailing carriage return) matches the node text.
             Case TreeViewAction.ByKeyboard, TreeViewAction.ByMouse
                 For n As Integer = 0 To PrintListTv2.Count - 1
-                    If e.Node.Text = PrintListTv2(n).Description Then
+                    If e.Node.Text = PrintListTv2(n).Description.Replace(vbCr, "") Then
                         ' CopiesPrinting is used without New, so it is a structure. A list element
                         ' of that kind cannot be changed in place, so a copy is built and swapped
                         ' in at the same index.
