@@ -352,8 +352,6 @@ Partial Public Class frmMain
 
     Private Sub SetEMFSignature(ByRef Output As String, kkkk As String, SaveAsXPS As String)
 
-        ' The DPI is looked up once and cached. A lookup that returns 0 is repeated on every call.
-        If EMF_DPI = 0 Then EMF_DPI = GetDpiOfPrinter(cmbEMFCapturePrinter.Text)
         ' GraphicsUnit.Pixel makes v_spSignSize a size in pixels, not points. Bold and italic are
         ' OR-ed, so both can apply at once.
         Dim CustomFont As New Font("Arial", v_spSignSize, IIf(chkBold.Checked, FontStyle.Bold, FontStyle.Regular) Or IIf(chkItalic.Checked, FontStyle.Italic, FontStyle.Regular), GraphicsUnit.Pixel)
@@ -384,7 +382,10 @@ Partial Public Class frmMain
                                 ' On roll paper the recorded position is divided by the capture
                                 ' printer's DPI, multiplied by 100 and offset by 20. For example,
                                 ' 1200 at 600 DPI gives 1200 / 600 * 100 + 20 = 220, rounded on
-                                ' assignment to the Integer field.
+                                ' assignment to the Integer field. The DPI (WPF's print ticket) is
+                                ' looked up once, where it is used, and cached; a lookup that
+                                ' returns 0 is repeated on every call.
+                                If EMF_DPI = 0 Then EMF_DPI = GetDpiOfPrinter(cmbEMFCapturePrinter.Text)
                                 v_spSignPositionY = emem.SignaturePosition / EMF_DPI * 100 + 20
                                 ' A setting below 1 moves the signature up by 20 per step. A
                                 ' setting of -2 subtracts 40, so 220 becomes 180, and zero leaves

@@ -40,11 +40,12 @@ Public Class SignTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Main.Dispose()
+        Main.TimerSendFiles.Stop()
+        Main.Hide()
     End Sub
 
-    ''' <summary>Runs the timers as the running signer does, closing each message box it opens.</summary>
-    Private Sub Tick(ParamArray Names As String())
+    ''' <summary>Runs a job of the window, closing each message box it opens.</summary>
+    Private Sub Closing(Job As Action)
         Using T As New Timer With {.Interval = 200}
             AddHandler T.Tick, Sub()
                                    For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.GetType.Name.Contains("MessageBox")).ToList
@@ -53,10 +54,17 @@ Public Class SignTests
                                    Next
                                End Sub
             T.Start()
-            For Each Name In Names
-                GetType(frmMain).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, {Nothing, EventArgs.Empty})
-            Next
+            Job()
         End Using
+    End Sub
+
+    ''' <summary>Runs the timers' ticks as the running signer does.</summary>
+    Private Sub Tick(ParamArray Names As String())
+        Closing(Sub()
+                    For Each Name In Names
+                        GetType(frmMain).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, {Nothing, EventArgs.Empty})
+                    Next
+                End Sub)
     End Sub
 
     ''' <summary>A one-page PDF whose lines are drawn in Helvetica.</summary>
@@ -79,6 +87,42 @@ Public Class SignTests
         Next
         S.Append("trailer" & vbLf & "<< /Size " & Objs.Length + 1 & " /Root 1 0 R >>" & vbLf & "startxref" & vbLf & Xref & vbLf & "%%EOF")
         Return Text.Encoding.ASCII.GetBytes(S.ToString())
+    End Function
+
+    ''' <summary>
+    ''' A spool job of one page per array of lines (as tests/EMF.Tests writes one): the header
+    ''' record, then per page an EMRI_METAFILE_DATA record (EMR_HEADER, text-out records, EMR_EOF)
+    ''' and its EMRI_METAFILE_EXT.
+    ''' </summary>
+    Private Shared Function Spl(ParamArray Pages As String()()) As Byte()
+        Dim Data As New List(Of Byte)
+        Dim Name = Text.Encoding.Unicode.GetBytes("Invoice" & ChrW(0) & ChrW(0))
+        Data.AddRange(Dw(&H10000, 16 + Name.Length, 16, 0)) : Data.AddRange(Name)
+        For Each Page In Pages
+            Dim At = Data.Count
+            Dim Recs = Page.Select(Function(L, n) TextW(400, 500 + n * 100, L)).ToArray()
+            Dim Emf = Emr(1, Dw(0, 0, 4959, 7015, 0, 0, 21000, 29700, &H464D4520, &H10000, 0, Recs.Length + 2, 1, 0, 0, 0, 4960, 7016, 210, 297))
+            Emf = Emf.Concat(Recs.SelectMany(Function(r) r)).Concat(Emr(14, Dw(0, 16, 20))).ToArray()
+            BitConverter.GetBytes(Emf.Length).CopyTo(Emf, 48)
+            Data.AddRange(Dw(&HC, Emf.Length)) : Data.AddRange(Emf)
+            Data.AddRange(Dw(&HD, 8, Data.Count - At, 0))
+        Next
+        Return Data.ToArray()
+    End Function
+
+    Private Shared Function Dw(ParamArray V As Integer()) As Byte()
+        Return V.SelectMany(Function(x) BitConverter.GetBytes(x)).ToArray()
+    End Function
+
+    Private Shared Function Emr(Type As Integer, Body As Byte()) As Byte()
+        Return Dw(Type, 8 + Body.Length).Concat(Body).ToArray()
+    End Function
+
+    ''' <summary>EMR_EXTTEXTOUTW: bounds, mode, scales, then EmrText (string at 76, padded, then Dx).</summary>
+    Private Shared Function TextW(X As Integer, Y As Integer, S As String) As Byte()
+        Dim Chars = Text.Encoding.Unicode.GetBytes(S)
+        Dim Str = Chars.Concat(New Byte(2) {}).Take((Chars.Length + 3) And Not 3).ToArray()
+        Return Emr(&H54, Dw(X, Y - 50, X + S.Length * 40, Y, 1, 0, 0, X, Y, S.Length, 76, 0, 0, 0, 0, 0, 76 + Str.Length).Concat(Str).Concat(Dw(Enumerable.Repeat(40, S.Length).ToArray())).ToArray())
     End Function
 
     Private Function Rows(Sql As String) As DataTable
@@ -120,6 +164,143 @@ Public Class SignTests
         Dim Printed = WaitForPrintout(Since)
         Assert.Contains("ΑΠΟΔΕΙΞΗ 15", Printed)
         Assert.Contains("XXXXXXXXXXXXXXXX", Printed)
+    End Sub
+
+    <Fact>
+    Public Sub ATwoPageEmfSpoolJobIsSignedAndPrinted()
+        XPS_SIGNER.My.MySettings.Default.chkEMFActive = True
+        Main.chkEMFActive.Checked = True
+        Main.cmbEMFCapturePrinter.Text = PdfQueue
+        File.WriteAllBytes(Dir & "Emf/tmp/00001.SPL", Spl({"ΤΙΜΟΛΟΓΙΟ 15", "ΣΥΝΟΛΟ 11,30"}, {ELine}))
+        File.WriteAllBytes(Dir & "Emf/tmp/00001.SHD", {0})
+        Dim Since = DateTime.Now
+        Tick("TimerRename_Tick", "TimerSign_Tick")
+        Assert.Equal("", String.Join(" | ", Shown))
+        ' Both pages are printed (the drawn page has no text to read back); the last one carries
+        ' the copy label and the demo signature.
+        Dim Printed = WaitForPrintout(Since)
+        Assert.Contains("ΑΝΤΙΓΡΑΦΟ" & vbLf & DemoSignature, Printed)
+        Assert.True(Directory.GetFiles(PdfOut).Count(Function(F) File.GetLastWriteTime(F) >= Since) >= 2)
+    End Sub
+
+    <Fact>
+    Public Sub AJobWithABadIssuerVatNumberIsRefused()
+        File.WriteAllBytes(Dir & "Default1.pdf", Pdf("INVOICE 16", "123456789" & ELine.Substring(9)))
+        Tick("TimerRename_Tick", "TimerRename_Tick", "TimerSign_Tick")
+        ' Each pass (the original and the copy) refuses it.
+        Assert.Equal({"Το πεδίο του ΑΦΜ Εκδότη δεν είναι έγκυρο"}, Shown.Distinct())
+    End Sub
+
+    Private Sub SetField(Name As String, Value As Object)
+        GetType(frmMain).GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Main, Value)
+    End Sub
+
+    Private Function CallMain(Name As String, ParamArray Args As Object()) As Object
+        Return GetType(frmMain).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, Args)
+    End Function
+
+    <Fact>
+    Public Sub AShortOrIncompleteDataLineIsRejected()
+        Closing(Sub()
+                    Assert.True(CBool(CallMain("ValidityCheck", New Capture.FieldName, "094019245;094014201;;173")))
+                    Assert.True(CBool(CallMain("ValidityCheck", New Capture.FieldName, ELine.Replace(";A;", ";;"))))
+                End Sub)
+        Assert.Equal({"Η γραμμή δεν περιέχει έγκυρους χαρακτήρες", "Το πεδίο της Σειράς θεώρησης είναι υποχρεωτικό"}, Shown)
+    End Sub
+
+    <Fact>
+    Public Sub AKeywordOfTheSecondTreeChoosesItsPrinterAndCopies()
+        frmMain.PrintListTv1 = New List(Of frmMain.CopiesPrinting) From {New frmMain.CopiesPrinting With {.PrinterName = PdfQueue, .Description = "ΑΝΤΙΓΡΑΦΟ", .SignIt = True}}
+        frmMain.PrintListTv2 = New List(Of frmMain.CopiesPrinting) From {
+            New frmMain.CopiesPrinting With {.PrinterName = "Laser", .Keyword = "ΧΟΝΔΡΙΚΗ", .Description = "ΠΡΩΤΟΤΥΠΟ", .SignIt = True},
+            New frmMain.CopiesPrinting With {.PrinterName = "Laser", .Keyword = "ΧΟΝΔΡΙΚΗ", .Description = "ΑΠΟΘΗΚΗ", .SignIt = True},
+            New frmMain.CopiesPrinting With {.PrinterName = "Laser", .Keyword = "ΧΟΝΔΡΙΚΗ", .Description = "ΛΟΓΙΣΤΗΡΙΟ", .SignIt = False}}
+        SetField("v_MasterKeyword", "")
+        Dim Args As Object() = {"ΤΙΜΟΛΟΓΙΟ ΧΟΝΔΡΙΚΗ 15", "", "", ""}
+        CallMain("MasterKeyword", Args)
+        CallMain("CleanPrintList", False)
+        Assert.True(frmMain.KeywordFound)
+        Assert.Equal({"ΑΠΟΘΗΚΗ"}, frmMain.PrintList.Select(Function(P) P.Description))
+        Assert.Equal(1S, GetType(frmMain).GetField("Copies", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main))
+        ' Without the keyword the first tree's list applies; in training no copies are printed.
+        XPS_SIGNER.My.MySettings.Default.rdTraining = True
+        CallMain("MasterKeyword", "ΤΙΜΟΛΟΓΙΟ 16", "", "", "")
+        CallMain("CleanPrintList", False)
+        Assert.False(frmMain.KeywordFound)
+        Assert.Equal({"ΑΝΤΙΓΡΑΦΟ"}, frmMain.PrintList.Select(Function(P) P.Description))
+        Assert.Equal(0S, GetType(frmMain).GetField("Copies", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main))
+    End Sub
+
+    ''' <summary>An XPS page as the signer unzips it into &lt;read-from&gt;UnSignedDoc_3\.</summary>
+    Private Function XpsPage(Page As String) As String
+        Dim Pages = Dir & "UnSignedDoc_3/Documents/1/Pages/"
+        Directory.CreateDirectory(Pages)
+        File.WriteAllText(Pages & "1.fpage", Page)
+        SetField("XPSFileName", "UnSignedDoc_3.xps")
+        Return Pages & "1.fpage"
+    End Function
+
+    <Fact>
+    Public Sub TheSignatureAndQrAreWrittenIntoTheXpsPageAndTheDataLineTakenOut()
+        Dim Page = "<FixedPage Width=""816"" Height=""1056"">" & vbCrLf &
+                   "<Glyphs OriginX=""40"" OriginY=""100"" FontRenderingEmSize=""12"" UnicodeString=""INVOICE 15"" />" & vbCrLf &
+                   "<Glyphs OriginX=""40"" OriginY=""120"" FontRenderingEmSize=""12"" UnicodeString=""" & ELine & """ />" & vbCrLf & "</FixedPage>"
+        Dim File1 = XpsPage(Page)
+        SetField("QR", "https://www1.aade.gr/tameiakes/myweb/q1.php?SIG=demo")
+        SetField("E_LIGN_GLYPH", "")
+        SetField("v_MasterKeyword", "")
+        Dim Glyph = "<Glyphs OriginX=""40"" OriginY=""900"" FontRenderingEmSize=""10"" UnicodeString=""" & DemoSignature & """ />"
+        CallMain("InjectSignatureV2", Page, Glyph, False, XDocument.Parse(Page), 1, 0, 0, ELine, "")
+        Dim Signed = File.ReadAllText(File1)
+        Assert.Contains(Glyph, Signed)
+        Assert.Contains("INVOICE 15", Signed)
+        Assert.DoesNotContain(ELine, Signed)
+        Assert.Contains("/Documents/1/Resources/Images/QR_IMAGE_0.jpg", Signed)
+        Assert.True(File.Exists(Dir & "UnSignedDoc_3/Documents/1/Resources/Images/QR_IMAGE_0.jpg"))
+    End Sub
+
+    <Fact>
+    Public Sub OnRollPaperTheCanvasIsMovedAndTheCutOffClipsDropped()
+        SetField("v_RolloOffsetY", 5D)
+        Dim Page = CStr(CallMain("SetCanvasToZero", "<FixedPage><Path Clip=""M 0,0 L 9,9"" Data=""x"" /></FixedPage>"))
+        Assert.Equal("<FixedPage><Canvas RenderTransform=""1,0,0,1,5,0""><Path Clip=""M 0,0 L 9,9"" Data=""x"" /></Canvas></FixedPage>", Page)
+        Dim Clips = CType(CallMain("RolloParse", XDocument.Parse("<FixedPage><Glyphs OriginX=""-3"" OriginY=""50"" Clip=""M 1"" /><Glyphs OriginX=""3"" OriginY=""5"" Clip=""M 2"" /><Glyphs OriginX=""3"" OriginY=""50"" Clip=""M 3"" /></FixedPage>")), List(Of String))
+        Assert.Equal({"Clip=""M 1""", "Clip=""M 2"""}, Clips)
+        ' MessageFile moves every page's canvas by the offset of the signature.
+        Dim File1 = XpsPage(Page)
+        CallMain("MessageFile", Dir & "UnSignedDoc_3", 12.5D, 40D)
+        Assert.Contains("<Canvas RenderTransform=""1,0,0,1,12.5,40"">", File.ReadAllText(File1))
+    End Sub
+
+    <Fact>
+    Public Sub AnXpsFileAlreadySignedIsRefusedAndRemoved()
+        Dim Xps = Dir & "UnSignedDoc_4.xps"
+        Using Zip As New Ionic.Zip.ZipFile()
+            Zip.AddEntry("[Content_Types].xml", "<Types />")
+            Zip.AddEntry("Documents/1/Resources/Fonts/547B9B52-1992-40E2-BBAA-0D815B2C6215.odttf/x", "")
+            Zip.Save(Xps)
+        End Using
+        SetField("SiDoc", "UnSignedDoc_4")
+        Closing(Sub() Assert.True(CBool(CallMain("IsXPSFileSigned", Xps))))
+        Assert.False(File.Exists(Xps))
+        Assert.Equal({"Το συγκεκριμένο αρχείο έχει ήδη υπογραφή!"}, Shown)
+        ' A captured file that is no zip is raw printer data.
+        File.WriteAllText(Xps, "ΑΠΟΔΕΙΞΗ")
+        Assert.False(CBool(CallMain("IsXPSFileSigned", Xps)))
+        Assert.True(CBool(GetType(frmMain).GetField("IsRawData", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)))
+    End Sub
+
+    <Fact>
+    Public Sub ADevicesSignatureIsRecordedInSignDataAndE_Files()
+        ' What ProcessSign records after a signature from a device (demo's dummy one is kept out).
+        Const Sig As String = "A253E01A33656A054DFF336007A42E68D447432A 0001 00000001 2612151752 ABC12345678"
+        Main.LATEST_Z_COUNT = 7
+        CallMain("UpdateSignDB", "SignedDoc_5.pdf", Sig, "ΠΡΩΤΟΤΥΠΟ", "Windows-1253", 0, 7, 0, Now, "", PdfQueue, "False")
+        Dim O As New Capture.FieldName With {.SN_EAFDSS = "ABC12345678", .Hmerominia = "202612151752", .AA_HmerisiwnApodeiksewn = "0001", .AA_ProodeftikwnApodeiksewn = "00000001", .PAHPS = Sig}
+        CallMain("InsertE_FilesV1", O, 7, ELine)
+        Dim Sign = Rows("SELECT FileID, Z FROM SignData WHERE Sign = '" & Sig & "'").Rows.Cast(Of DataRow).Single()
+        Assert.Equal({"SignedDoc_5.pdf", "7"}, {Sign("FileID").ToString(), Sign("Z").ToString()})
+        Assert.Equal("094014201", Rows("SELECT * FROM E_Files").Rows.Cast(Of DataRow).Single()("ago_TaxRegistryVATVATNr_66").ToString())
     End Sub
 
 End Class
