@@ -230,9 +230,9 @@ Partial Public Class frmMain
 
     Private Sub SettsFromPrinter(ByRef GetSettingsFromPrinter As String)
         If chkEMFActive.Checked = False Then
-            If MyFileProperties.SourceFileName.EndsWith("Default.xps") Then
+            If DocumentsInBuffer.Item(0).SourceFileName.EndsWith("Default.xps") Then
                 GetSettingsFromPrinter = "SybeRa Printer Driver"
-            ElseIf MyFileProperties.SourceFileName.EndsWith(".pdf") Then
+            ElseIf DocumentsInBuffer.Item(0).SourceFileName.EndsWith(".pdf") Then
             Else
                 GetSettingsFromPrinter = GetSets(DocumentsInBuffer.Item(0).Advanced.OutputFile)
             End If
@@ -243,9 +243,9 @@ Partial Public Class frmMain
         ' For non-raw data FULLRAW is left unchanged.
         If IsRawData Then
             If v_CmbRawEncoding = "OEM 737" Then
-                FULLRAW = I_FILE.ReadFile(DocumentsInBuffer.Item(0).FullPath, 1253)
-            Else
                 FULLRAW = I_FILE.ReadFile(DocumentsInBuffer.Item(0).FullPath, 737)
+            Else
+                FULLRAW = I_FILE.ReadFile(DocumentsInBuffer.Item(0).FullPath, 1253)
             End If
         End If
     End Sub

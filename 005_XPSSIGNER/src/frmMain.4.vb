@@ -1488,18 +1488,17 @@ FINISH:
                     End Try
 
 
-                    If File.Exists(DocumentsInBuffer(I).FullPath) Then
-                        System.IO.File.Copy(DocumentsInBuffer(I).FullPath, System.IO.Path.Combine(CurrentYearMonth, DocumentsInBuffer(I).Name), True)
+                    If File.Exists(DocumentsInBuffer(0).FullPath) Then
+                        System.IO.File.Copy(DocumentsInBuffer(0).FullPath, System.IO.Path.Combine(CurrentYearMonth, DocumentsInBuffer(0).Name), True)
                     End If
 
-                    If File.Exists(DocumentsInBuffer(I).FullPath.Replace(".pdf", ".txt")) Then File.Delete(DocumentsInBuffer(I).FullPath.Replace(".pdf", ".txt"))
+                    If File.Exists(DocumentsInBuffer(0).FullPath.Replace(".pdf", ".txt")) Then File.Delete(DocumentsInBuffer(0).FullPath.Replace(".pdf", ".txt"))
 
                 Catch ex As Exception
 
-                    I = I - 1
-
-                    ' There is no retry limit; this loop only ends once the copy and delete finish
-                    ' without an exception.
+                    ' The document in hand is always the head of the queue. There is no retry
+                    ' limit; this loop only ends once the copy and delete finish without an
+                    ' exception.
                     Continue While
                 End Try
 
@@ -1510,12 +1509,12 @@ FINISH:
             While True
 
                 Try
-                    If File.Exists(DocumentsInBuffer(I).FullPath) Then File.Delete(DocumentsInBuffer(I).FullPath)
+                    If File.Exists(DocumentsInBuffer(0).FullPath) Then File.Delete(DocumentsInBuffer(0).FullPath)
 
                     ' An XPS file also has a folder with the same path minus the extension, and
                     ' that folder is deleted with it.
-                    If DocumentsInBuffer(I).FullPath.EndsWith(".xps") Then
-                        If System.IO.Directory.Exists(DocumentsInBuffer(I).FullPath.Replace(".xps", "")) Then System.IO.Directory.Delete(DocumentsInBuffer(I).FullPath.Replace(".xps", ""), True)
+                    If DocumentsInBuffer(0).FullPath.EndsWith(".xps") Then
+                        If System.IO.Directory.Exists(DocumentsInBuffer(0).FullPath.Replace(".xps", "")) Then System.IO.Directory.Delete(DocumentsInBuffer(0).FullPath.Replace(".xps", ""), True)
                     End If
 
                 Catch ex As Exception

@@ -303,4 +303,16 @@ Public Class SignTests
         Assert.Equal("094014201", Rows("SELECT * FROM E_Files").Rows.Cast(Of DataRow).Single()("ago_TaxRegistryVATVATNr_66").ToString())
     End Sub
 
+    <Fact>
+    Public Sub TwoQueuedJobsAreEachSignedAndArchivedUnderTheirOwnName()
+        File.WriteAllBytes(Dir & "Default1.pdf", Pdf("INVOICE 21", ELine))
+        File.WriteAllBytes(Dir & "Default2.pdf", Pdf("INVOICE 22", ELine))
+        Dim Since = DateTime.Now
+        Tick("TimerRename_Tick", "TimerRename_Tick", "TimerSign_Tick")
+        Assert.Equal("", String.Join(" | ", Shown))
+        Assert.Equal({"UnSignedDoc_1.pdf", "UnSignedDoc_2.pdf"}, Directory.GetFiles(Dir & Now.ToString("yyyyMMdd")).Select(Function(F) Path.GetFileName(F)).OrderBy(Function(F) F))
+        Assert.Empty(Directory.GetFiles(Dir, "UnSignedDoc_*"))
+        Assert.NotNull(WaitForPrintout(Since))
+    End Sub
+
 End Class
