@@ -15,8 +15,8 @@ Module ESDC
     Public Declare Sub VB_FSL_DisableCheckZFiles Lib "DocMsign.DLL" (ByVal View As Short)
     Public Declare Function VB_FSL_GetLastZno Lib "DocMsign.DLL" (ByRef SG As SIGNDEVICE, ByRef Zno As Short) As Short
     Public Declare Function FSL_Command Lib "DocMsign.DLL" (ByVal strBase As String, ByVal strCmd As String, ByVal strDevFile As String, ByVal strP1 As String, ByVal strP2 As String) As Short
-    Public Declare Function RET_FSL_SignDocument Lib "DocMsign.DLL" (ByVal VBstrInfile As String, <MarshalAs(UnmanagedType.LPStr)> ByRef Sign As String, <MarshalAs(UnmanagedType.LPStr)> ByRef FilePath As String) As Short
-    Public Declare Function CVB_FSL_SignDocument Lib "DocMsign.DLL" (ByVal VBstrInfile As String, <MarshalAs(UnmanagedType.LPStr)> ByRef Sign As String) As Short
+    Public Declare Function RET_FSL_SignDocument Lib "DocMsign.DLL" (ByVal VBstrInfile As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Sign As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef FilePath As String) As Short
+    Public Declare Function CVB_FSL_SignDocument Lib "DocMsign.DLL" (ByVal VBstrInfile As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Sign As String) As Short
     Public Declare Function GIP_FSL_SelectDevice Lib "DocMsign.DLL" (ByVal SerialNo As String, ByVal TType As Byte, ByVal IPP As String, ByVal VBstrBaseDir As String, ByVal port As Byte) As Short
     Public Declare Function GIPSD Lib "DocMsign.DLL" (ByVal SerialNo As String, ByVal TType As Byte, ByVal IPP As String, ByVal VBstrBaseDir As String, ByVal port As Byte, ByVal idd As Byte) As Short
     Public Declare Function CVB_FSL_IssueZreport Lib "DocMsign.DLL" () As Short
@@ -85,13 +85,13 @@ Module ESDC
 
     Public Declare Function VB_FSL_IssueZreport Lib "DocMsign.DLL" (ByVal SG As SIGNDEVICE) As Short
 
-    Public Declare Function VB_FSL_GetStat Lib "DocMsign.DLL" (ByVal SG As SIGNDEVICE, <MarshalAs(UnmanagedType.LPStr)> ByRef VBpbResult As String) As Short
+    Public Declare Function VB_FSL_GetStat Lib "DocMsign.DLL" (ByVal SG As SIGNDEVICE, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef VBpbResult As String) As Short
 
-    Public Declare Function CVB_FSL_GetStat Lib "DocMsign.DLL" (<MarshalAs(UnmanagedType.LPStr)> ByRef VBpbResult As String) As Short
+    Public Declare Function CVB_FSL_GetStat Lib "DocMsign.DLL" (<MarshalAs(UnmanagedType.AnsiBStr)> ByRef VBpbResult As String) As Short
 
-    Public Declare Function VB_FSL_GetTime Lib "DocMsign.DLL" (ByVal SG As SIGNDEVICE, <MarshalAs(UnmanagedType.LPStr)> ByRef VBpbResult As String) As Short
+    Public Declare Function VB_FSL_GetTime Lib "DocMsign.DLL" (ByVal SG As SIGNDEVICE, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef VBpbResult As String) As Short
 
-    Public Declare Function CVB_FSL_GetTime Lib "DocMsign.DLL" (<MarshalAs(UnmanagedType.LPStr)> ByRef VBpbResult As String) As Short
+    Public Declare Function CVB_FSL_GetTime Lib "DocMsign.DLL" (<MarshalAs(UnmanagedType.AnsiBStr)> ByRef VBpbResult As String) As Short
 
     Public Declare Function VB_FSL_ReleaseDevice Lib "DocMsign.DLL" (ByVal SG As SIGNDEVICE) As Short
 
@@ -101,7 +101,7 @@ Module ESDC
 
     Public Declare Sub VB_FSL_SetDebug Lib "DocMsign.DLL" (ByVal fnDebug As Integer)
 
-    Public Declare Sub VB_FSL_ErrorToString Lib "DocMsign.DLL" (ByVal iRet As Integer, <MarshalAs(UnmanagedType.LPStr)> ByRef strDescription As String, ByVal ln As Integer)
+    Public Declare Sub VB_FSL_ErrorToString Lib "DocMsign.DLL" (ByVal iRet As Integer, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef strDescription As String, ByVal ln As Integer)
 
     Public Declare Sub VB_FSL_ErrorsUI Lib "DocMsign.DLL" (ByVal st As Integer)
 
@@ -113,7 +113,7 @@ Module ESDC
 
     Public Declare Function CVB_FSL_SetReceiptTotals Lib "DocMsign.DLL" (ByVal SYNOLO As String, ByVal VAT_TOTAL As String) As Short
 
-    Public Declare Function CVB_FSL_GetSerialNo Lib "DocMsign.DLL" (<MarshalAs(UnmanagedType.LPStr)> ByRef VBpbResult As String) As Short
+    Public Declare Function CVB_FSL_GetSerialNo Lib "DocMsign.DLL" (<MarshalAs(UnmanagedType.AnsiBStr)> ByRef VBpbResult As String) As Short
 
     Public Declare Function CVB_FSL_InvData Lib "DocMsign.DLL" (ByVal AFM_publisher As String, ByVal AFMRecipient As String, ByVal CustomerID As String, ByVal InvoiceType As String, ByVal Seira As String, ByVal InvoiceNo As String, ByVal NET_A As String, ByVal NET_B As String, ByVal NET_C As String, ByVal NET_D As String, ByVal NET_E As String, ByVal VAT_A As String, ByVal VAT_B As String, ByVal VAT_C As String, ByVal VAT_D As String, ByVal Total As String, ByVal Currency As String) As Short
 
@@ -121,16 +121,16 @@ Module ESDC
     ''' Same export as the declaration above, with a ByRef Sign output. Overload resolution by
     ''' argument count picks this one when a signature string is passed.
     ''' </summary>
-    Public Declare Function CVB_FSL_InvData Lib "DocMsign.DLL" (ByVal AFM_publisher As String, ByVal AFMRecipient As String, ByVal CustomerID As String, ByVal InvoiceType As String, ByVal Seira As String, ByVal InvoiceNo As String, ByVal NET_A As String, ByVal NET_B As String, ByVal NET_C As String, ByVal NET_D As String, ByVal NET_E As String, ByVal VAT_A As String, ByVal VAT_B As String, ByVal VAT_C As String, ByVal VAT_D As String, ByVal Total As String, ByVal Currency As String, <MarshalAs(UnmanagedType.LPStr)> ByRef Sign As String) As Short
+    Public Declare Function CVB_FSL_InvData Lib "DocMsign.DLL" (ByVal AFM_publisher As String, ByVal AFMRecipient As String, ByVal CustomerID As String, ByVal InvoiceType As String, ByVal Seira As String, ByVal InvoiceNo As String, ByVal NET_A As String, ByVal NET_B As String, ByVal NET_C As String, ByVal NET_D As String, ByVal NET_E As String, ByVal VAT_A As String, ByVal VAT_B As String, ByVal VAT_C As String, ByVal VAT_D As String, ByVal Total As String, ByVal Currency As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Sign As String) As Short
 
     Public Declare Function Upload_STXT_FILE Lib "DocMsign.DLL" (ByRef ercode As Integer, ByVal Server As String, ByVal Port As Integer, ByVal pathfilename As String, ByVal UfileName As String, ByVal password As String) As Short
 
-    Public Declare Sub SHA1_GetSignature Lib "DocMsign.DLL" (ByVal data As String, <MarshalAs(UnmanagedType.LPStr)> ByRef Signature20 As String, <MarshalAs(UnmanagedType.LPStr)> ByRef Signature40 As String)
+    Public Declare Sub SHA1_GetSignature Lib "DocMsign.DLL" (ByVal data As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Signature20 As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Signature40 As String)
 
     Public Declare Function RegisterDevice Lib "DocMsign.DLL" (ByVal key As String) As Short
     Public Declare Function GIP_RegisterNewPOLDevice Lib "DocMsign.DLL" (ByVal key As String, ByVal serialNo As String) As Short
 
-    Public Declare Function N_FSL_SignDocument Lib "DocMsign.DLL" (ByVal VBstrInfile As String, <MarshalAs(UnmanagedType.LPStr)> ByRef Sign As String, <MarshalAs(UnmanagedType.LPStr)> ByRef Sign2 As String) As Short
+    Public Declare Function N_FSL_SignDocument Lib "DocMsign.DLL" (ByVal VBstrInfile As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Sign As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Sign2 As String) As Short
 
     Public Declare Function CVB_FSL_SelectDevice Lib "rapidsign.dll" (ByVal SerialNo As String, ByVal TType As Byte, ByVal IPP As String, ByVal VBstrBaseDir As String, ByVal port As Byte) As Short
 

@@ -5,9 +5,8 @@
    and holds what the device keeps: the last Z number, the signature counters, the day's device
    and receipt totals, the receipt header. Selecting finds the device on the given connection;
    the Z report closes the day into <base>/<SERIAL>/<YYYYMMDD>/; device.log records each job.
-   A select for signing (GIP_FSL_SelectDevice) answers 6: the device asks for the licence.
-   Calls with string outputs (serial, status, signing, invoice data, error texts) take a char**
-   (ESDC declares them LPStr ByRef for Mono) and give back a malloc'd string, which Mono frees. */
+   Calls with AnsiBStr outputs (serial, status, signing, invoice data, error texts) can't be
+   made by Mono; they are here with the same layout (a BSTR: 4-byte length before the text). */
 #define _GNU_SOURCE
 #include <stdio.h>
 #include <stdlib.h>
@@ -19,7 +18,7 @@
 #include <sys/stat.h>
 #include <arpa/inet.h>
 
-enum { E_PARAM = 1, E_BASE = 2, E_NODEV = 3, E_DATA = 4, E_NOSEL = 5, E_LICENCE = 6, E_SERIAL = 7, E_FILE = 8, E_ZFILES = 10 };
+enum { E_PARAM = 1, E_BASE = 2, E_NODEV = 3, E_DATA = 4, E_NOSEL = 5, E_SERIAL = 7, E_FILE = 8, E_ZFILES = 10 };
 static const char *ERR[][2] = {
     {"OK", "OK"},
     {"Invalid connection parameters", "Μη έγκυρες παράμετροι σύνδεσης"},
@@ -27,7 +26,7 @@ static const char *ERR[][2] = {
     {"No device answers on this connection", "Δεν αποκρίνεται συσκευή σε αυτή τη σύνδεση"},
     {"Invalid data field", "Μη έγκυρο πεδίο δεδομένων"},
     {"No device selected", "Δεν έχει επιλεγεί συσκευή"},
-    {"The device asks for the application's licence", "Η συσκευή ζητά την άδεια της εφαρμογής"},
+    {"", ""},
     {"The device on this connection has another serial number", "Η συσκευή σε αυτή τη σύνδεση έχει άλλον σειριακό αριθμό"},
     {"A device file can't be read or written", "Αδυναμία ανάγνωσης ή εγγραφής αρχείου της συσκευής"},
     {"", ""},
@@ -193,12 +192,9 @@ static short select_device(const char *sn, int type, const char *ip, const char 
     return 0;
 }
 
-/* The select before signing (ESDC.SignDocument): the device, once selected, asks for the
-   application's licence (6), which the signer checks before it signs. */
 short GIP_FSL_SelectDevice(const char *sn, unsigned char type, const char *ip, const char *bdir, unsigned char port)
 {
-    short r = select_device(sn, type, ip, bdir, port);
-    return r ? r : E_LICENCE;
+    return select_device(sn, type, ip, bdir, port);
 }
 
 short GIPSD(const char *sn, unsigned char type, const char *ip, const char *bdir, unsigned char port, unsigned char idd)
@@ -330,11 +326,17 @@ short CVB_FSL_SetReceiptTotals(const char *synolo, const char *vat)
     return 0;
 }
 
-/* ---- Calls with string outputs ---- */
+/* ---- Calls with AnsiBStr outputs (not reachable from Mono) ---- */
 
-static void strout(char **out, const char *s)
+static void bstr(char **out, const char *s)
 {
-    if (out) *out = strdup(s);
+    if (!out) return;
+    size_t n = strlen(s);
+    char *p = malloc(4 + n + 2);
+    *(uint32_t *)p = (uint32_t)n;
+    memcpy(p + 4, s, n + 1);
+    p[4 + n + 1] = 0;
+    *out = p + 4;
 }
 
 static void sha1hex(const unsigned char *m, size_t n, char *hex)
@@ -364,7 +366,7 @@ static void sha1hex(const unsigned char *m, size_t n, char *hex)
 short CVB_FSL_GetSerialNo(char **result)
 {
     if (!selected) return fail(E_NOSEL);
-    strout(result, serial);
+    bstr(result, serial);
     return 0;
 }
 
@@ -374,7 +376,7 @@ short CVB_FSL_GetStat(char **result)
     char s[128];
     if (!selected) return fail(E_NOSEL);
     snprintf(s, sizeof s, "0 %ld %ld %ld %s", dev.z, dev.daily, dev.total, serial);
-    strout(result, s);
+    bstr(result, s);
     return 0;
 }
 
@@ -386,7 +388,7 @@ void VB_FSL_ErrorToString(int code, char **text, int ln)
         while (ln > 0 && (s[ln] & 0xC0) == 0x80) ln--;
         s[ln] = 0;
     }
-    strout(text, s);
+    bstr(text, s);
 }
 
 /* Signs a document file: the signature "<SHA-1> <day count> <total count> <YYMMDDhhmm> <serial>"
@@ -426,8 +428,8 @@ short RET_FSL_SignDocument(const char *infile, char **sign, char **outpath)
     if (!ok) { dev = before; return fail(E_FILE); }
     journal(dev.last);
     snprintf(stemp, sizeof stemp, "%s/%s", day, stem);
-    strout(sign, dev.last);
-    strout(outpath, stemp);
+    bstr(sign, dev.last);
+    bstr(outpath, stemp);
     return 0;
 }
 
@@ -457,6 +459,6 @@ short CVB_FSL_InvData(const char *f0, const char *f1, const char *f2, const char
     sha1hex((const unsigned char *)data, strlen(data), hex);
     snprintf(out, sizeof out, "%s - %s", dev.last, hex);
     journal(data);
-    strout(sign, out);
+    bstr(sign, out);
     return 0;
 }

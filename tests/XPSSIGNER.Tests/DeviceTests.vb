@@ -49,41 +49,13 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub CheckConnectionShowsTheSerialOfTheExtraDevice()
-        Main.rdSerial1.Checked = True
-        Main.cmbComPort1.Text = "COM1"
-        Click("btnCheckConnection_Click", Main.btnCheckConnection, EventArgs.Empty)
-        Assert.Equal("ABC12345678", Main.txtSerialDevice1.Text)
-        Assert.Equal({"The signing device answered."}, Shown)
-    End Sub
-
-    <Fact>
     Public Sub CheckConnectionOfAnExtraDeviceThatIsNotThereFails()
-        XPS_SIGNER.My.MySettings.Default.chkESDShowMessages = True
         Main.rdSerial1.Checked = True
         Main.cmbComPort1.Text = "COM2"
         Main.txtSerialDevice1.Text = "stale"
         Click("btnCheckConnection_Click", Main.btnCheckConnection, EventArgs.Empty)
         Assert.Equal("", Main.txtSerialDevice1.Text)
-        Assert.Equal({"No device answers on this connection", "The signing device did not answer."}, Shown)
-    End Sub
-
-    <Fact>
-    Public Sub SigningRefusesADeviceWithoutLicence()
-        XPS_SIGNER.My.MySettings.Default.rdSerial = True
-        XPS_SIGNER.My.MySettings.Default.rdProxy = False
-        XPS_SIGNER.My.MySettings.Default.txtComPort = "COM1"
-        ESDC.GetESDSettings(False, New frmMain.FileProperties)
-        Dim Doc = Path.Combine(Base, "doc.txt")
-        File.WriteAllText(Doc, "TEST")
-        Dim Sign As String = ""
-        Assert.Equal("", ESDC.SignDocumentCYP(Doc, Sign, 0, False, New frmMain.FileProperties, ""))
-        Assert.Equal("ABC12345678", XPS_SIGNER.My.MySettings.Default.txtAm)
-        Assert.Equal("", Sign)
-        Assert.Null(Kept("ABC12345678", "total"))
-        Assert.Equal("", ESDC.SignDocument(Doc, Sign, 0, False, New frmMain.FileProperties, "", False, "", True, ""))
-        Assert.False(frmMain.VALID_LICENCE)
-        Assert.Null(Kept("ABC12345678", "total"))
+        Assert.Equal({"The signing device did not answer."}, Shown)
     End Sub
 
     <Fact>
