@@ -40,8 +40,11 @@ Public Class SignTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' Hidden, not disposed: Mono's Windows Forms keeps sending a disposed window messages.
         Main.TimerSendFiles.Stop()
         Main.Hide()
+        ' The settings changed here are not left to the other test classes.
+        XPS_SIGNER.My.MySettings.Default.Reload()
     End Sub
 
     ''' <summary>Runs a job of the window, closing each message box it opens.</summary>
