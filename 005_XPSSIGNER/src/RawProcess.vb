@@ -48,11 +48,11 @@ Module RawProcess
                 dosBuffIndex = -1
                 dosBuffIndex = greekDOS_CAPS_List.IndexOf(dosChars(i))
                 If dosBuffIndex > -1 Then
-                    dosChars(i) = System.Text.Encoding.Default.GetBytes(greekANSI_CAPS(dosBuffIndex))(0)
+                    dosChars(i) = System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetBytes(greekANSI_CAPS(dosBuffIndex))(0)
                 Else
                     dosBuffIndex = greekDOS_SMALLS_List.IndexOf(dosChars(i))
                     If dosBuffIndex > -1 Then
-                        dosChars(i) = System.Text.Encoding.Default.GetBytes(greekANSI_SMALLS(dosBuffIndex))(0)
+                        dosChars(i) = System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetBytes(greekANSI_SMALLS(dosBuffIndex))(0)
                     Else
                         ' no conversion for that char
                     End If
@@ -80,7 +80,7 @@ Module RawProcess
                     If dosBuffIndex > -1 Then
                         ansiDosArray(i) = greekDOS_SMALLS_List(dosBuffIndex)
                     Else
-                        ansiDosArray(i) = System.Text.Encoding.Default.GetBytes(s(i))(0) ' In every other case return the same char
+                        ansiDosArray(i) = System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetBytes(s(i))(0) ' In every other case return the same char
                     End If
                 End If
             Next
@@ -635,7 +635,7 @@ Module RawProcess
                                 ' CR LF ends the line. The buffer up to curPos is decoded with the
                                 ' system ANSI code page and appended, then refilled with spaces.
                                 ' LastLineFeedIndex becomes the offset just after the LF.
-                                totalText &= System.Text.Encoding.Default.GetString(tmpBuff, 0, curPos)
+                                totalText &= System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetString(tmpBuff, 0, curPos)
                                 For i As Integer = 0 To tmpBuff.Length - 1
                                     tmpBuff(i) = 32
                                 Next
@@ -656,7 +656,7 @@ Module RawProcess
                             tmpBuff(curPos) = 13
                             tmpBuff(curPos + 1) = 10
                             curPos += 2
-                            totalText &= System.Text.Encoding.Default.GetString(tmpBuff, 0, curPos)
+                            totalText &= System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetString(tmpBuff, 0, curPos)
                             For i As Integer = 0 To tmpBuff.Length - 1
                                 tmpBuff(i) = 32
                             Next
@@ -670,7 +670,7 @@ Module RawProcess
                             curPos += 1
                             ' A form feed ends the page. 0x0C is kept in the text without a CR LF,
                             ' and the line counter restarts at 0.
-                            totalText &= System.Text.Encoding.Default.GetString(tmpBuff, 0, curPos)
+                            totalText &= System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetString(tmpBuff, 0, curPos)
                             For i As Integer = 0 To tmpBuff.Length - 1
                                 tmpBuff(i) = 32
                             Next

@@ -105,7 +105,7 @@ Public Class XPSVIEWERTests
         Using Main = Open()
             SelectRow(Main)
             Assert.Equal(1, Find(Of DevExpress.XtraTab.XtraTabControl)(Main, "XtraTabControl1").SelectedTabPageIndex)
-            Assert.Contains("12,40", Find(Of TextBox)(Main, "txtRawData").Text)
+            Assert.Contains("ΣΥΝΟΛΟ 12,40", Find(Of TextBox)(Main, "txtRawData").Text)
             Main.Close()
         End Using
     End Sub
