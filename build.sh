@@ -55,7 +55,7 @@ runtests() {
     for c in $(grep -l "<Fact" "$(dirname "$t")"/*.vb | xargs grep -ho "^Public Class [A-Za-z0-9_]*" | cut -d' ' -f3); do
       rm -f /tmp/xunit-result.xml
       rm -rf ~/.local/share/"Mono development team"/*.Tests_*   # and with the settings' defaults
-      timeout 900 mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe "$dll" -noshadow -class "Tests.$c" -class "$c" -xml /tmp/xunit-result.xml
+      timeout 900 mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe "$dll" -noshadow -class "Tests.$c" -class "$c" -xml /tmp/xunit-result.xml
       x=$(grep -o 'passed="[0-9]*"' /tmp/xunit-result.xml 2>/dev/null | head -1 | tr -dc 0-9); pass=$((pass + ${x:-0}))
       x=$(grep -o 'failed="[0-9]*"' /tmp/xunit-result.xml 2>/dev/null | head -1 | tr -dc 0-9); fail=$((fail + ${x:-0}))
       [ -z "$x" ] && fail=$((fail + 1))
