@@ -24,4 +24,9 @@ Module I_STRING
         Return Path & "\"
     End Function
 
+    ''' <summary>AppendTailSlash under the short name the viewer calls.</summary>
+    Public Function ATs(ByVal Path As String) As String
+        Return AppendTailSlash(Path)
+    End Function
+
 End Module

@@ -396,11 +396,7 @@ Partial Public Class frmMain
         ' This needs ZRS to have been set by a grid row selection. A serial number of exactly
         ' "demo" blocks the Z report before any device is contacted.
         If ZRS.txtSerialNumber = "demo" Then
-            If btnChangeLanguage.Text = "EN" Then
-                MessageBox.Show("Η εφαρμογή λειτουργεί ως demo." & Chr(13) & Chr(10) & "Η σήμανση Ζ δεν θα πραγματοποιηθεί.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Else
-                MessageBox.Show("The application is in demo mode." & Chr(13) & Chr(10) & "The Z report will not be issued.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            End If
+            RefuseZInDemo()
             Exit Sub
         End If
         IssueZ(ZRS.cmbComPortText, ZRS.rdProxyChecked, ZRS.txtIpAddressText, ZRS.rdSerialChecked, btnIssueZReportAdvanced)

@@ -38,14 +38,19 @@ Partial Public Class frmMain
         End If
     End Sub
 
+    ''' <summary>The message of both Z buttons when the application serial is "demo".</summary>
+    Private Sub RefuseZInDemo()
+        If btnChangeLanguage.Text = "EN" Then
+            MessageBox.Show("Η εφαρμογή λειτουργεί ως demo." & Chr(13) & Chr(10) & "Η σήμανση Ζ δεν θα πραγματοποιηθεί.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        Else
+            MessageBox.Show("The application is in demo mode." & Chr(13) & Chr(10) & "The Z report will not be issued.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End If
+    End Sub
+
     Private Sub btnIssueZReport_Click(sender As Object, e As EventArgs) Handles btnIssueZReport.Click
         ' As btnZAdvanced_Click for a printer's device: "demo" issues no Z report.
         If txtSerialNumber.Text = "demo" Then
-            If btnChangeLanguage.Text = "EN" Then
-                MessageBox.Show("Η εφαρμογή λειτουργεί ως demo." & Chr(13) & Chr(10) & "Η σήμανση Ζ δεν θα πραγματοποιηθεί.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Else
-                MessageBox.Show("The application is in demo mode." & Chr(13) & Chr(10) & "The Z report will not be issued.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            End If
+            RefuseZInDemo()
             Exit Sub
         End If
         IssueZ(cmbComPort.Text, rdProxy.Checked, txtIpAddress.Text, rdSerial.Checked, btnIssueZReport)
