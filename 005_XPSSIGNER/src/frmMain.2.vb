@@ -49,7 +49,7 @@ Partial Public Class frmMain
                     ' Otherwise it is not put in ProccessedList, so a later call can pick it up
                     ' again.
                     If File.Exists(FileNm) And File.Exists(FileNm.Replace(SPL_Extension, SHD_Extension)) Then
-                        ' Skips every number already used by an xps, pdf or SPL output. File.Copy
+                        ' Skips every number already used by an xps, pdf, SPL or SHD output. File.Copy
                         ' without overwrite throws if the target name exists.
                         While File.Exists(My.Settings.txtReadFromDir & "UnSignedDoc_" & LatestSpool & ".xps")
                             LatestSpool += 1
@@ -58,7 +58,8 @@ Partial Public Class frmMain
                             LatestSpool += 1
                         End While
 
-                        While File.Exists(My.Settings.txtReadFromDir & "Emf\" & "UnSignedDoc_" & LatestSpool & SPL_Extension)
+                        While File.Exists(My.Settings.txtReadFromDir & "Emf\" & "UnSignedDoc_" & LatestSpool & SPL_Extension) _
+                              OrElse File.Exists(My.Settings.txtReadFromDir & "Emf\" & "UnSignedDoc_" & LatestSpool & SHD_Extension)
                             LatestSpool += 1
                         End While
 

@@ -318,4 +318,19 @@ Public Class SignTests
         Assert.NotNull(WaitForPrintout(Since))
     End Sub
 
+    <Fact>
+    Public Sub TwoEmfSpoolJobsOneAfterTheOtherAreBothPrinted()
+        XPS_SIGNER.My.MySettings.Default.chkEMFActive = True
+        Main.chkEMFActive.Checked = True
+        Main.cmbEMFCapturePrinter.Text = PdfQueue
+        For Each Job In {"00001", "00002"}
+            File.WriteAllBytes(Dir & "Emf/tmp/" & Job & ".SPL", Spl({"ΤΙΜΟΛΟΓΙΟ " & Job, ELine}))
+            File.WriteAllBytes(Dir & "Emf/tmp/" & Job & ".SHD", {0})
+            Dim Since = DateTime.Now
+            Tick("TimerRename_Tick", "TimerSign_Tick")
+            Assert.Contains(DemoSignature, WaitForPrintout(Since))
+        Next
+        Assert.Equal("", String.Join(" | ", Shown))
+    End Sub
+
 End Class
