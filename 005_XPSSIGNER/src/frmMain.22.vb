@@ -21,7 +21,9 @@ Partial Public Class frmMain
             watcher.EnableRaisingEvents = False
             RemoveHandler watcher.Created, AddressOf Me.OnChanged
         End If
-        watcher = New FileSystemWatcher(Folder)
+        ' Without the tail "\" of a folder from its folder button, which Mono's watcher takes as
+        ' part of the name and then reports nothing.
+        watcher = New FileSystemWatcher(Folder.TrimEnd("\"c))
         watcher.NotifyFilter = NotifyFilters.FileName
         watcher.SynchronizingObject = Me
         AddHandler watcher.Created, AddressOf Me.OnChanged
@@ -31,6 +33,9 @@ Partial Public Class frmMain
     Private Sub OnChanged(ByVal sender As Object, ByVal e As FileSystemEventArgs)
         ' The .sg files are the signatures written back next to the captured files.
         If e.FullPath.ToLower.EndsWith(".sg") Then Exit Sub
+        ' The signer's own rewrite of the file it signs (I_FILE.WriteFile) comes here once the
+        ' file has been archived; only a file that is still there is queued.
+        If Not File.Exists(e.FullPath) Then Exit Sub
         If Not InvoicesInBuffer.Contains(e.FullPath) Then InvoicesInBuffer.Add(e.FullPath)
     End Sub
 

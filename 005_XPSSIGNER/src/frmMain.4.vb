@@ -66,7 +66,7 @@ Partial Public Class frmMain
             SettsFromPrinter(StrTemp)
         End If
         If TrainingFileCaptured = _TrainingFileCaptured.Deamon Then
-            DocumentsInBuffer.Add(New FileProperties With {.FullPath = InvoicesInBuffer(0)})
+            DocumentsInBuffer.Add(New FileProperties With {.FullPath = InvoicesInBuffer(0), .Name = Path.GetFileName(InvoicesInBuffer(0))})
         End If
         For I As Integer = 0 To DocumentsInBuffer.Count - 1
 

@@ -333,4 +333,54 @@ Public Class SignTests
         Assert.Equal("", String.Join(" | ", Shown))
     End Sub
 
+    ''' <summary>The window's message queue for the watcher's events (this runner doesn't hand them to the window).</summary>
+    Private Class WindowQueue
+        Implements ComponentModel.ISynchronizeInvoke
+        Public ReadOnly Calls As New Concurrent.ConcurrentQueue(Of Action)
+
+        Public ReadOnly Property InvokeRequired As Boolean Implements ComponentModel.ISynchronizeInvoke.InvokeRequired
+            Get
+                Return True
+            End Get
+        End Property
+
+        Public Function BeginInvoke(Method As [Delegate], Args() As Object) As IAsyncResult Implements ComponentModel.ISynchronizeInvoke.BeginInvoke
+            Calls.Enqueue(Sub() Method.DynamicInvoke(Args))
+            Return Nothing
+        End Function
+
+        Public Function EndInvoke(Result As IAsyncResult) As Object Implements ComponentModel.ISynchronizeInvoke.EndInvoke
+            Return Nothing
+        End Function
+
+        Public Function Invoke(Method As [Delegate], Args() As Object) As Object Implements ComponentModel.ISynchronizeInvoke.Invoke
+            Return Method.DynamicInvoke(Args)
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub TwoDaemonFilesInTheChosenSpoolFolderAreEachProcessedOnce()
+        ' The folder as its folder button writes it, with a tail "\".
+        Directory.CreateDirectory(Dir & "daemon")
+        XPS_SIGNER.My.MySettings.Default.txtSpoolFiles = Dir & "daemon\"
+        Main.chkSpoolFiles.Checked = True
+        ' Its events come between the timer's ticks, as the window's queue hands them on.
+        Dim Events As New WindowQueue
+        CType(GetType(frmMain).GetField("watcher", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main), FileSystemWatcher).SynchronizingObject = Events
+        For Each Name In {"inv1.txt", "inv2.txt"}
+            File.WriteAllText(Dir & "daemon/" & Name, ELine & vbCrLf & "ΑΠΟΔΕΙΞΗ " & Name & vbCrLf, Text.Encoding.GetEncoding(1253))
+            Threading.Thread.Sleep(500)
+        Next
+        For n = 1 To 4
+            Threading.Thread.Sleep(500)
+            Dim Handed As Action = Nothing
+            While Events.Calls.TryDequeue(Handed)
+                Handed()
+            End While
+            Tick("TimerSign_Tick")
+        Next
+        Assert.Empty(CType(GetType(frmMain).GetField("InvoicesInBuffer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main), List(Of String)))
+        Assert.Equal({"inv1.txt", "inv2.txt"}, Directory.GetFiles(Dir & Now.ToString("yyyyMMdd")).Select(Function(F) Path.GetFileName(F)).OrderBy(Function(F) F))
+    End Sub
+
 End Class
