@@ -155,6 +155,21 @@ Public Class HandlerTests
     End Sub
 
     <Fact>
+    Public Sub TheDefaultPrinterButtonSetsAndUnsetsTheOriginalAfterALanguageSwitch()
+        ShowTab(Main.TreeView1)
+        Dim Printer = Node(Main.TreeView1, Main.TreeView1.Nodes(0).Text, "PDF")
+        Printer.Nodes.Cast(Of TreeNode).Where(Function(N) N.Text = "ΠΡΩΤΟΤΥΠΟ").ToList.ForEach(Sub(N) N.Remove())
+        Main.TreeView1.SelectedNode = Printer
+        Click(Main.btnChangeLanguage)
+        Click(Main.btnChangeLanguage)
+        Click(Main.btnSetDefault)
+        Assert.Equal("PDF", XPS_SIGNER.My.MySettings.Default.txtDefaultPrinter)
+        Assert.Contains("ΠΡΩΤΟΤΥΠΟ", Printer.Nodes.Cast(Of TreeNode).Select(Function(N) N.Text))
+        Click(Main.btnSetDefault)
+        Assert.Equal("", XPS_SIGNER.My.MySettings.Default.txtDefaultPrinter)
+    End Sub
+
+    <Fact>
     Public Sub AKeywordGetsItsCopiesWhichAreCheckedAndItIsRemoved()
         ShowTab(Main.TreeView2)
         Dim Root = Main.TreeView2.Nodes(0).Text
