@@ -86,6 +86,16 @@ Public Class HandlerTests
         Button.PerformClick()
     End Sub
 
+    ''' <summary>Types into a control: a WM_CHAR message of each character through the message queue, as the keyboard gives it.</summary>
+    Private Shared Sub TypeKeys(Control As Control, Text As String)
+        Dim Msg = GetType(Control).Assembly.GetType("System.Windows.Forms.Msg")
+        Dim Post = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage", BindingFlags.NonPublic Or BindingFlags.Static, Nothing, {GetType(IntPtr), Msg, GetType(IntPtr), GetType(IntPtr)}, Nothing)
+        For Each C In Text
+            Post.Invoke(Nothing, {Control.Handle, [Enum].ToObject(Msg, &H102), New IntPtr(AscW(C)), IntPtr.Zero})
+        Next
+        Application.DoEvents()
+    End Sub
+
     Private Shared Sub ShowTab(Control As Control)
         While Control IsNot Nothing
             If TypeOf Control Is TabPage Then CType(Control.Parent, TabControl).SelectedTab = Control
@@ -190,6 +200,20 @@ Public Class HandlerTests
         Main.TreeView2.SelectedNode = Node(Main.TreeView2, Root, "PDF", "Λέξη κλειδί", "INVOICE")
         Act(Sub() Click(Main.btnRemove))
         Assert.Empty(Node(Main.TreeView2, Root, "PDF", "Λέξη κλειδί").Nodes)
+    End Sub
+
+    <Fact>
+    Public Sub AKeywordGetsACopyForEachLineOfTheDescriptions()
+        ShowTab(Main.TreeView2)
+        Dim Root = Main.TreeView2.Nodes(0).Text
+        Main.TreeView2.SelectedNode = Node(Main.TreeView2, Root, "PDF", "Λέξη κλειδί")
+        Main.txtKeyword.Text = "RECEIPT"
+        Main.txtCopyDescriptions.Text = ""
+        TypeKeys(Main.txtCopyDescriptions, "COPY M" & vbCr & "COPY N")
+        Click(Main.btnAdd)
+        Click(Main.btnSave)
+        Assert.Equal({"ΠΡΩΤΟΤΥΠΟ", "COPY M", "COPY N"}, Node(Main.TreeView2, Root, "PDF", "Λέξη κλειδί", "RECEIPT").Nodes.Cast(Of TreeNode).Select(Function(N) N.Text))
+        Assert.Contains("COPY N", File.ReadAllText(AtStart(frmMain.KeywordsFile)))
     End Sub
 
     <Fact>
