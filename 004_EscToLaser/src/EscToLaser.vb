@@ -6,6 +6,13 @@
 Public Class EscToLaser
     Inherits PrnPreview
 
+    ''' <summary>
+    ''' The preview with its font list filled; PrintPreview sets the labels' language.
+    ''' </summary>
+    Public Sub New()
+        MyBase.New(False)
+    End Sub
+
     Public Sub PrintToLaser(ByVal PrinterName As String, ByVal data As Byte(), ByVal path As String, ByVal cpgG As Integer)
         SetDataToPrint(PrinterName, data, path, cpgG)
     End Sub

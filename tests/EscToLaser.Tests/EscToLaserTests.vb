@@ -41,6 +41,12 @@ Public Class EscToLaserTests
         Assert.DoesNotContain(CStr(ChrW(27)), text)
     End Sub
 
+    <Fact>
+    Public Sub ThePreviewListsTheInstalledFonts()
+        Dim Fonts = CType(New EscToLaser.EscToLaser().Controls.Find("CmbFontFamily", True).Single(), ComboBox)
+        Assert.NotEmpty(Fonts.Items)
+    End Sub
+
     ''' <summary>Lays the bytes out as 006 does (only Document is taken) and prints that document.</summary>
     Private Function PrintPreviewed(data As Byte(), cpg As Integer) As String
         Dim since = DateTime.Now
