@@ -217,6 +217,24 @@ Public Class HandlerTests
     End Sub
 
     <Fact>
+    Public Sub LoadDemoOpensTheTrainingWindowOnTheSampleInvoice()
+        ' The sample lies below the program's folder, where the signer runs.
+        Dim Before = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Path.GetDirectoryName(GetType(frmMain).Assembly.Location)
+        Dim Text As String = Nothing
+        Using T As New Timer With {.Interval = 50}
+            AddHandler T.Tick, Sub()
+                                   Dim F = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(X) X.Name = "frmTraining")
+                                   If F IsNot Nothing And Text Is Nothing Then Text = F.Controls.Find("txtRich", True).Single().Text
+                               End Sub
+            T.Start()
+            Act(Sub() Click(Main.btnLoadDemo))
+        End Using
+        Environment.CurrentDirectory = Before
+        Assert.Contains("094014201", Text)
+    End Sub
+
+    <Fact>
     Public Sub CapturePrintersAreAddedRemovedAndEditedButNotWithoutAName()
         Act(Sub() Click(Main.btnAddCustomPrinter1))
         Assert.Equal("Το πεδίο της φιλικής ονομασίας του εκτυπωτή είναι υποχρεωτικό.", Shown.Last)
