@@ -56,6 +56,20 @@ Partial Public Class frmMain
             Return False
         End If
     End Function
+    Private Sub TreeView1_AfterCheck(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles TreeView1.AfterCheck
+        Select Case e.Action
+            ' A user's tick of a printer (let through by BeforeCheck) turns double printing on or
+            ' off for each entry of that printer in PrintListTv1.
+            Case TreeViewAction.ByKeyboard, TreeViewAction.ByMouse
+                For n As Integer = 0 To PrintListTv1.Count - 1
+                    If e.Node.Text = PrintListTv1(n).PrinterName Then
+                        Dim TmpCp As CopiesPrinting = PrintListTv1(n)
+                        TmpCp.DoublePrinting = e.Node.Checked
+                        PrintListTv1(n) = TmpCp
+                    End If
+                Next
+        End Select
+    End Sub
     Private Sub TreeView2_AfterCheck(sender As Object, e As System.Windows.Forms.TreeViewEventArgs)
     End Sub
     Private Sub TreeView2_BeforeCheck(sender As Object, e As System.Windows.Forms.TreeViewCancelEventArgs)

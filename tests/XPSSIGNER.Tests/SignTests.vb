@@ -318,4 +318,37 @@ Public Class SignTests
         Assert.NotNull(WaitForPrintout(Since))
     End Sub
 
+    <Fact>
+    Public Sub ATickedPrinterWithTheOriginalAndACopyPrintsARawJobsTwoCopiesOnOnePage()
+        ' The PDF queue is the default printer (ORIGINAL) with one copy; the user ticks it.
+        XPS_SIGNER.My.MySettings.Default.txtSaveList = PdfQueue & ";ΑΝΤΙΓΡΑΦΟ;True;False"
+        frmMain.PrintListTv1.Clear()
+        Dim Printer = Main.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(N) N.Text = PdfQueue)
+        Printer.Nodes.Clear()
+        CallMain("LoadList")
+        Dim Raise = Sub(Name As String, Args As EventArgs) GetType(TreeView).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.TreeView1, {Args})
+        Dim Before As New TreeViewCancelEventArgs(Printer, False, TreeViewAction.ByMouse)
+        Closing(Sub() Raise("OnBeforeCheck", Before))
+        Assert.False(Before.Cancel)
+        Printer.Checked = True
+        Raise("OnAfterCheck", New TreeViewEventArgs(Printer, TreeViewAction.ByMouse))
+        CallMain("SaveList", frmMain.PrintListTv1)
+        Assert.EndsWith(";True", XPS_SIGNER.My.MySettings.Default.txtSaveList)
+        With XPS_SIGNER.My.MySettings.Default
+            .cmbRawEncoding = "Windows-1253"
+            .chkEscToLaser = True
+        End With
+        Main.cmbRawEncoding.SelectedIndex = 1
+        For Each Ini In {"FilePrinter.ini", "DrawLines.ini"}
+            File.Copy(Path.Combine(Path.GetDirectoryName(GetType(frmMain).Assembly.Location), Ini), Path.Combine(Application.StartupPath, Ini), True)
+        Next
+        File.WriteAllBytes(Dir & "Default2.xps", Text.Encoding.GetEncoding(1253).GetBytes(Chr(27) & "@" & String.Concat(Enumerable.Repeat("ΑΠΟΔΕΙΞΗ 15" & vbCrLf & "ΣΥΝΟΛΟ 11,30" & vbCrLf & ELine & vbCrLf, 2)) & Chr(12)))
+        Dim Since = DateTime.Now
+        Tick("TimerRename_Tick", "TimerRename_Tick", "TimerSign_Tick")
+        Assert.Equal("", String.Join(" | ", Shown))
+        ' Each half of the page is signed on its own pass; the page comes out with both copies.
+        Dim Printed = WaitForPrintout(Since)
+        Assert.Equal(2, Printed.Split(ChrW(12))(0).Split({"ΑΠΟΔΕΙΞΗ 15"}, StringSplitOptions.None).Length - 1)
+    End Sub
+
 End Class
