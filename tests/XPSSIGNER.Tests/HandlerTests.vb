@@ -86,6 +86,16 @@ Public Class HandlerTests
         Button.PerformClick()
     End Sub
 
+    ''' <summary>Types into a control: a WM_CHAR message of each character through the message queue, as the keyboard gives it.</summary>
+    Private Shared Sub TypeKeys(Control As Control, Text As String)
+        Dim Msg = GetType(Control).Assembly.GetType("System.Windows.Forms.Msg")
+        Dim Post = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage", BindingFlags.NonPublic Or BindingFlags.Static, Nothing, {GetType(IntPtr), Msg, GetType(IntPtr), GetType(IntPtr)}, Nothing)
+        For Each C In Text
+            Post.Invoke(Nothing, {Control.Handle, [Enum].ToObject(Msg, &H102), New IntPtr(AscW(C)), IntPtr.Zero})
+        Next
+        Application.DoEvents()
+    End Sub
+
     Private Shared Sub ShowTab(Control As Control)
         While Control IsNot Nothing
             If TypeOf Control Is TabPage Then CType(Control.Parent, TabControl).SelectedTab = Control
@@ -155,6 +165,21 @@ Public Class HandlerTests
     End Sub
 
     <Fact>
+    Public Sub TheDefaultPrinterButtonSetsAndUnsetsTheOriginalAfterALanguageSwitch()
+        ShowTab(Main.TreeView1)
+        Dim Printer = Node(Main.TreeView1, Main.TreeView1.Nodes(0).Text, "PDF")
+        Printer.Nodes.Cast(Of TreeNode).Where(Function(N) N.Text = "ΠΡΩΤΟΤΥΠΟ").ToList.ForEach(Sub(N) N.Remove())
+        Main.TreeView1.SelectedNode = Printer
+        Click(Main.btnChangeLanguage)
+        Click(Main.btnChangeLanguage)
+        Click(Main.btnSetDefault)
+        Assert.Equal("PDF", XPS_SIGNER.My.MySettings.Default.txtDefaultPrinter)
+        Assert.Contains("ΠΡΩΤΟΤΥΠΟ", Printer.Nodes.Cast(Of TreeNode).Select(Function(N) N.Text))
+        Click(Main.btnSetDefault)
+        Assert.Equal("", XPS_SIGNER.My.MySettings.Default.txtDefaultPrinter)
+    End Sub
+
+    <Fact>
     Public Sub AKeywordGetsItsCopiesWhichAreCheckedAndItIsRemoved()
         ShowTab(Main.TreeView2)
         Dim Root = Main.TreeView2.Nodes(0).Text
@@ -175,6 +200,38 @@ Public Class HandlerTests
         Main.TreeView2.SelectedNode = Node(Main.TreeView2, Root, "PDF", "Λέξη κλειδί", "INVOICE")
         Act(Sub() Click(Main.btnRemove))
         Assert.Empty(Node(Main.TreeView2, Root, "PDF", "Λέξη κλειδί").Nodes)
+    End Sub
+
+    <Fact>
+    Public Sub AKeywordGetsACopyForEachLineOfTheDescriptions()
+        ShowTab(Main.TreeView2)
+        Dim Root = Main.TreeView2.Nodes(0).Text
+        Main.TreeView2.SelectedNode = Node(Main.TreeView2, Root, "PDF", "Λέξη κλειδί")
+        Main.txtKeyword.Text = "RECEIPT"
+        Main.txtCopyDescriptions.Text = ""
+        TypeKeys(Main.txtCopyDescriptions, "COPY M" & vbCr & "COPY N")
+        Click(Main.btnAdd)
+        Click(Main.btnSave)
+        Assert.Equal({"ΠΡΩΤΟΤΥΠΟ", "COPY M", "COPY N"}, Node(Main.TreeView2, Root, "PDF", "Λέξη κλειδί", "RECEIPT").Nodes.Cast(Of TreeNode).Select(Function(N) N.Text))
+        Assert.Contains("COPY N", File.ReadAllText(AtStart(frmMain.KeywordsFile)))
+    End Sub
+
+    <Fact>
+    Public Sub LoadDemoOpensTheTrainingWindowOnTheSampleInvoice()
+        ' The sample lies below the program's folder, where the signer runs.
+        Dim Before = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Path.GetDirectoryName(GetType(frmMain).Assembly.Location)
+        Dim Text As String = Nothing
+        Using T As New Timer With {.Interval = 50}
+            AddHandler T.Tick, Sub()
+                                   Dim F = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(X) X.Name = "frmTraining")
+                                   If F IsNot Nothing And Text Is Nothing Then Text = F.Controls.Find("txtRich", True).Single().Text
+                               End Sub
+            T.Start()
+            Act(Sub() Click(Main.btnLoadDemo))
+        End Using
+        Environment.CurrentDirectory = Before
+        Assert.Contains("094014201", Text)
     End Sub
 
     <Fact>
