@@ -225,7 +225,7 @@ Partial Public Class frmMain
             Case Me.Text
                 ShowMe(True)
             Case "Έκδοση Ζ", "Issue Z"
-                IssueZ(cmbComPort.Text, rdProxy.Checked, txtIpAddress.Text, rdSerial.Checked, btnIssueZReport)
+                If txtSerialNumber.Text = "demo" Then RefuseZInDemo() Else IssueZ(cmbComPort.Text, rdProxy.Checked, txtIpAddress.Text, rdSerial.Checked, btnIssueZReport)
             Case "Έξοδος", "Exit"
                 ntIcon.Visible = False
                 Application.Exit()

@@ -28,11 +28,11 @@ Partial Public Class frmMain
         MASTERFOUND = False
 
         If TrainingFileCaptured = _TrainingFileCaptured.Deamon Then
-            ' A Z-report file is not signed. IssueZ runs, the file is deleted and dequeued, and
-            ' the method returns before any state below is reset.
+            ' A Z-report file is not signed. IssueZ runs (refused in demo), the file is deleted and
+            ' dequeued, and the method returns before any state below is reset.
             If InvoicesInBuffer(0).ToLower.Contains("zreport") Then
                 TimerSign.Enabled = False
-                IssueZ(cmbComPort.Text, rdProxy.Checked, txtIpAddress.Text, rdSerial.Checked, btnIssueZReport)
+                If txtSerialNumber.Text = "demo" Then RefuseZInDemo() Else IssueZ(cmbComPort.Text, rdProxy.Checked, txtIpAddress.Text, rdSerial.Checked, btnIssueZReport)
                 IO.File.Delete(InvoicesInBuffer(0))
                 InvoicesInBuffer.RemoveAt(0)
                 TimerSign.Enabled = True

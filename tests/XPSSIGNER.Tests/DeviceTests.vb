@@ -81,6 +81,22 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
+    Public Sub TrayAndDaemonZReportsAreRefusedInDemo()
+        Main.txtSerialNumber.Text = "demo"
+        Click("StripMenuItemClick", New ToolStripMenuItem("Issue Z"), EventArgs.Empty)
+        Dim Daemon = Path.Combine(Base, "zreport.txt")
+        File.WriteAllText(Daemon, "")
+        Dim Help = GetType(frmMain).GetField("HelpList", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Help.SetValue(Main, Activator.CreateInstance(Help.FieldType))
+        GetType(frmMain).GetField("InvoicesInBuffer", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Main, New List(Of String) From {Daemon})
+        Click("ProcessSign", frmMain._TrainingFileCaptured.Deamon)
+        Main.TimerSign.Stop()
+        Assert.Null(Kept("ABC12345678", "z"))
+        Assert.False(File.Exists(Daemon))
+        Assert.Equal(2, Shown.Where(Function(S) S.StartsWith("The application is in demo mode.")).Count)
+    End Sub
+
+    <Fact>
     Public Sub ZReportOfAPrintersDeviceIsRefusedInDemo()
         Dim Zrs As New frmMain.ZReportSettings With {.txtIpAddressText = "127.0.0.1", .txtSerialNumber = "demo"}
         Dim Field = GetType(frmMain).GetField("ZRS", BindingFlags.NonPublic Or BindingFlags.Instance)
