@@ -75,6 +75,8 @@ Partial Public Class frmMain
                               & "Emf\" & "UnSignedDoc_" & LatestSpool & SHD_Extension)
                         End If
 
+                        MyFileProperties.TypeBOriginalFilename = what(n).Name
+                        MyFileProperties.TypeBOriginalFilenameExtention = what(n).Extension
                         MyFileProperties.Name = "UnSignedDoc_" & LatestSpool & SPL_Extension
                         MyFileProperties.FullPath = My.Settings.txtReadFromDir & "Emf\" & "UnSignedDoc_" & LatestSpool & SPL_Extension
                         MyFileProperties.ForwardPrinter = GetPrinterByPort(what(n).FullName)

@@ -190,6 +190,8 @@ Partial Public Class frmMain
             End While
             MyFileProperties = New FileProperties
             GetSettingsFromFileName(ReadFrom & Fi.Name)
+            MyFileProperties.TypeBOriginalFilename = Fi.Name
+            MyFileProperties.TypeBOriginalFilenameExtention = Fi.Extension
             MyFileProperties.Name = "UnSignedDoc_" & N & Ext
             MyFileProperties.FullPath = ReadFrom & MyFileProperties.Name
             MyFileProperties.Advanced = GetAdvancedSettings(ReadFrom & Fi.Name)

@@ -333,6 +333,15 @@ Public Class SignTests
         Assert.Equal("", String.Join(" | ", Shown))
     End Sub
 
+    <Fact>
+    Public Sub InTypeBModeACapturedPdfGetsItsSgFileUnderTheSaveFolder()
+        Main.WorkAsTypeB = True
+        File.WriteAllBytes(Dir & "Default7.pdf", Pdf("INVOICE 17", ELine))
+        Tick("TimerRename_Tick", "TimerRename_Tick", "TimerSign_Tick")
+        Assert.Equal("", String.Join(" | ", Shown))
+        Assert.Contains(DemoSignature, File.ReadAllText(Dir & "signed/Default7.sg", Text.Encoding.GetEncoding(1253)))
+    End Sub
+
     ''' <summary>The window's message queue for the watcher's events (this runner doesn't hand them to the window).</summary>
     Private Class WindowQueue
         Implements ComponentModel.ISynchronizeInvoke
