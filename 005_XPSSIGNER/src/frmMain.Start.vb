@@ -101,6 +101,8 @@ Partial Public Class frmMain
         Clip = "Clip"
         DefEmBaseSize = "270"
         MaxiY = "0"
+        ' No data line found yet (a PDF without one keeps it empty).
+        E_LIGN_GLYPH = ""
         FailZipFileName = My.Settings.txtReadFromDir & "OnFail\OnFail.zip"
 
         ' The working folders under the read-from folder (the raw jobs' queue is spelled Printqueue,

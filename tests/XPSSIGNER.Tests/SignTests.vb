@@ -342,6 +342,15 @@ Public Class SignTests
         Assert.Contains(DemoSignature, File.ReadAllText(Dir & "signed/Default7.sg", Text.Encoding.GetEncoding(1253)))
     End Sub
 
+    <Fact>
+    Public Sub APdfWithoutADataLineGoesThrough()
+        XPS_SIGNER.My.MySettings.Default.rdTraining = True
+        File.WriteAllBytes(Dir & "Default8.pdf", Pdf("INVOICE 18", "TOTAL 11.30"))
+        Tick("TimerRename_Tick", "TimerRename_Tick", "TimerSign_Tick")
+        ' In training, without a trained template, it asks for training and finds no issuer.
+        Assert.Equal({"Προσοχή! Για το συγκεκριμένο παραστατικό πρέπει να πραγματοποιήσετε εκπαίδευση", "Το πεδίο του ΑΦΜ Εκδότη δεν είναι έγκυρο"}, Shown)
+    End Sub
+
     ''' <summary>The window's message queue for the watcher's events (this runner doesn't hand them to the window).</summary>
     Private Class WindowQueue
         Implements ComponentModel.ISynchronizeInvoke
