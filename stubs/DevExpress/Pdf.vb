@@ -108,8 +108,14 @@ Namespace DevExpress.XtraPdfViewer
             Dim Dir As String = Path.Combine(Path.GetTempPath(), "pdfview" & Guid.NewGuid().ToString("N"))
             Directory.CreateDirectory(Dir)
             Try
-                Dim psi As New ProcessStartInfo("pdftoppm", "-png -r " & CInt(96 * _ZoomFactor / 100) & " """ & _DocumentFilePath & """ """ & Path.Combine(Dir, "p") & """") With {.UseShellExecute = False, .RedirectStandardError = True}
+                ' The file goes on standard input, as to lp above: Mono's IOMAP finds a path with
+                ' backslashes, pdftoppm would not.
+                Dim psi As New ProcessStartInfo("pdftoppm", "-png -r " & CInt(96 * _ZoomFactor / 100) & " - """ & Path.Combine(Dir, "p") & """") With {.UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardInput = True}
                 Using p As Process = Process.Start(psi)
+                    Using fs As New FileStream(_DocumentFilePath, FileMode.Open, FileAccess.Read)
+                        fs.CopyTo(p.StandardInput.BaseStream)
+                    End Using
+                    p.StandardInput.Close()
                     Dim Err As String = p.StandardError.ReadToEnd()
                     p.WaitForExit()
                     If p.ExitCode <> 0 Then Throw New IOException("pdftoppm: " & Err.Trim)

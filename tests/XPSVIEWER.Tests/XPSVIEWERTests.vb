@@ -111,6 +111,20 @@ Public Class XPSVIEWERTests
     End Sub
 
     <Fact>
+    Public Sub SelectingAPdfRowPreviewsItsPagesWithTheSavedSpoolFolder()
+        ' The folder as the settings dialog saves it, with backslashes.
+        Settings("txtSpoolPath") = Dir & "\capture\"
+        Sql("UPDATE SignData SET FileID = 'SignedDoc_1.pdf'")
+        File.WriteAllText(Path.Combine(Dir, "capture/UnSignedDoc_1.pdf"), "%PDF-1.4" & vbLf & "1 0 obj <</Type /Catalog /Pages 2 0 R>> endobj" & vbLf & "2 0 obj <</Type /Pages /Kids [3 0 R] /Count 1>> endobj" & vbLf &
+                          "3 0 obj <</Type /Page /Parent 2 0 R /MediaBox [0 0 200 200]>> endobj" & vbLf & "trailer <</Root 1 0 R>>" & vbLf & "%%EOF")
+        Using Main = Open()
+            Answering(Main, Sub() SelectRow(Main))
+            Assert.Equal(1, Find(Of DevExpress.XtraPdfViewer.PdfViewer)(Main, "PdfViewer1").PageCount)
+            Main.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReprintOfARawRowPrintsTheDocumentAndItsSignatureToTheQueue()
         Using Main = Open()
             SelectRow(Main)
