@@ -58,6 +58,18 @@ Public Class DeviceTests
         Assert.Equal({"The signing device did not answer."}, Shown)
     End Sub
 
+    ''' <summary>A zreport file of the daemon, taken as its folder watcher queues it.</summary>
+    Private Function ZReportFile() As String
+        Dim Daemon = Path.Combine(Base, "zreport.txt")
+        File.WriteAllText(Daemon, "")
+        Dim Help = GetType(frmMain).GetField("HelpList", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Help.SetValue(Main, Activator.CreateInstance(Help.FieldType))
+        GetType(frmMain).GetField("InvoicesInBuffer", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Main, New List(Of String) From {Daemon})
+        Click("ProcessSign", frmMain._TrainingFileCaptured.Deamon)
+        Main.TimerSign.Stop()
+        Return Daemon
+    End Function
+
     <Fact>
     Public Sub ButtonTrayAndDaemonZReportsCloseTheDayOnTheMainDevice()
         Main.txtSerialNumber.Text = "demo"
@@ -70,12 +82,7 @@ Public Class DeviceTests
         Assert.True(File.Exists(Kept("ABC12345678", "zfile")))
         Click("StripMenuItemClick", New ToolStripMenuItem("Issue Z"), EventArgs.Empty)
         Assert.Equal("2", Kept("ABC12345678", "z"))
-        Dim Daemon = Path.Combine(Base, "zreport.txt")
-        File.WriteAllText(Daemon, "")
-        Dim Help = GetType(frmMain).GetField("HelpList", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Help.SetValue(Main, Activator.CreateInstance(Help.FieldType))
-        GetType(frmMain).GetField("InvoicesInBuffer", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Main, New List(Of String) From {Daemon})
-        Click("ProcessSign", frmMain._TrainingFileCaptured.Deamon)
+        Dim Daemon = ZReportFile()
         Assert.Equal("3", Kept("ABC12345678", "z"))
         Assert.False(File.Exists(Daemon))
     End Sub
@@ -84,13 +91,7 @@ Public Class DeviceTests
     Public Sub TrayAndDaemonZReportsAreRefusedInDemo()
         Main.txtSerialNumber.Text = "demo"
         Click("StripMenuItemClick", New ToolStripMenuItem("Issue Z"), EventArgs.Empty)
-        Dim Daemon = Path.Combine(Base, "zreport.txt")
-        File.WriteAllText(Daemon, "")
-        Dim Help = GetType(frmMain).GetField("HelpList", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Help.SetValue(Main, Activator.CreateInstance(Help.FieldType))
-        GetType(frmMain).GetField("InvoicesInBuffer", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Main, New List(Of String) From {Daemon})
-        Click("ProcessSign", frmMain._TrainingFileCaptured.Deamon)
-        Main.TimerSign.Stop()
+        Dim Daemon = ZReportFile()
         Assert.Null(Kept("ABC12345678", "z"))
         Assert.False(File.Exists(Daemon))
         Assert.Equal(2, Shown.Where(Function(S) S.StartsWith("The application is in demo mode.")).Count)
