@@ -148,8 +148,8 @@ Public Class SignTests
         Assert.True(File.Exists(Dir & Now.ToString("yyyyMMdd") & "/UnSignedDoc_1.pdf"))
     End Sub
 
-    <Fact>
-    Public Sub ARawTextJobIsSignedStoredAndPrinted()
+    ''' <summary>Raw jobs in Windows-1253, laid out by EscToLaser.</summary>
+    Private Sub UseEscToLaser()
         With XPS_SIGNER.My.MySettings.Default
             .cmbRawEncoding = "Windows-1253"
             .chkEscToLaser = True
@@ -159,6 +159,11 @@ Public Class SignTests
         For Each Ini In {"FilePrinter.ini", "DrawLines.ini"}
             File.Copy(Path.Combine(Path.GetDirectoryName(GetType(frmMain).Assembly.Location), Ini), Path.Combine(Application.StartupPath, Ini), True)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub ARawTextJobIsSignedStoredAndPrinted()
+        UseEscToLaser()
         Dim Esc = Chr(27) & "@" & Chr(27) & "E"
         File.WriteAllBytes(Dir & "Default2.xps", Text.Encoding.GetEncoding(1253).GetBytes(Esc & "ΑΠΟΔΕΙΞΗ 15" & vbCrLf & "ΣΥΝΟΛΟ 11,30" & vbCrLf & ELine & vbCrLf & Chr(12)))
         Dim Since = DateTime.Now
@@ -417,14 +422,7 @@ Public Class SignTests
         Raise("OnAfterCheck", New TreeViewEventArgs(Printer, TreeViewAction.ByMouse))
         CallMain("SaveList", frmMain.PrintListTv1)
         Assert.EndsWith(";True", XPS_SIGNER.My.MySettings.Default.txtSaveList)
-        With XPS_SIGNER.My.MySettings.Default
-            .cmbRawEncoding = "Windows-1253"
-            .chkEscToLaser = True
-        End With
-        Main.cmbRawEncoding.SelectedIndex = 1
-        For Each Ini In {"FilePrinter.ini", "DrawLines.ini"}
-            File.Copy(Path.Combine(Path.GetDirectoryName(GetType(frmMain).Assembly.Location), Ini), Path.Combine(Application.StartupPath, Ini), True)
-        Next
+        UseEscToLaser()
         File.WriteAllBytes(Dir & "Default2.xps", Text.Encoding.GetEncoding(1253).GetBytes(Chr(27) & "@" & String.Concat(Enumerable.Repeat("ΑΠΟΔΕΙΞΗ 15" & vbCrLf & "ΣΥΝΟΛΟ 11,30" & vbCrLf & ELine & vbCrLf, 2)) & Chr(12)))
         Dim Since = DateTime.Now
         Tick("TimerRename_Tick", "TimerRename_Tick", "TimerSign_Tick")
