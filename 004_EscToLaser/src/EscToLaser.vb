@@ -14,7 +14,11 @@ Public Class EscToLaser
     End Sub
 
     Public Sub PrintToLaser(ByVal PrinterName As String, ByVal data As Byte(), ByVal path As String, ByVal cpgG As Integer)
-        SetDataToPrint(PrinterName, data, path, cpgG)
+        ' The print lays the bytes out in a PrnPreview of its own: a PrintPreview on this one after
+        ' it starts from an empty page, not with the printed copy still in it.
+        Using Printer As New PrnPreview(False)
+            Printer.SetDataToPrint(PrinterName, data, path, cpgG)
+        End Using
     End Sub
 
     Public Sub PrintPreview(ByVal PrinterName As String, ByVal data As Byte(), ByVal path As String, ByVal LoadEnglish As Boolean, ByVal cpgG As Integer, ByVal DocumentOnly As Boolean)

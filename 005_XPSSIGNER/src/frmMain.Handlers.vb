@@ -12,6 +12,8 @@ Partial Public Class frmMain
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         If Not CheckDirecories() Then Exit Sub
         SaveSettings()
+        ' A saved spool folder is watched from now on, as ticking Spool files would do.
+        If chkSpoolFiles.Checked Then chkSpoolFiles_CheckedChanged(chkSpoolFiles, EventArgs.Empty)
         SaveList(PrintListTv1)
         SaveLoadXML.SerializeTreeView(TreeView2, Application.StartupPath & "\" & KeywordsFile)
     End Sub

@@ -31,7 +31,7 @@ Public Class EscToLaserTests
     End Sub
 
     <Fact>
-    Public Sub PrintToLaserLandsInThePrinterQueue()
+    Public Sub PrintToLaserLandsInThePrinterQueueAndAPreviewAfterItHoldsTheDocumentOnce()
         Dim since = DateTime.Now
         Dim escLaser As New EscToLaser.EscToLaser
         escLaser.PrintToLaser(PdfQueue, Encoding.GetEncoding(1253).GetBytes(Page1 & Page2), StartupPath, -1)
@@ -39,6 +39,8 @@ Public Class EscToLaserTests
         Assert.Contains("INVOICE 001", text)
         Assert.Contains("ΣΥΝΟΛΟ 12,40", text)
         Assert.DoesNotContain(CStr(ChrW(27)), text)
+        ' The signer's training previews the job it printed with the same EscToLaser.
+        Assert.Equal(text, PrintPreviewed(Encoding.GetEncoding(1253).GetBytes(Page1 & Page2), -1, escLaser))
     End Sub
 
     <Fact>
@@ -48,9 +50,9 @@ Public Class EscToLaserTests
     End Sub
 
     ''' <summary>Lays the bytes out as 006 does (only Document is taken) and prints that document.</summary>
-    Private Function PrintPreviewed(data As Byte(), cpg As Integer) As String
+    Private Function PrintPreviewed(data As Byte(), cpg As Integer, Optional escLaser As EscToLaser.EscToLaser = Nothing) As String
         Dim since = DateTime.Now
-        Dim escLaser As New EscToLaser.EscToLaser()
+        If escLaser Is Nothing Then escLaser = New EscToLaser.EscToLaser()
         escLaser.PrintPreview(PdfQueue, data, StartupPath, True, cpg, True)
         Dim newDoc = escLaser.Document
         newDoc.Print()

@@ -114,6 +114,15 @@ Public Class HandlerTests
     End Function
 
     <Fact>
+    Public Sub SavingWithSpoolFilesTickedWatchesTheFolderPickedAfterTheTick()
+        Directory.CreateDirectory(Dir & "spool")
+        Main.chkSpoolFiles.Checked = True
+        Main.txtSpoolFiles.Text = Dir & "spool\"
+        Click(Main.btnSave)
+        Assert.Equal(Dir & "spool", CType(GetType(frmMain).GetField("watcher", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main), FileSystemWatcher).Path)
+    End Sub
+
+    <Fact>
     Public Sub SavedSettingsComeBackWhenLoaded()
         Directory.CreateDirectory(Dir & "signed2")
         Main.txtSaveToDir.Text = Dir & "signed2"
