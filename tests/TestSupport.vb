@@ -1,5 +1,6 @@
 ''' <summary>
-''' What the tests share: the PDF queue that .ci/run sets up, and the folder its printouts land in.
+''' What the tests share: the PDF queue that .ci/run sets up, the folder its printouts land in, and
+''' the closing of message boxes.
 ''' </summary>
 Public Module TestSupport
     Public ReadOnly PdfQueue As String = If(Environment.GetEnvironmentVariable("PDF_QUEUE"), "PDF")
@@ -20,6 +21,20 @@ Public Module TestSupport
         Loop
         Return Nothing
     End Function
+
+    ''' <summary>Runs a job of a window, closing each message box it opens; their texts go into Shown.</summary>
+    Public Sub ClosingMessageBoxes(Shown As List(Of String), Job As Action)
+        Using T As New Timer With {.Interval = 200}
+            AddHandler T.Tick, Sub()
+                                   For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.GetType.Name.Contains("MessageBox")).ToList
+                                       Shown.Add(CStr(F.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(F)))
+                                       F.Close()
+                                   Next
+                               End Sub
+            T.Start()
+            Job()
+        End Using
+    End Sub
 
     Private Function Run(cmd As String, args As String) As String
         Using p = Process.Start(New ProcessStartInfo(cmd, args) With {.RedirectStandardOutput = True, .UseShellExecute = False})

@@ -36,16 +36,7 @@ Public Class DeviceTests
 
     ''' <summary>Runs a job of the window as a click does, closing each message box it opens.</summary>
     Private Sub Click(Name As String, ParamArray Args As Object())
-        Using T As New Timer With {.Interval = 200}
-            AddHandler T.Tick, Sub()
-                                   For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.GetType.Name.Contains("MessageBox")).ToList
-                                       Shown.Add(CStr(F.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F)))
-                                       F.Close()
-                                   Next
-                               End Sub
-            T.Start()
-            GetType(frmMain).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, Args)
-        End Using
+        ClosingMessageBoxes(Shown, Sub() GetType(frmMain).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, Args))
     End Sub
 
     <Fact>

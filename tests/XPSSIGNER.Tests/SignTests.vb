@@ -47,23 +47,9 @@ Public Class SignTests
         XPS_SIGNER.My.MySettings.Default.Reload()
     End Sub
 
-    ''' <summary>Runs a job of the window, closing each message box it opens.</summary>
-    Private Sub Closing(Job As Action)
-        Using T As New Timer With {.Interval = 200}
-            AddHandler T.Tick, Sub()
-                                   For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.GetType.Name.Contains("MessageBox")).ToList
-                                       Shown.Add(CStr(F.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F)))
-                                       F.Close()
-                                   Next
-                               End Sub
-            T.Start()
-            Job()
-        End Using
-    End Sub
-
     ''' <summary>Runs the timers' ticks as the running signer does.</summary>
     Private Sub Tick(ParamArray Names As String())
-        Closing(Sub()
+        ClosingMessageBoxes(Shown, Sub()
                     For Each Name In Names
                         GetType(frmMain).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, {Nothing, EventArgs.Empty})
                     Next
@@ -209,7 +195,7 @@ Public Class SignTests
 
     <Fact>
     Public Sub AShortOrIncompleteDataLineIsRejected()
-        Closing(Sub()
+        ClosingMessageBoxes(Shown, Sub()
                     Assert.True(CBool(CallMain("ValidityCheck", New Capture.FieldName, "094019245;094014201;;173")))
                     Assert.True(CBool(CallMain("ValidityCheck", New Capture.FieldName, ELine.Replace(";A;", ";;"))))
                 End Sub)
@@ -289,7 +275,7 @@ Public Class SignTests
             Zip.Save(Xps)
         End Using
         SetField("SiDoc", "UnSignedDoc_4")
-        Closing(Sub() Assert.True(CBool(CallMain("IsXPSFileSigned", Xps))))
+        ClosingMessageBoxes(Shown, Sub() Assert.True(CBool(CallMain("IsXPSFileSigned", Xps))))
         Assert.False(File.Exists(Xps))
         Assert.Equal({"Το συγκεκριμένο αρχείο έχει ήδη υπογραφή!"}, Shown)
         ' A captured file that is no zip is raw printer data.
@@ -416,7 +402,7 @@ Public Class SignTests
         CallMain("LoadList")
         Dim Raise = Sub(Name As String, Args As EventArgs) GetType(TreeView).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.TreeView1, {Args})
         Dim Before As New TreeViewCancelEventArgs(Printer, False, TreeViewAction.ByMouse)
-        Closing(Sub() Raise("OnBeforeCheck", Before))
+        ClosingMessageBoxes(Shown, Sub() Raise("OnBeforeCheck", Before))
         Assert.False(Before.Cancel)
         Printer.Checked = True
         Raise("OnAfterCheck", New TreeViewEventArgs(Printer, TreeViewAction.ByMouse))
