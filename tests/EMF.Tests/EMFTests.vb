@@ -3,34 +3,12 @@ Imports System.Drawing.Printing
 ''' <summary>The jobs of 001 as 005 and 006 call them, on a two-page spool file written here.</summary>
 Public Class EMFTests
 
-    ''' <summary>
-    ''' A two-page EMF spool file: the header record, then per page an EMRI_METAFILE_DATA record
-    ''' (EMR_HEADER, a filled box, text-out records, EMR_EOF) and its EMRI_METAFILE_EXT.
-    ''' </summary>
+    ''' <summary>A two-page EMF spool file, each page with a filled box and text-out records.</summary>
     Friend Shared Function WriteSpl() As String
-        Dim spl As New List(Of Byte)
-        Dim name = Text.Encoding.Unicode.GetBytes("Invoice" & ChrW(0) & ChrW(0))
-        spl.AddRange(Dw(&H10000, 16 + name.Length, 16, 0)) : spl.AddRange(name)
-        For Each page In {({Box(400, 300), TextW(400, 500, "ΤΙΜΟΛΟΓΙΟ 001"), TextW(1400, 900, "12,40"), TextW(400, 900, "ΣΥΝΟΛΟ")}),
-                          ({Box(400, 3000), TextA(400, 600, "ΣΕΛΙΔΑ 2")})}
-            Dim at = spl.Count
-            Dim emf = Emr(1, Dw(0, 0, 4959, 7015, 0, 0, 21000, 29700, &H464D4520, &H10000, 0, page.Length + 2, 1, 0, 0, 0, 4960, 7016, 210, 297))
-            emf = emf.Concat(page.SelectMany(Function(r) r)).Concat(Emr(14, Dw(0, 16, 20))).ToArray()
-            BitConverter.GetBytes(emf.Length).CopyTo(emf, 48)
-            spl.AddRange(Dw(&HC, emf.Length)) : spl.AddRange(emf)
-            spl.AddRange(Dw(&HD, 8, spl.Count - at, 0))
-        Next
         Dim file = Path.GetTempFileName()
-        IO.File.WriteAllBytes(file, spl.ToArray())
+        IO.File.WriteAllBytes(file, SpoolFile({Box(400, 300), TextW(400, 500, "ΤΙΜΟΛΟΓΙΟ 001"), TextW(1400, 900, "12,40"), TextW(400, 900, "ΣΥΝΟΛΟ")},
+                                              {Box(400, 3000), TextA(400, 600, "ΣΕΛΙΔΑ 2")}))
         Return file
-    End Function
-
-    Private Shared Function Dw(ParamArray v As Integer()) As Byte()
-        Return v.SelectMany(Function(x) BitConverter.GetBytes(x)).ToArray()
-    End Function
-
-    Private Shared Function Emr(type As Integer, body As Byte()) As Byte()
-        Return Dw(type, 8 + body.Length).Concat(body).ToArray()
     End Function
 
     ''' <summary>EMR_POLYGON16 of a 1200 x 600 box at (x, y), in the default (black) brush.</summary>
@@ -38,18 +16,8 @@ Public Class EMFTests
         Return Emr(&H56, Dw(x, y, x + 1200, y + 600, 4, x Or y << 16, (x + 1200) Or y << 16, (x + 1200) Or (y + 600) << 16, x Or (y + 600) << 16))
     End Function
 
-    Private Shared Function TextW(x As Integer, y As Integer, s As String) As Byte()
-        Return TextOut(&H54, x, y, s.Length, Text.Encoding.Unicode.GetBytes(s))
-    End Function
-
     Private Shared Function TextA(x As Integer, y As Integer, s As String) As Byte()
         Return TextOut(&H53, x, y, s.Length, Text.Encoding.GetEncoding(1253).GetBytes(s))
-    End Function
-
-    ''' <summary>EMR_EXTTEXTOUTW/A: bounds, mode, scales, then EmrText (string at 76, padded, then Dx).</summary>
-    Private Shared Function TextOut(type As Integer, x As Integer, y As Integer, n As Integer, chars As Byte()) As Byte()
-        Dim str = chars.Concat(New Byte(2) {}).Take((chars.Length + 3) And Not 3).ToArray()
-        Return Emr(type, Dw(x, y - 50, x + n * 40, y, 1, 0, 0, x, y, n, 76, 0, 0, 0, 0, 0, 76 + str.Length).Concat(str).Concat(Dw(Enumerable.Repeat(40, n).ToArray())).ToArray())
     End Function
 
     <Fact>

@@ -78,40 +78,9 @@ Public Class SignTests
         Return Text.Encoding.ASCII.GetBytes(S.ToString())
     End Function
 
-    ''' <summary>
-    ''' A spool job of one page per array of lines (as tests/EMF.Tests writes one): the header
-    ''' record, then per page an EMRI_METAFILE_DATA record (EMR_HEADER, text-out records, EMR_EOF)
-    ''' and its EMRI_METAFILE_EXT.
-    ''' </summary>
+    ''' <summary>A spool job of one page per array of lines, each line a text-out record.</summary>
     Private Shared Function Spl(ParamArray Pages As String()()) As Byte()
-        Dim Data As New List(Of Byte)
-        Dim Name = Text.Encoding.Unicode.GetBytes("Invoice" & ChrW(0) & ChrW(0))
-        Data.AddRange(Dw(&H10000, 16 + Name.Length, 16, 0)) : Data.AddRange(Name)
-        For Each Page In Pages
-            Dim At = Data.Count
-            Dim Recs = Page.Select(Function(L, n) TextW(400, 500 + n * 100, L)).ToArray()
-            Dim Emf = Emr(1, Dw(0, 0, 4959, 7015, 0, 0, 21000, 29700, &H464D4520, &H10000, 0, Recs.Length + 2, 1, 0, 0, 0, 4960, 7016, 210, 297))
-            Emf = Emf.Concat(Recs.SelectMany(Function(r) r)).Concat(Emr(14, Dw(0, 16, 20))).ToArray()
-            BitConverter.GetBytes(Emf.Length).CopyTo(Emf, 48)
-            Data.AddRange(Dw(&HC, Emf.Length)) : Data.AddRange(Emf)
-            Data.AddRange(Dw(&HD, 8, Data.Count - At, 0))
-        Next
-        Return Data.ToArray()
-    End Function
-
-    Private Shared Function Dw(ParamArray V As Integer()) As Byte()
-        Return V.SelectMany(Function(x) BitConverter.GetBytes(x)).ToArray()
-    End Function
-
-    Private Shared Function Emr(Type As Integer, Body As Byte()) As Byte()
-        Return Dw(Type, 8 + Body.Length).Concat(Body).ToArray()
-    End Function
-
-    ''' <summary>EMR_EXTTEXTOUTW: bounds, mode, scales, then EmrText (string at 76, padded, then Dx).</summary>
-    Private Shared Function TextW(X As Integer, Y As Integer, S As String) As Byte()
-        Dim Chars = Text.Encoding.Unicode.GetBytes(S)
-        Dim Str = Chars.Concat(New Byte(2) {}).Take((Chars.Length + 3) And Not 3).ToArray()
-        Return Emr(&H54, Dw(X, Y - 50, X + S.Length * 40, Y, 1, 0, 0, X, Y, S.Length, 76, 0, 0, 0, 0, 0, 76 + Str.Length).Concat(Str).Concat(Dw(Enumerable.Repeat(40, S.Length).ToArray())).ToArray())
+        Return SpoolFile(Pages.Select(Function(Page) Page.Select(Function(L, n) TextW(400, 500 + n * 100, L)).ToArray()).ToArray())
     End Function
 
     Private Function Rows(Sql As String) As DataTable
