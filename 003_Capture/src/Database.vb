@@ -242,7 +242,7 @@ Public Class Database
     Private Function TableExists(ByVal SaveXPSToDir As String, ByVal TableName As String) As Boolean
 
         Dim _ConnectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & SaveXPSToDir & "\SignDB.mdb" & ";Persist Security Info=True"
-        Dim myConn As OleDbConnection = New OleDbConnection(_ConnectionString)
+        Using myConn As OleDbConnection = New OleDbConnection(_ConnectionString)
 
         If myConn.State = ConnectionState.Closed Then
             myConn.Open()
@@ -259,6 +259,7 @@ Public Class Database
             Return False
         End If
         Return True
+        End Using
     End Function
     ''' <summary>
     ''' Returns False on any error, for example when the table already exists.
@@ -309,6 +310,7 @@ Public Class Database
                         DrNewRow(col.ColumnName) = CallByName(DL, col.ColumnName, CallType.Get)
                 End Select
             Next
+            Ds.Tables(dataTableName).Rows.Add(DrNewRow)
             Da.Update(Ds, dataTableName)
 
 
