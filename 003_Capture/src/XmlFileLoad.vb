@@ -33,7 +33,7 @@ Public Class XmlFileLoad : Implements IDisposable
         Dim xmlser As XmlSerializer =
       New XmlSerializer(GetType(OC()))
         Using File As FileStream =
-                New FileStream(FullFile, FileMode.Open)
+                New FileStream(FullFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
             Using r As XmlReader =
                            XmlReader.Create(File)
                 ' The root element must match the serializer's default for an OC array, which is
