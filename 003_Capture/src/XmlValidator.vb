@@ -52,6 +52,8 @@ Public Class XmlValidator
             Throw ex2
         Catch ex As Exception
             Throw ex
+        Finally
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
 
     End Sub
