@@ -69,8 +69,8 @@ Public Class SelectFromList
         End Select
     End Sub
     Private Sub SelectFromList_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Closing is cancelled until OK has accepted a selection, so the title-bar close button
-        ' cannot dismiss the form.
-        e.Cancel = Not CloseForm
+        ' A user close is cancelled until OK has accepted a selection, so while the list has items
+        ' the title-bar close button cannot dismiss the form.
+        e.Cancel = Not CloseForm AndAlso e.CloseReason = CloseReason.UserClosing AndAlso cmbList.Items.Count > 0
     End Sub
 End Class
