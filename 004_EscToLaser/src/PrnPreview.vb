@@ -128,6 +128,8 @@ Public Class PrnPreview
         ' against every code, and each "np" occurrence adds a page. The bytes of that line have
         ' already gone into StrBuild(TotPages), so the break line ends the old page and the next
         ' byte starts the new one. StrBuild has slots 0 to 100.
+        TotPages = 0
+        Array.Clear(StrBuild, 0, StrBuild.Length)
         Dim ncntrls As Integer = UBound(ControlString, 1) 'Έλεγχος με ακρίβεια στα προωθητικά
         For Each cc As Byte In streamToPrint
             StrBuild(TotPages) &= (Chr(cc))
@@ -152,6 +154,7 @@ Public Class PrnPreview
 
         LINECNT = 0
         CurPage = 0
+        RemoveHandler pd.PrintPage, AddressOf pd_PrintPage
         AddHandler pd.PrintPage, AddressOf pd_PrintPage
         ' Print raises PrintPage once per page until HasMorePages is False.
         pd.Print()
@@ -175,6 +178,8 @@ Public Class PrnPreview
         End If
         InitFilePrinter()
 
+        TotPages = 0
+        Array.Clear(StrBuild, 0, StrBuild.Length)
         Dim ncntrls As Integer = UBound(ControlString, 1) 'Έλεγχος με ακρίβεια στα προωθητικά
         For Each cc As Byte In streamToPrint
             StrBuild(TotPages) &= (Chr(cc))
@@ -200,6 +205,7 @@ Public Class PrnPreview
 
         LINECNT = 0
         CurPage = 0
+        RemoveHandler pd.PrintPage, AddressOf pd_PrintPage
         AddHandler pd.PrintPage, AddressOf pd_PrintPage
         PrintPreviewControl1.Document = pd
     End Sub
@@ -221,11 +227,12 @@ Public Class PrnPreview
         Dim StrBuildLine As String = Nothing
         If img <> "" Then
             If System.IO.File.Exists(img) = True Then
-                Dim Img2 As System.Drawing.Image = System.Drawing.Image.FromFile(img)
+                Using Img2 As System.Drawing.Image = System.Drawing.Image.FromFile(img)
                 ' DrawImage takes x, y, width and height here, so IX2 and IY2 are the image size
                 ' (the Width and Height fields), not a second corner. The image is reloaded from
                 ' disk for every page.
                 ev.Graphics.DrawImage(Img2, IX1, IY1, IX2, IY2)
+                End Using
             End If
         End If
         For Each OR1 As ORN In ORNT
@@ -320,17 +327,17 @@ Public Class PrnPreview
                             ' LineHeight 6 it is 120 and with LineHeight 8 it is 90. topMargin
                             ' keeps the shift across lines and pages, so a begin code and its end
                             ' code cancel only if LineHeight is the same at both.
-                            topMargin -= (1440 / (LineHeight * 2))
+                            If LineHeight <> 0 Then topMargin -= (1440 / (LineHeight * 2))
                             printFont = New System.Drawing.Font(FontFamilyy, Fontsize - 2)
                         Case "ee"
-                            topMargin += (1440 / (LineHeight * 2))
+                            If LineHeight <> 0 Then topMargin += (1440 / (LineHeight * 2))
                             printFont = New System.Drawing.Font(FontFamilyy, Fontsize - 2)
                         Case "bp"
-                            topMargin += (1440 / (LineHeight * 2))
+                            If LineHeight <> 0 Then topMargin += (1440 / (LineHeight * 2))
                             printFont = New System.Drawing.Font(FontFamilyy, Fontsize - 2)
 
                         Case "ep"
-                            topMargin -= (1440 / (LineHeight * 2))
+                            If LineHeight <> 0 Then topMargin -= (1440 / (LineHeight * 2))
                             printFont = New System.Drawing.Font(FontFamilyy, Fontsize - 2)
 
                         Case "h6"
@@ -502,6 +509,7 @@ Public Class PrnPreview
             chkA3.Checked = A3
             FontFamilyy = TempStringArr(10)
             CmbFontFamily.Text = FontFamilyy
+            DataGridView1.Rows.Clear()
             While Not EOF(fnum)
                 Input(fnum, TempString)
                 If Len(TempString) <> 0 Then
@@ -553,7 +561,7 @@ Public Class PrnPreview
 
         ' The first line holds 11 comma-separated fields in the order ReadFile reads them, indices
         ' 0 to 10.
-        TempString = XX1.Text & "," & YY1.Text & "," & XX2.Text & "," & YY2.Text & "," & TextBox1.Text & "," & spFontSize.Value & "," & leftMargin & "," & topMargin & "," & L & "," & A & "," & CmbFontFamily.Text
+        TempString = XX1.Text & "," & YY1.Text & "," & XX2.Text & "," & YY2.Text & "," & TextBox1.Text & "," & spFontSize.Value & "," & spLeft.Value & "," & spTop.Value & "," & L & "," & A & "," & CmbFontFamily.Text
         ' Write puts the line in quotes, so Input in ReadFile reads it back as one field before it
         ' is split on commas. An image path that contains a comma would shift every later field.
         Write(fnum, TempString)
