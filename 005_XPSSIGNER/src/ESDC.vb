@@ -280,9 +280,9 @@ Module ESDC
         Dim VBinFile As String
         Dim TMPARR() As String
         Dim EL As String
-        ' Only the last character of the port becomes the port number, e.g. "COM3" gives 3 and
-        ' "COM12" gives 2. An empty port or a non-digit gives 0.
-        PREV = Val(Strings.Right(Strings.Trim(ESDPORT), 1))
+        ' The trailing digits of the port become the port number, e.g. "COM3" gives 3 and
+        ' "COM12" gives 12. An empty port or a non-digit ending gives 0.
+        PREV = Val(System.Text.RegularExpressions.Regex.Match(Strings.Trim(ESDPORT), "\d+$").Value)
         ' Releases any previously selected device before selecting again.
         j = CVB_FSL_ReleaseDevice()
 
@@ -325,6 +325,8 @@ Module ESDC
                     VB_FSL_ErrorToString(mret, tmp, 100)
                 End If
                 s = tmp
+                j = CVB_FSL_ReleaseDevice()
+                Environment.CurrentDirectory = FSUB
                 GoTo lexit
             End If
             My.Settings.txtAm = amn
@@ -417,6 +419,7 @@ Module ESDC
 
                         MessageBox.Show(Msg, "Μη έγκυρη γραμμή stream", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
+                    GoTo lendd
                 End If
                 ark = ""
                 If ALWAYS_SIGN Then
@@ -555,7 +558,7 @@ lexit:
         Dim PREV As Integer
         Dim VBinFile As String
 
-        PREV = Val(Strings.Right(Strings.Trim(ESDPORT), 1))
+        PREV = Val(System.Text.RegularExpressions.Regex.Match(Strings.Trim(ESDPORT), "\d+$").Value)
         VBinFile = file
 
 
