@@ -60,7 +60,7 @@ Module I_IO
     End Function
 
     Public Function FileInUse(sFile As String, yearmonth As String, spoolPath As String) As Boolean
-        Dim rv As Boolean
+        Dim rv As Boolean = True
 
 TryAgain:
         Dim fi As New FileInfo(sFile)
@@ -78,6 +78,7 @@ TryAgain:
                     Threading.Thread.Sleep(200)
                 Else
 
+                    rv = False
                     Exit For
 
                 End If
@@ -93,5 +94,6 @@ TryAgain:
 
         Next
 
+        Return rv
     End Function
 End Module
