@@ -7,9 +7,11 @@ Module I_REGISTRY
     ''' absent, but Path must already exist.
     ''' </summary>
     Public Sub WriteRegKey(ByVal KeyType As RegistryKey, ByVal Path As String, ByVal SubKey As String, ByVal KeyName As String, ByVal KeyValue As [Object])
-        Dim k1 As RegistryKey = KeyType.OpenSubKey(Path, True)
-        Dim k2 As RegistryKey = k1.CreateSubKey(SubKey)
-        k2.SetValue("dec", KeyValue)
+        Using k1 As RegistryKey = KeyType.OpenSubKey(Path, True)
+            Using k2 As RegistryKey = k1.CreateSubKey(SubKey)
+                k2.SetValue("dec", KeyValue)
+            End Using
+        End Using
     End Sub
 
     ''' <summary>
