@@ -45,7 +45,7 @@ Module I_ZIP
             End If
             Return 0
         Catch ex As Exception
-            MsgBox(ex.InnerException)
+            MsgBox(ex.Message)
         End Try
     End Function
 
