@@ -51,6 +51,7 @@ Public Class PrintXPSClass
         Else
             defaultPrintQueue = GetForwardPrintQueue(ForwardPrinter)
         End If
+        If defaultPrintQueue Is Nothing Then Exit Sub
 
         If chkLandscape Then
             defaultPrintQueue.CurrentJobSettings.CurrentPrintTicket.PageOrientation = PageOrientation.Landscape
@@ -140,9 +141,11 @@ Public Class PrintXPSClass
     Private Shared Function AddImage(ByVal pageWriter As IXpsFixedPageWriter, ByVal imageSource As String) As String
         Dim xpsImage As XpsImage = pageWriter.AddImage(XpsImageType.JpegImageType)
         Dim imageUri As String = xpsImage.Uri.ToString()
-        Dim imageStream As Stream = xpsImage.GetStream()
-        Dim imageSourceStream As Stream = New FileStream(imageSource, FileMode.Open)
-        CopyStream(imageSourceStream, imageStream)
+        Using imageStream As Stream = xpsImage.GetStream()
+            Using imageSourceStream As Stream = New FileStream(imageSource, FileMode.Open)
+                CopyStream(imageSourceStream, imageStream)
+            End Using
+        End Using
         xpsImage.Commit()
         Return imageUri
     End Function
