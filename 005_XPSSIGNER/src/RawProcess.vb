@@ -121,7 +121,7 @@ Module RawProcess
         ESC_PLUS = 26               '	ESC +		Set n/360-inch line spacing
         ESC_A = 27                  '	ESC A  		Set n/60-inch line spacing	Set n/72-inch line spacing
         ESC_1 = 28                  '	ESC 1		Select 7/72-inch line spacing
-        ESC_D = 39                  '	ESC D		Set horizontal tabs
+        ESC_D = 29                  '	ESC D		Set horizontal tabs
         ESC_B = 30                  '	ESC B		Set vertical tabs
         ESC_b_ = 31                 '	ESC b		Set vertical tabs in VFU channels
         ESC_BSLASH = 32             '	ESC /		Select vertical tab channel
@@ -465,11 +465,11 @@ Module RawProcess
                             ' Payload length is n1 low byte, n2 high byte: n1 = 5, n2 = 0 give 5
                             ' bytes of text placed at the current column.
                             datSize = n2 * 256 + n1
-                            If ch.ReadDataFromFileBuffer(fleBuff, filePos, datSize) IsNot Nothing Then
-                                For i As Integer = 0 To datSize - 1
-                                    Dim buff() As Byte = ch.DataBytes
-                                    DOS_To_ANSI.TranslateDosToAnsi(buff)
-                                Next
+                            Dim payload() As Byte = ch.ReadDataFromFileBuffer(fleBuff, filePos, datSize)
+                            If payload IsNot Nothing Then
+                                ch.DataBytes = payload
+                                Dim buff() As Byte = ch.DataBytes
+                                DOS_To_ANSI.TranslateDosToAnsi(buff)
                                 EnsureCapacity(tmpBuff, curPos + datSize)
                                 ' Math.Min limits the copy to the length of DataBytes, while
                                 ' curPos and filePos still move by the full datSize. Columns not
@@ -488,10 +488,10 @@ Module RawProcess
                             Dim n2 As Integer = ch.ExtraBytes(5)
 
                             ' datSize is c4 times the number of bytes needed for n2*256+n1 bits
-                            ' packed eight to a byte. The / yields a Double, and CInt rounds it to
-                            ' the nearest integer. Example: width 9 and c4 = 24 give (9 + 7) / 8 =
+                            ' packed eight to a byte. The \ is integer division, so the result is
+                            ' truncated. Example: width 9 and c4 = 24 give (9 + 7) \ 8 =
                             ' 2, so 48 bytes.
-                            datSize = c4 * CInt((n2 * 256 + n1 + 7) / 8)
+                            datSize = c4 * ((n2 * 256 + n1 + 7) \ 8)
 
                             If ch.ReadDataFromFileBuffer(fleBuff, filePos, datSize) IsNot Nothing Then
                                 filePos += datSize
@@ -800,12 +800,16 @@ Module RawProcess
             Dim ptr As Integer = ANSI_Data.Length - 1
             Dim numCRLFbytes As Integer = 0
 
+            Dim searchPos As Integer = ptr
+            Dim foundBytes As Integer = 0
             For i As Integer = 0 To linesBefore
-                If Not FindCRLF(ptr, numCRLFbytes, ANSI_Data) Then
+                If Not FindCRLF(searchPos, foundBytes, ANSI_Data) Then
                     Exit For 'no text in file! So where to insert??
                 Else
+                    ptr = searchPos
+                    numCRLFbytes = foundBytes
                     ' Moves one byte above the break found, so the next search starts before it.
-                    ptr = ptr - 1
+                    searchPos = searchPos - 1
                 End If
             Next
 
@@ -882,11 +886,15 @@ Module RawProcess
             Dim ptr As Integer = OEM_Data.Length - 1
             Dim numCRLFbytes As Integer = 0
 
+            Dim searchPos As Integer = ptr
+            Dim foundBytes As Integer = 0
             For i As Integer = 0 To linesBefore
-                If Not FindCRLF(ptr, numCRLFbytes, OEM_Data) Then
+                If Not FindCRLF(searchPos, foundBytes, OEM_Data) Then
                     Exit For 'no text in file! So where to insert??
                 Else
-                    ptr = ptr - 1
+                    ptr = searchPos
+                    numCRLFbytes = foundBytes
+                    searchPos = searchPos - 1
                 End If
             Next
 
@@ -1058,7 +1066,7 @@ Module RawProcess
         End Sub
 
         Public Function ReadHeaderFromFileBuffer(ByRef fileBuffer() As Byte, ByVal index As Integer) As Byte()
-            ' Uses <=, so a header ending on the last byte can still match, unlike the parameter
+            ' Uses <=, so a header ending on the last byte can still match, as with the parameter
             ' and data reads. This only copies the bytes at index; the caller does the comparison.
             If (index + HeaderBytes.Length <= fileBuffer.Length) Then
                 ReDim _tmpHeaderBuf(HeaderBytes.Length - 1)
@@ -1070,9 +1078,9 @@ Module RawProcess
         End Function
 
         Public Function ReadExtraFromFileBuffer(ByRef fileBuffer() As Byte, ByVal index As Integer) As Byte()
-            ' Strict < accepts only when at least one byte follows the parameters. Parameters
-            ' ending on the last byte of the buffer return Nothing.
-            If (index + ExtraBytes.Length < fileBuffer.Length) Then
+            ' Parameters may end on the last byte of the buffer; if fewer bytes remain, Nothing
+            ' is returned.
+            If (index + ExtraBytes.Length <= fileBuffer.Length) Then
                 ReDim _tmpExtraBuf(ExtraBytes.Length - 1)
             Else
                 Return Nothing
@@ -1082,10 +1090,10 @@ Module RawProcess
         End Function
 
         Public Function ReadDataFromFileBuffer(ByRef fileBuffer() As Byte, ByVal index As Integer, ByVal count As Integer) As Byte()
-            ' Same strict bound: a payload ending exactly at the end of the buffer returns
+            ' Same bound: a payload may end exactly at the end of the buffer; a longer one returns
             ' Nothing. The callers then leave filePos unchanged, so the payload bytes are scanned
             ' as ordinary input.
-            If (index + count < fileBuffer.Length) Then
+            If (index + count <= fileBuffer.Length) Then
                 ReDim _tmpDataBuf(count - 1)
             Else
                 Return Nothing
