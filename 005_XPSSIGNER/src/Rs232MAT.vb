@@ -497,7 +497,7 @@ readc:
                     End If
                 End If
             Loop While (cc <> ETX)
-            If (Len(packet) < 8) Then
+            If (Len(packet) < 11) Then
                 m_Port.Write(NAK)               'nak
             Else
                 CheckSum = Right(packet, 2)        'get the checksum
