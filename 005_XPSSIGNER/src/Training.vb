@@ -687,7 +687,7 @@ Exit_Me:
         Next
         If s = "" Then s = "0"
         Try
-            X = Convert.ToDouble(s, CultureInfo.CurrentCulture)
+            X = Convert.ToDouble(s, CultureInfo.InvariantCulture)
         Catch ex As Exception
             'Parsing VAT LEFT
             Dim indexsplitchar As Integer = Value.IndexOf(SplitChar)
