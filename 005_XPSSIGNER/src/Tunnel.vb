@@ -79,14 +79,15 @@ Public Class Tunnel
 
         ' GetResponse throws WebException for error status codes, so those never reach the Case
         ' Else below.
-        Dim resp As System.Net.HttpWebResponse = req.GetResponse
-        Select Case resp.StatusCode
-            Case System.Net.HttpStatusCode.OK
+        Using resp As System.Net.HttpWebResponse = req.GetResponse
+            Select Case resp.StatusCode
+                Case System.Net.HttpStatusCode.OK
 
-            Case Else
-                MessageBox.Show(resp.StatusCode.ToString)
-        End Select
-        Dim V As String = StreamToString(resp.GetResponseStream)
+                Case Else
+                    MessageBox.Show(resp.StatusCode.ToString)
+            End Select
+            Dim V As String = StreamToString(resp.GetResponseStream)
+        End Using
 
     End Sub
 
@@ -98,7 +99,7 @@ Public Class Tunnel
         For i = 0 To Args.Count - 1
             str &= ";" & Args(i).Key & "=" & Args(i).Value
         Next
-        Return "Body=" & str
+        Return "Body=" & Uri.EscapeDataString(str)
     End Function
 
     Function StreamToString(s As System.IO.Stream) As String

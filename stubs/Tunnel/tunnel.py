@@ -3,7 +3,7 @@
 to at http://localhost:49754/tunnel.asmx/<Action>, the actions Alive, Echo, AppSettings, Advanced,
 CreateSchema and WriteSettings.
 
-Each request is kept as a file <seq>_<Action>.txt (its body as sent) in the folder named by the
+Each request is kept as a file <seq>_<Action>.txt (its body, form-decoded when it is urlencoded) in the folder named by the
 environment setting TUNNEL_STORE (default /tmp/tunnel-store). The settings bodies
 ("Body=;MASTER_ID=1;name=value;...") of AppSettings and WriteSettings are kept by name in
 settings_<MASTER_ID>.json, and CreateSchema keeps the names of the last settings as the columns
@@ -13,6 +13,7 @@ import json
 import os
 import sys
 from http.server import BaseHTTPRequestHandler, ThreadingHTTPServer
+from urllib.parse import unquote_plus
 from xml.sax.saxutils import escape
 
 PORT = int(os.environ.get("TUNNEL_PORT", "49754"))
@@ -42,6 +43,8 @@ class Tunnel(BaseHTTPRequestHandler):
         if action not in ACTIONS:
             return self.answer(404, "unknown action " + self.path)
         body = self.rfile.read(int(self.headers.get("Content-Length") or 0)).decode("utf-8", "replace")
+        if self.headers.get("Content-Type", "").startswith("application/x-www-form-urlencoded"):
+            body = unquote_plus(body)
         os.makedirs(STORE, exist_ok=True)
         seq = len([f for f in os.listdir(STORE) if f[:1].isdigit()]) + 1
         with open(os.path.join(STORE, "%04d_%s.txt" % (seq, action)), "w", encoding="utf-8") as f:

@@ -171,10 +171,13 @@ Public Class SendingTests
     Public Sub TheSchemaButtonPostsTheSettingsToTheTunnelService()
         Dim Store = If(Environment.GetEnvironmentVariable("TUNNEL_STORE"), "/tmp/tunnel-store")
         XPS_SIGNER.My.MySettings.Default.txtEmailAddressReceiver = "tunnel-" & XPS_SIGNER.My.MySettings.Default.txtAm & "@localhost"
+        ' A "+" reaches the service as it is, not as the space that form decoding makes of a bare one.
+        XPS_SIGNER.My.MySettings.Default.txtEmailAddress = "signer+tunnel@localhost"
         CallMain("Button1_Click_2", Main.btnSchema, EventArgs.Empty)
 
         Dim Settings = File.ReadAllText(Path.Combine(Store, "settings_1.json"))
         Assert.Contains(XPS_SIGNER.My.MySettings.Default.txtEmailAddressReceiver, Settings)
+        Assert.Contains("signer+tunnel@localhost", Settings)
         Assert.Contains("txtEmailAddressReceiver", File.ReadAllText(Path.Combine(Store, "schema_1.txt")))
     End Sub
 End Class
