@@ -175,19 +175,18 @@ Point1:
                     O.InvoiceCode = EE(3)
                     O.SeiraTheorisis = EE(4)
                     O.vas_DocumentSequentialNr_13 = EE(5)
-                    ' The dot in the tax line becomes a comma before the implicit conversion,
-                    ' which follows the current culture. "12.50" reads as 12.5 only where the
-                    ' comma is the decimal separator.
-                    O.Vat.KatharoA = EE(6).ToString.Replace(".", ",")
-                    O.Vat.KatharoB = EE(7).ToString.Replace(".", ",")
-                    O.Vat.KatharoC = EE(8).ToString.Replace(".", ",")
-                    O.Vat.KatharoD = EE(9).ToString.Replace(".", ",")
-                    O.Vat.KatharoE = EE(10).ToString.Replace(".", ",")
-                    O.Vat.FpaA = EE(11).ToString.Replace(".", ",")
-                    O.Vat.FpaB = EE(12).ToString.Replace(".", ",")
-                    O.Vat.FpaC = EE(13).ToString.Replace(".", ",")
-                    O.Vat.FpaD = EE(14).ToString.Replace(".", ",")
-                    O.GenikoSynoloForologikouStoixeiou = EE(15).ToString.Replace(".", ",")
+                    ' The amounts in the tax line use a dot and are read with the invariant
+                    ' culture, so "12.50" reads as 12.5 whatever the current culture.
+                    O.Vat.KatharoA = Decimal.Parse(EE(6), Globalization.CultureInfo.InvariantCulture)
+                    O.Vat.KatharoB = Decimal.Parse(EE(7), Globalization.CultureInfo.InvariantCulture)
+                    O.Vat.KatharoC = Decimal.Parse(EE(8), Globalization.CultureInfo.InvariantCulture)
+                    O.Vat.KatharoD = Decimal.Parse(EE(9), Globalization.CultureInfo.InvariantCulture)
+                    O.Vat.KatharoE = Decimal.Parse(EE(10), Globalization.CultureInfo.InvariantCulture)
+                    O.Vat.FpaA = Decimal.Parse(EE(11), Globalization.CultureInfo.InvariantCulture)
+                    O.Vat.FpaB = Decimal.Parse(EE(12), Globalization.CultureInfo.InvariantCulture)
+                    O.Vat.FpaC = Decimal.Parse(EE(13), Globalization.CultureInfo.InvariantCulture)
+                    O.Vat.FpaD = Decimal.Parse(EE(14), Globalization.CultureInfo.InvariantCulture)
+                    O.GenikoSynoloForologikouStoixeiou = Decimal.Parse(EE(15), Globalization.CultureInfo.InvariantCulture)
                     O.CurrencyCode = EE(16)
                 End If
 
@@ -246,13 +245,13 @@ Point1:
                 ' kept.
                 If O.InvoiceCode.Contains("#") And O.InvoiceCode.Contains("$") Then
                     O.ArithmosApallagis = O.InvoiceCode.Split("#")(1).Split("$")(0)
-                    O.PosoParakratisis = O.InvoiceCode.Split("$")(1).ToString.Replace(".", ",")
+                    O.PosoParakratisis = Decimal.Parse(O.InvoiceCode.Split("$")(1), Globalization.CultureInfo.InvariantCulture)
                 ElseIf O.InvoiceCode.Contains("#") Then
                     O.ArithmosApallagis = O.InvoiceCode.Split("#")(1)
                     O.PosoParakratisis = 0
                 ElseIf O.InvoiceCode.Contains("$") Then
                     O.ArithmosApallagis = Nothing
-                    O.PosoParakratisis = O.InvoiceCode.Split("$")(1).ToString.Replace(".", ",")
+                    O.PosoParakratisis = Decimal.Parse(O.InvoiceCode.Split("$")(1), Globalization.CultureInfo.InvariantCulture)
                 End If
                 If O.ArithmosApallagis Is Nothing Then O.ArithmosApallagis = ""
                 cmd.Parameters.Add("@ArithmosApallagis", OleDbType.VarChar).Value = O.ArithmosApallagis
