@@ -21,6 +21,10 @@ Partial Public Class frmMain
             For Index As Integer = 0 To StringList.Count - 1
                 FixedPage = FixedPage.Replace(StringList.Item(Index), "")
             Next
+            pos = FixedPage.IndexOf("</Canvas>" & vbCrLf & "</FixedPage>")
+            If pos = -1 Then
+                pos = FixedPage.IndexOf("</FixedPage>")
+            End If
         Else
             pos = FixedPage.IndexOf("</FixedPage>")
             FixedPage = FixedPage.Insert(pos, GlyphToInsert)
@@ -37,9 +41,9 @@ Partial Public Class frmMain
         ' The image is created and referenced only once per copy index. If
         ' QR_IMAGE_<CurrentCopy>.jpg already exists, this page gets no image element.
         If Not File.Exists(My.Settings.txtReadFromDir & XPSFileName.Replace(".xps", "") & TargetDir & "QR_IMAGE_" & CurrentCopy & ".jpg") Then
-            Dim mQR_IMAGE As Bitmap = SQR.CreateBarcode(QR)
-            mQR_IMAGE = SQR.Crop(mQR_IMAGE, 80)
-            mQR_IMAGE = SQR.ResizeImage(mQR_IMAGE, 100)
+            Dim mQR_BASE As Bitmap = SQR.CreateBarcode(QR)
+            Dim mQR_CROPPED As Bitmap = SQR.Crop(mQR_BASE, 80)
+            Dim mQR_IMAGE As Bitmap = SQR.ResizeImage(mQR_CROPPED, 100)
             ' A GUID temp name keeps repeated runs from colliding. The file is then copied
             ' into the package under a fixed name.
             QR_IMAGE = Path.GetTempPath & Guid.NewGuid.ToString & ".jpg"
@@ -48,6 +52,9 @@ Partial Public Class frmMain
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try
+            mQR_IMAGE.Dispose()
+            mQR_CROPPED.Dispose()
+            mQR_BASE.Dispose()
 
             Dim fi As New FileInfo(QR_IMAGE)
             Dim QR_INJECTED_IMAGE As String
@@ -68,12 +75,13 @@ Partial Public Class frmMain
 
             ' This relative path must match the folder that the file is copied into below.
             QR_INJECTED_IMAGE = AddImage(v_spQRPositionΧ, yCord, TargetDir & "QR_IMAGE_" & CurrentCopy & ".jpg")
-            ' This reuses pos from the glyph insertion, so the image markup goes in at that
-            ' same point.
+            ' This reuses pos from the glyph insertion (found again for a roll after the
+            ' removals), so the image markup goes in at that same point.
             FixedPage = FixedPage.Insert(pos, QR_INJECTED_IMAGE)
             ' File.Copy does not overwrite, and the File.Exists check above keeps the
             ' destination absent.
             File.Copy(QR_IMAGE, My.Settings.txtReadFromDir & XPSFileName.Replace(".xps", "") & TargetDir & "QR_IMAGE_" & CurrentCopy & ".jpg")
+            File.Delete(QR_IMAGE)
         End If
 
         If Rollo Then
@@ -178,10 +186,12 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub InjectSignaturePDF(ByVal InputFile As String, ByVal OutputFile As String, ByVal Signature As String, ByVal Training As Boolean, ByVal PageNumber As Integer, ByVal AllPages As Integer, ByVal Copies As Integer, ByVal CurrentCopy As Integer, ByVal ListofSignatures As List(Of String))
-        ' The E-line glyph text is replaced from InputFile into OutputFile before any page is
-        ' built.
+        ' The E-line glyph text is replaced from InputFile into a temporary file, which is then
+        ' used as the input before any page is built.
         If E_LIGN_GLYPH.Length > 0 Then
-            ReplacePDFText(E_LIGN_GLYPH, StringComparison.CurrentCultureIgnoreCase, InputFile, OutputFile)
+            Dim ReplacedFile As String = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString & ".pdf")
+            ReplacePDFText(E_LIGN_GLYPH, StringComparison.CurrentCultureIgnoreCase, InputFile, ReplacedFile)
+            InputFile = ReplacedFile
         End If
         Dim Angle As Double = 0
         ' With a String argument, Split takes only its first character (vbCr), so each element
@@ -217,7 +227,7 @@ Partial Public Class frmMain
                 ' Each page is saved to its own OutputFile_N.pdf and listed for merging. Only
                 ' the last page receives the signature and QR code.
                 For Pagi As Int32 = PageNumber To PagesInPdfDocument
-                    options.TemplatePageNumber = PageNumber
+                    options.TemplatePageNumber = Pagi
                     Dim doc As New PDFDocument(OutputFile.Replace(".pdf", "") & "_" & Pagi & ".pdf", options)
                     ' In simple mode the source page is loaded after the document's own first
                     ' page. p1 keeps that first page so it can be deleted before saving.
@@ -359,7 +369,7 @@ Partial Public Class frmMain
 
 
                         If Not rdLoadSimple.Checked Then
-                            options.TemplatePageNumber = PageNumber
+                            options.TemplatePageNumber = Pagi
                             options.TemplateFileName = InputFile
                         End If
 
@@ -382,6 +392,7 @@ Partial Public Class frmMain
                         For sigCnt As Integer = 0 To SignArray.Length - 1
 
                             Signature = SignArray(sigCnt)
+                            Signature = Signature.Replace(vbLf, "")
 
                             If chkSigLandOrientation.Checked Then
                                 TextPostionsχ += spSignSize.Value + 2
@@ -471,15 +482,9 @@ Partial Public Class frmMain
                         doc.CurrentPage.Body.Add2DBarcode(myBarcode2, v_spQRPositionΧ, v_spQRPositionY)
                     End If
                     doc.Save()
-                    If Training Then
-                        ' In training, OutputFile becomes the last saved part, which is the
-                        ' file merged and previewed below.
-                        OutputFile = doc.FileName
-                    Else
-                        OutputPdfsForMerge.Add(OutputFile.Replace(".pdf", "") & "_" & Pagi & ".pdf")
-
-
-                    End If
+                    ' In training too, so all parts are merged into OutputFile and previewed
+                    ' below.
+                    OutputPdfsForMerge.Add(OutputFile.Replace(".pdf", "") & "_" & Pagi & ".pdf")
 
                 Next
                 If Not Training Then
@@ -543,13 +548,7 @@ Partial Public Class frmMain
                         doc.CurrentPage.Body.Add2DBarcode(myBarcode2, v_spQRPositionΧ, v_spQRPositionY)
                     End If
                     doc.Save()
-                    If Training Then
-                        OutputFile = doc.FileName
-                    Else
-                        OutputPdfsForMerge.Add(OutputFile.Replace(".pdf", "") & "_" & Pagi & ".pdf")
-
-
-                    End If
+                    OutputPdfsForMerge.Add(OutputFile.Replace(".pdf", "") & "_" & Pagi & ".pdf")
 
                 Next
                 If Not Training Then
@@ -567,6 +566,7 @@ Partial Public Class frmMain
             frm.ShowDialog()
             ' The viewer is disposed before File.Delete, so it no longer holds the file.
             frm.PdfViewer1.Dispose()
+            frm.Dispose()
             File.Delete(OutputFile)
         End If
     End Sub
@@ -607,12 +607,9 @@ Partial Public Class frmMain
         ' Crl runs from the end of the string backwards, so each insertion lands earlier than
         ' the previous one and does not shift the positions still to be used.
         For Index As Integer = 0 To TextToInsert.Count - 1
-            If Crl(Index).Length = 1 Then
-                MyStr = MyStr.Insert(Crl(Index).Position + 1, TextToInsert(Index))
-            Else
-                ' For CRLF, Position is the CR, so +2 places the text just after the LF.
-                MyStr = MyStr.Insert(Crl(Index).Position + 2, TextToInsert(Index))
-            End If
+            ' Position is one before the LF (for CRLF, the CR), so +2 places the text just after
+            ' the LF.
+            MyStr = MyStr.Insert(Crl(Index).Position + 2, TextToInsert(Index))
         Next
     End Sub
 
