@@ -582,6 +582,8 @@ Partial Public Class frmMain
         chkItemBool = CBool(I_STRING.GetLeftOrRight(arrStr(i), ";", False))
         MenuItem = New System.Windows.Forms.ToolStripMenuItem(txtItemStr)
         MenuItem.Checked = chkItemBool
+        Me.Menu.Items.Add(MenuItem)
+        AddHandler MenuItem.Click, AddressOf StripMenuItemClick
       End If
     Next
 
