@@ -73,12 +73,12 @@ Partial Public Class frmMain
                         txtCustCompany.Focus()
                     End If
                 Case "Αποθήκευση", "Save"
-                    ' Saving needs a row picked in the grid, since its ID cell selects the record
-                    ' to update.
-                    If CurrentCustomerRow Is Nothing OrElse CurrentCustomerRow.Index = -1 Then
+                    ' Saving needs the row loaded by a double-click in the grid, since its ID cell
+                    ' selects the record to update.
+                    If EditCustomerRow Is Nothing OrElse EditCustomerRow.Index = -1 Then
                         Exit Sub
                     End If
-                    If DB_ExecuteOLE("UPDATE CustomerData SET Company = '" & SqlText(txtCustCompany.Text) & "', Ypefthinos = '" & SqlText(txtCustYpefthinos.Text) & "', Phone1 = '" & SqlText(txtCustPhone1.Text) & "', Phone2='" & SqlText(txtCustPhone2.Text) & "', AFM='" & SqlText(txtCustAFM.Text) & "', Email='" & SqlText(txtCustEmail.Text) & "', Sms='" & SqlText(txtCustSms.Text) & "' WHERE ID=" & CurrentCustomerRow.Cells("ID").Value & "") Then
+                    If DB_ExecuteOLE("UPDATE CustomerData SET Company = '" & SqlText(txtCustCompany.Text) & "', Ypefthinos = '" & SqlText(txtCustYpefthinos.Text) & "', Phone1 = '" & SqlText(txtCustPhone1.Text) & "', Phone2='" & SqlText(txtCustPhone2.Text) & "', AFM='" & SqlText(txtCustAFM.Text) & "', Email='" & SqlText(txtCustEmail.Text) & "', Sms='" & SqlText(txtCustSms.Text) & "' WHERE ID=" & EditCustomerRow.Cells("ID").Value & "") Then
                         If btnChangeLanguage.Text = "EN" Then
                             MessageBox.Show("Η αποθήκευση έγινε με επιτυχία", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Else
@@ -116,11 +116,12 @@ Partial Public Class frmMain
             Me.gridCustomerData.DataSource = dt
         End Using
     End Sub
+    Private EditCustomerRow As DataGridViewRow
     Private Sub gridCustomerData_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gridCustomerData.MouseClick
         Dim dgv As DataGridView = DirectCast(sender, DataGridView)
         CurrentCustomerRow = dgv.CurrentRow
         ' The remove button is enabled only when a real row is current.
-        If CurrentCustomerRow.Index >= 0 Then
+        If CurrentCustomerRow IsNot Nothing AndAlso CurrentCustomerRow.Index >= 0 Then
             btnRemoveCustomer.Enabled = True
         End If
     End Sub
@@ -131,6 +132,7 @@ Partial Public Class frmMain
     Private Sub gridCustomerData_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gridCustomerData.MouseDoubleClick
         Dim dgv As DataGridView = DirectCast(sender, DataGridView)
         CurrentCustomerRow = dgv.CurrentRow
+        EditCustomerRow = CurrentCustomerRow
         txtCustCompany.Text = CurrentCustomerRow.Cells("Company").Value
         txtCustYpefthinos.Text = CurrentCustomerRow.Cells("Ypefthinos").Value
         txtCustPhone1.Text = CurrentCustomerRow.Cells("Phone1").Value
@@ -442,7 +444,8 @@ nx:
                         printerObj.ForwardPort = printerEl.Element("ForwardPort").Value
 
 
-                        Dim dgv = From cc In xmlstr1.Descendants().Elements("description") Select (cc.Value)
+                        copies_description = New List(Of String)
+                        Dim dgv = From cc In printerEl.Descendants().Elements("description") Select (cc.Value)
                         For Each desc As String In dgv
                             If desc <> "" And desc <> "ΠΡΩΤΟΤΥΠΟ" And desc <> "ORIGINAL" Then copies_description.Add(desc)
                         Next
@@ -463,7 +466,7 @@ nx:
         Dim configuration = XElement.Load(Application.StartupPath & "\printers.xml").Elements("setup")
 
         Dim dataResults = From cc In configuration Select (cc)
-        For Each line In dataResults
+        For Each line In dataResults.ToList()
             If TestString = line.Element(Element).Value Then
                 line.Remove()
             End If

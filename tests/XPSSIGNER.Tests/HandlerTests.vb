@@ -272,15 +272,22 @@ Public Class HandlerTests
         Click(Main.btnAddCustomer)
         Dim Rows = Function() CType(Main.gridCustomerData.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(R) R("AFM") & " " & R("Email")).ToList
         Assert.Equal({"099999999 acme@localhost"}, Rows())
+        Main.txtCustCompany.Text = "BETA SA"
+        Main.txtCustAFM.Text = "088888888"
+        Main.txtCustEmail.Text = "beta@localhost"
+        Click(Main.btnAddCustomer)
         Main.gridCustomerData.CurrentCell = Main.gridCustomerData.Rows(0).Cells("Email")
         Raise(Main.gridCustomerData, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
         Main.txtCustEmail.Text = "sales@localhost"
+        ' A click on another row before Save still saves the customer that was opened.
+        Main.gridCustomerData.CurrentCell = Main.gridCustomerData.Rows(1).Cells("Email")
+        Raise(Main.gridCustomerData, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
         Act(Sub() Click(Main.btnAddCustomer))
-        Assert.Equal({"099999999 sales@localhost"}, Rows())
+        Assert.Equal({"099999999 sales@localhost", "088888888 beta@localhost"}, Rows())
         Main.gridCustomerData.CurrentCell = Main.gridCustomerData.Rows(0).Cells("Email")
         Raise(Main.gridCustomerData, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
         Act(Sub() Click(Main.btnRemoveCustomer))
-        Assert.Empty(Rows())
+        Assert.Equal({"088888888 beta@localhost"}, Rows())
     End Sub
 
     <Fact>
