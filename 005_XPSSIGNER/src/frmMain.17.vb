@@ -85,11 +85,13 @@ Partial Public Class frmMain
                 ' txtReadFromDir is joined to "Emf\tmp" with no separator, so it must end with a
                 ' backslash.
                 key.SetValue("SpoolDirectory", My.Settings.txtReadFromDir & "Emf\tmp")
+                key.Close()
             Else
                 If ImaginaryVariableRegistry = "" Then
                 Else
                     key = ObjReg.CreateSubKey("SYSTEM\CurrentControlSet\Control\Print\Printers\" & ImaginaryVariableRegistry & "\")
                     key.SetValue("SpoolDirectory", "")
+                    key.Close()
                 End If
 
 
@@ -297,9 +299,9 @@ Partial Public Class frmMain
             chkPrintUsingAcrobat.Enabled = chkPDF.Checked
         End If
         chkSavePDF.Enabled = chkPDF.Checked
-        ' This runs last, so chkPrintUsingAcrobat's enabled state follows chkPDF in both branches
-        ' above.
-        chkPrintUsingAcrobat.Enabled = chkPDF.Checked
+        ' This runs last, so chkPrintUsingAcrobat's enabled state follows chkPDF outside text
+        ' mode.
+        chkPrintUsingAcrobat.Enabled = chkPDF.Checked And Not rdText.Checked
     End Sub
 
     Private Sub chkEMFActive_CheckedChanged_1(sender As Object, e As EventArgs) Handles chkEMFActive.CheckedChanged
