@@ -51,14 +51,9 @@ Partial Public Class frmMain
                     If File.Exists(FileNm) And File.Exists(FileNm.Replace(SPL_Extension, SHD_Extension)) Then
                         ' Skips every number already used by an xps, pdf, SPL or SHD output. File.Copy
                         ' without overwrite throws if the target name exists.
-                        While File.Exists(My.Settings.txtReadFromDir & "UnSignedDoc_" & LatestSpool & ".xps")
-                            LatestSpool += 1
-                        End While
-                        While File.Exists(My.Settings.txtReadFromDir & "UnSignedDoc_" & LatestSpool & ".pdf")
-                            LatestSpool += 1
-                        End While
-
-                        While File.Exists(My.Settings.txtReadFromDir & "Emf\" & "UnSignedDoc_" & LatestSpool & SPL_Extension) _
+                        While File.Exists(My.Settings.txtReadFromDir & "UnSignedDoc_" & LatestSpool & ".xps") _
+                              OrElse File.Exists(My.Settings.txtReadFromDir & "UnSignedDoc_" & LatestSpool & ".pdf") _
+                              OrElse File.Exists(My.Settings.txtReadFromDir & "Emf\" & "UnSignedDoc_" & LatestSpool & SPL_Extension) _
                               OrElse File.Exists(My.Settings.txtReadFromDir & "Emf\" & "UnSignedDoc_" & LatestSpool & SHD_Extension)
                             LatestSpool += 1
                         End While
@@ -359,7 +354,6 @@ Partial Public Class frmMain
 
             If V(n).Keyword <> keyword Or (V(n).Description.Replace(vbCr, "") = "ΠΡΩΤΟΤΥΠΟ") _
                Or V(n).Keyword <> keyword Or (V(n).Description.Replace(vbCr, "") = "ORIGINAL") Then
-                DefaultPrinterNameOfTv2 = V(n).PrinterName
                 V.RemoveAt(n)
 
             End If
