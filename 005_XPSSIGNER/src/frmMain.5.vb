@@ -105,7 +105,7 @@ Partial Public Class frmMain
         For i = 0 To ListofOutputs.Count - 1 Step 1
             If i = 0 Then A1 = ListofOutputs(i).IndexOf(ItemToSearch)
             A2 = ListofOutputs(i).IndexOf(ItemToSearch)
-            If A1 = A2 Then
+            If A2 <= A1 Then
 
             Else
                 ListofOutputs(i) = ListofOutputs(i).Remove(0, A2 - A1)
@@ -223,7 +223,7 @@ Partial Public Class frmMain
     ''' the .txt only when the result is 0.
     ''' </summary>
     Private Function ExectutePD(ByVal args As String) As String
-        Dim p As New Process()
+        Using p As New Process()
         p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         p.StartInfo.FileName = Application.StartupPath + "\pd.exe"
         p.StartInfo.Arguments = args
@@ -248,6 +248,7 @@ Partial Public Class frmMain
                 MessageBox.Show("Decrypt source failed", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
         Return p.ExitCode
+        End Using
     End Function
 
     Private Function PerformExportOutputForSign(ByRef RawPro As RawProcess.RawProcessor, ByRef Output As String, ByVal copies As Integer) As Boolean
@@ -319,6 +320,8 @@ Partial Public Class frmMain
                                 Else
                                     If ExectutePD(Chr(34) & DocumentsInBuffer(0).FullPath & Chr(34) + " -B" + i.ToString + " -E" & i.ToString) = 0 Then
                                         Output = I_FILE.ReadFile(DocumentsInBuffer(0).FullPath.Replace(".pdf", ".txt"), 1253)
+                                    Else
+                                        Output = ""
                                     End If
                                 End If
 
@@ -365,10 +368,13 @@ Partial Public Class frmMain
                     For i As Integer = 0 To PagesInXPSFile - 1
                         PageUri = IReader.FixedPages(i).Uri
                         PagePkg = XpsPackage.GetPart(PageUri)
-                        Xread = XmlReader.Create(PagePkg.GetStream())
+                        Dim PageStream As Stream = PagePkg.GetStream()
+                        Xread = XmlReader.Create(PageStream)
                         ' XDoc must hold page i before the Select, because it is stored next to
                         ' page i's output in ListofXDocs and SignDocByKeywordList.
                         XDoc = XDocument.Load(Xread)
+                        Xread.Close()
+                        PageStream.Close()
 
                         Select Case S_Method
 
@@ -558,7 +564,7 @@ Partial Public Class frmMain
             If chkPrintThem.Checked = True Then
                 ' If a queued file with this name already exists, the new zip is discarded instead
                 ' of replacing it.
-                If File.Exists(String.Format("{0}PrintQueue\{1}_{2}.xps", My.Settings.txtReadFromDir, SaveAsXps.Replace(".xps", ""), i)) = True Then
+                If File.Exists(If(S_Method = SignMethod.SignEveryPage, String.Format("{0}PrintQueue\{1}.xps", My.Settings.txtReadFromDir, SaveAsXps.Replace(".xps", "")), String.Format("{0}PrintQueue\{1}_{2}.xps", My.Settings.txtReadFromDir, SaveAsXps.Replace(".xps", ""), i))) = True Then
                     File.Delete(String.Format("{0}{1}.zip", My.Settings.txtReadFromDir, SiDoc))
                 Else
                     Dim FF As String = ""
