@@ -224,9 +224,9 @@ Partial Public Class frmMain
                                             End If
 
                                             Dim PrintXps = NewPrintXPS(Prototipo, FinalPdfDocument, -1, MyFileProperties.ForwardPrinter, GetSettingsFromPrinter, v_chkLandscape, rdRollo.Checked, spPageScalingFactor.Value)
-                                            ' An empty default printer stops the print, even when
-                                            ' a keyword has already chosen a printer.
-                                            If My.Settings.txtDefaultPrinter = "" Then
+                                            ' An empty forward printer stops the print, so a
+                                            ' printer chosen by a keyword is still used.
+                                            If MyFileProperties.ForwardPrinter = "" Then
                                                 MessageBox.Show("Δεν έχετε επιλέξει default εκτυπωτή προώθησης" & vbCrLf & "Η εκτύπωση δεν θα πραγματοποιηθεί", "", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                             Else
                                                 PrintXps.PrintXPS()
@@ -319,9 +319,8 @@ Partial Public Class frmMain
 
         ' Print each line of the file.
         While count < linesPerPage
-            ' HasMorePages depends only on whether the last ReadLine returned text. Output that
-            ' ends exactly on a page's last line therefore asks for one more page, which prints
-            ' blank.
+            ' HasMorePages depends on whether the last ReadLine returned text and the reader still
+            ' has characters left, so output ending on a page's last line asks for no more pages.
             line = streamToPrint.ReadLine()
             If line Is Nothing Then
                 Exit While
@@ -332,7 +331,7 @@ Partial Public Class frmMain
         End While
 
         ' If more lines exist, print another page.
-        If Not line Is Nothing Then
+        If Not line Is Nothing AndAlso streamToPrint.Peek() >= 0 Then
             ev.HasMorePages = True
         Else
             ev.HasMorePages = False
@@ -488,11 +487,12 @@ Partial Public Class frmMain
     End Sub
 
     Private Function GetDpiOfPrinter(PrinterName As String) As Integer
-        Dim LocalPrint As New LocalPrintServer
-        Using Queue As PrintQueue = GetForwardPrintQueue(LocalPrint, PrinterName)
-            ' This returns the vertical resolution of the default print ticket. The queue is
-            ' disposed on return.
-            Return Queue.DefaultPrintTicket.PageResolution.Y
+        Using LocalPrint As New LocalPrintServer
+            Using Queue As PrintQueue = GetForwardPrintQueue(LocalPrint, PrinterName)
+                ' This returns the vertical resolution of the default print ticket. The queue is
+                ' disposed on return.
+                Return Queue.DefaultPrintTicket.PageResolution.Y
+            End Using
         End Using
 
     End Function
@@ -653,9 +653,9 @@ Partial Public Class frmMain
                 Try
                     File.Delete(DocumentsInBuffer(0).FullPath)
                 Catch ex As Exception
-                    ' Only a lock failure with this English message text is ignored. Any other
+                    ' Only a lock failure (sharing or lock violation) is ignored. Any other
                     ' error is rethrown as a new Exception that carries just the message.
-                    If ex.Message.StartsWith("The process cannot access the file") Then
+                    If ex.Message.StartsWith("The process cannot access the file") OrElse (TypeOf ex Is IOException AndAlso ((Marshal.GetHRForException(ex) And &HFFFF) = 32 OrElse (Marshal.GetHRForException(ex) And &HFFFF) = 33)) Then
 
                     Else
                         Throw New Exception(ex.Message)
