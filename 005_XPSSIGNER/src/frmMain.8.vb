@@ -58,10 +58,9 @@ Partial Public Class frmMain
                 'StyleSimulations   FontRenderingEmSize  FontUri                                                  Fill
                 'ItalicSimulation" "11"                  "/Documents/1/Resources/Fonts/54AC85D2-706A-47DA-9068-7D399BCF88B0.odttf" "#FF000000"
                 xx.Add(New XAttribute("UnicodeString", l.UnicodeString))
-                ' Dots become commas before the Double conversion, which follows the current
-                ' culture. With a comma-decimal culture, "177.5843" with Distance 19 gives
-                ' 158.5843.
-                xx.Add(New XAttribute("OriginY", CType(l.OriginY.Replace(".", ","), Double) - Distance))
+                ' The Double conversion uses the invariant culture, as XPS does. "177.5843" with
+                ' Distance 19 gives 158.5843.
+                xx.Add(New XAttribute("OriginY", Double.Parse(l.OriginY, System.Globalization.CultureInfo.InvariantCulture) - Distance))
                 xx.Add(New XAttribute("OriginX", l.OriginX))
                 xx.Add(New XAttribute("StyleSimulations", l.StyleSim))
                 xx.Add(New XAttribute("FontRenderingEmSize", l.FontRenderingEmSize))
@@ -355,8 +354,11 @@ Partial Public Class frmMain
         PagePkg = XpsPackage.GetPart(PageUri)
         'The page part stream contains the Xml data 
         'To access the data use an xml reader
-        XRead = XmlReader.Create(PagePkg.GetStream())
-        XDoc = XDocument.Load(XRead)
+        Using PageStream As Stream = PagePkg.GetStream()
+            XRead = XmlReader.Create(PageStream)
+            XDoc = XDocument.Load(XRead)
+            XRead.Close()
+        End Using
     End Sub
     Private Function GetOrigin(ByVal Str As String, Attribute As String) As String
 
