@@ -22,6 +22,7 @@ Module I_EMAIL
                              Optional ByVal OutputParse As FieldName = Nothing) As Boolean
 
         Dim UserState As New MailMsg
+        Dim client As SmtpClient = Nothing
 
         Try
 
@@ -51,7 +52,7 @@ Module I_EMAIL
             End If
 
 
-            Dim client As New SmtpClient()
+            client = New SmtpClient()
             If SmtpIP = "" Then
                 client.Host = My.Settings.txtSmtpIP
             Else
@@ -76,6 +77,8 @@ Module I_EMAIL
 
         Catch ex As Exception
             OutputMessage = Err.Description
+            UserState.Dispose()
+            If client IsNot Nothing Then client.Dispose()
             Return False
 
         Finally
@@ -93,6 +96,7 @@ Module I_EMAIL
         'Get the Mail User State into a local object. 
         Dim eFile As String = ""
         Dim mailMsg As MailMsg = CType(e.UserState, MailMsg)
+        Try
         Dim subject As String = mailMsg.Subject
 
 
@@ -125,6 +129,10 @@ Module I_EMAIL
             End Select
         Next
 
+        Finally
+            mailMsg.Dispose()
+            CType(sender, SmtpClient).Dispose()
+        End Try
     End Sub
 
     Public Class MailMsg
