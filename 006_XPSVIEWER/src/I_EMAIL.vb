@@ -44,7 +44,7 @@ Module I_EMAIL
                 End If
             End If
 
-            Dim smtp As SmtpClient = New SmtpClient
+            Using smtp As SmtpClient = New SmtpClient
 
             If SmtpIP = "" Then
                 smtp.Host = My.Settings.txtSmtpIP
@@ -63,6 +63,7 @@ Module I_EMAIL
             smtp.Credentials = cred
 
             smtp.Send(mail)
+            End Using
 
             OutputMessage = ""
 
