@@ -31,12 +31,13 @@ Friend Module I_FILE
                 File.Delete(Path)
             End If
         End If
-        Dim fs As FileStream = File.Create(Path)
+        Using fs As FileStream = File.Create(Path)
 
-        ' Add text to the file
-        AddText(fs, TextToWrite, Codepage)
+            ' Add text to the file
+            AddText(fs, TextToWrite, Codepage)
 
-        fs.Close()
+            fs.Close()
+        End Using
     End Sub
 
     ''' <summary>
