@@ -77,8 +77,8 @@ Module I_OLE
             ' Nothing.
             Return Cmd.ExecuteScalar
         Catch ex As Exception
-            ' Errors are swallowed without any message.
-            Return Nothing
+            ' Errors are passed on to the caller after the connection is closed.
+            Throw
         Finally
             frmMain.Conn.Close()
         End Try
@@ -95,13 +95,16 @@ Module I_OLE
         With Connection
             OleDb = New OleDbCommand(TableName, Connection)
             OleDb.CommandType = CommandType.TableDirect
+            Dim SchemaData As DataTable = Nothing
             .Open()
-            OleDr = OleDb.ExecuteReader(CommandBehavior.SchemaOnly)
+            Try
+                OleDr = OleDb.ExecuteReader(CommandBehavior.SchemaOnly)
 
-            Dim SchemaData As DataTable = OleDr.GetSchemaTable()
-
-            OleDr.Close()
-            .Close()
+                SchemaData = OleDr.GetSchemaTable()
+            Finally
+                If OleDr IsNot Nothing Then OleDr.Close()
+                .Close()
+            End Try
 
 
             Dim SchemaTable As DataTable
