@@ -8,11 +8,12 @@ Module PdfModule
     ''' </summary>
     Public Function PrintPDF(FileName As String, PrinterName As String)
         Try
-            Dim ep As New PdfDocumentProcessor
-            ep.LoadDocument(FileName)
-            Dim ps As New PrinterSettings
-            ps.PrinterName = PrinterName
-            ep.Print(ps)
+            Using ep As New PdfDocumentProcessor
+                ep.LoadDocument(FileName)
+                Dim ps As New PrinterSettings
+                ps.PrinterName = PrinterName
+                ep.Print(ps)
+            End Using
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error printing PDF file", MessageBoxButtons.OK, MessageBoxIcon.Error)
