@@ -34,13 +34,16 @@ Public Class PrintXps
         Dim queuesOnLocalComputer As New PrintQueueCollection
         queuesOnLocalComputer = LocalPServer.GetPrintQueues(enumerationFlags)
 
+        Dim found As PrintQueue = Nothing
         For i = 0 To queuesOnLocalComputer.Count - 1
             ' The match is an exact, case-sensitive string comparison.
-            If (SelectedPrinter = queuesOnLocalComputer(i).FullName) Then
-                Return queuesOnLocalComputer(i)
+            If found Is Nothing AndAlso (SelectedPrinter = queuesOnLocalComputer(i).FullName) Then
+                found = queuesOnLocalComputer(i)
+            Else
+                queuesOnLocalComputer(i).Dispose()
             End If
         Next
-        Return Nothing
+        Return found
     End Function
 
     Public Sub PrintXPS()
@@ -52,8 +55,8 @@ Public Class PrintXps
             xpsPrintJob = defaultPrintQueue.AddJob(JobName, Document, False)
             RaiseEvent PrintComplete()
         Catch ex As System.Printing.PrintJobException
-            ' PrintJobException carries the useful message in its InnerException.
-            MessageBox.Show(JobName & ": Παρουσιάστηκε σφάλμα κατά την εκτύπωση" & vbCrLf & ex.InnerException.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            ' PrintJobException usually carries the useful message in its InnerException, when present.
+            MessageBox.Show(JobName & ": Παρουσιάστηκε σφάλμα κατά την εκτύπωση" & vbCrLf & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ex.Message), "", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Catch ex As Exception
             MessageBox.Show(JobName & ": Παρουσιάστηκε σφάλμα κατά την εκτύπωση" & vbCrLf & ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
@@ -80,6 +83,8 @@ Public Class PrintXps
             If Not Document.Contains("preview") Then
 
             End If
+            If defaultPrintQueue IsNot Nothing Then defaultPrintQueue.Dispose()
+            LocalPServer.Dispose()
             Me.Finalize()
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "", MessageBoxButtons.OK, MessageBoxIcon.Warning)
