@@ -5,8 +5,7 @@ Module RePrint
     ''' </summary>
     Public Sub ReadFileBack(ByVal sFilePath As String, ByVal sSearchString As String)
 
-        Dim oFileStream As System.IO.Stream
-        oFileStream = System.IO.File.OpenRead(sFilePath)
+        Using oFileStream As System.IO.Stream = System.IO.File.OpenRead(sFilePath)
         oFileStream.Seek(0, System.IO.SeekOrigin.End)
 
         Dim iBufferSize As Integer = 41000
@@ -37,5 +36,6 @@ Module RePrint
             Next
             sTemp = arrLine(0)
         Loop
+        End Using
     End Sub
 End Module
