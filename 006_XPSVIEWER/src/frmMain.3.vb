@@ -20,6 +20,7 @@ Partial Public Class frmMain
     Private Const SPL_Extension As String = ".SPL"
     Private Const PDF_Extension As String = ".pdf"
     Private Const TXT_Extention As String = ".txt"
+    Private LastXpsDocument As Object
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -115,6 +116,7 @@ Partial Public Class frmMain
     ''' processed. The result is whatever EMFDataString holds afterwards.
     ''' </summary>
     Private Function GetEMFData(ByVal Filename As String, ByVal data As String)
+        RemoveHandler emem.DataForSign, AddressOf EMFData
         AddHandler emem.DataForSign, AddressOf EMFData
         emem.ProcessSPL(Filename, Filez.SelSig.PrinterNameEMF, Filez.SelSig.PrinterNameEMF, False)
         Return EMFDataString
@@ -162,6 +164,8 @@ Partial Public Class frmMain
         Try
             Dim doc As System.Windows.Xps.Packaging.XpsDocument = New System.Windows.Xps.Packaging.XpsDocument(UnSignedDoc, IO.FileAccess.Read)
             UserControl12.DocumentViewer1.Document = doc.GetFixedDocumentSequence()
+            If LastXpsDocument IsNot Nothing Then LastXpsDocument.Close()
+            LastXpsDocument = doc
             btnReprint.Enabled = True
         Catch ex As FileNotFoundException
             ' A missing file also disables zipping, since there is nothing to attach.
@@ -176,7 +180,7 @@ Partial Public Class frmMain
         Catch ex1 As FileFormatException
             btnReprint.Enabled = False
             UserControl12.DocumentViewer1.Document = Nothing
-            XtraMessageBox.Show(ex1.Message & vbCrLf & My.Settings.txtSpoolPath & "\" & UnSignedDoc & XPS_Extension, Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            XtraMessageBox.Show(ex1.Message & vbCrLf & UnSignedDoc, Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Catch ex0 As Exception
             btnReprint.Enabled = False
             XtraMessageBox.Show(Err.Description, Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
