@@ -107,13 +107,13 @@ Partial Public Class frmMain
                     ' One archive per document, holding the document and its two signature files
                     ' at the archive root.
                     Dim z As ZipFile = New ZipFile
+                    z.CompressionLevel = Ionic.Zlib.CompressionLevel.BestCompression
                     If Filez.SelectedDocs(i).FileName IsNot Nothing Then
 
                         z.AddFile(Filez.SelectedDocs(i).FileName, "")
                         z.AddFile(Filez.SelectedDocs(i).FileA, "")
                         z.AddFile(Filez.SelectedDocs(i).FileB, "")
                     End If
-                    z.CompressionLevel = Ionic.Zlib.CompressionLevel.BestCompression
 
                     z.Save(ATs(My.Settings.txtSpoolPath) & Filez.SelectedDocs(i).ZipName & ".zip")
                     ' The entry is renamed only after Save, since RenameFileInZip is given the
@@ -502,10 +502,6 @@ Partial Public Class frmMain
 
 
         MysGlyph.Append("<Glyphs ")
-        If Rollo And XDoc.ToString.Contains("<Canvas RenderTransform") Then
-            MysGlyph.Append("RenderTransform=" & C & GetRenderTransformOFLatestY() & C)
-        End If
-
         MysGlyph.Append("RenderTransform=" & C & GetRenderTransformOFLatestY() & C)
 
 
