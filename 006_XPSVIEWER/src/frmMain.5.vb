@@ -367,7 +367,7 @@ Partial Public Class frmMain
         ' We print the first part of the file
         ExecuteCommand("TYPE " & QuoteCommandArgument(P.Afile) & " > " & QuoteCommandArgument(Port), True)
         ' Now we print the signature appropriately split!
-        WriteTextFile(Application.StartupPath & "\tmp.txt", SplitSignature(P.BFile, cmbSignatureLines.Text))
+        WriteTextFile(Application.StartupPath & "\tmp.txt", SplitSignature(I_FILE.ReadFile(P.BFile, 1253), cmbSignatureLines.Text))
         ExecuteCommand("TYPE " & QuoteCommandArgument(Application.StartupPath & "\tmp.txt") & " > " & QuoteCommandArgument(Port), True)
         If File.Exists(Application.StartupPath & "\tmp.txt") Then
             File.Delete(Application.StartupPath & "\tmp.txt")
@@ -432,10 +432,13 @@ Partial Public Class frmMain
                 streamToPrint = New StreamReader(T_A, System.Text.Encoding.GetEncoding(1253))
 
                 Dim BufferString As String = streamToPrint.ReadToEnd
-                ' Both files pass through SplitSignature. With 2 or 4 lines each must hold at
+                streamToPrint.Close()
+                ' Only the signature file passes through SplitSignature. With 2 or 4 lines it must hold at
                 ' least 77 characters, or the split returns Nothing and printing stops with a
                 ' message.
-                BufferString = SplitSignature(BufferString, CInt(cmbSignatureLines.Text))
+                If t = 1 OrElse ByPassAlphaTxt = True Then
+                    BufferString = SplitSignature(BufferString, CInt(cmbSignatureLines.Text))
+                End If
                 ' pd_PrintPage reads the shared streamToPrint field, so it must point at the text
                 ' before Print is called.
                 streamToPrint = GetSR(BufferString)
@@ -458,8 +461,8 @@ Partial Public Class frmMain
         End Try
     End Sub
     Function GetSR(Input As String) As StreamReader
-        ' ASCII encoding turns every non-ASCII character, Greek included, into '?'.
-        Return New StreamReader(New MemoryStream(New ASCIIEncoding().GetBytes(Input)))
+        ' UTF-8 encoding keeps every character, Greek included.
+        Return New StreamReader(New MemoryStream(Encoding.UTF8.GetBytes(Input)), Encoding.UTF8)
     End Function
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
 
@@ -527,6 +530,7 @@ Partial Public Class frmMain
             If WaitForExit = True Then
                 Process.WaitForExit()
             End If
+            Process.Dispose()
             Return Res
         Catch ex As Exception
             ' A process that fails to start still returns an empty string, which callers read as
