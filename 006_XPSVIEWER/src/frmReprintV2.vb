@@ -32,6 +32,7 @@ Public Class frmReprintV2
 
                     AddHandler pd.PrintPage, AddressOf Me.pd_PrintPage
 
+                    PrintDialog1.Document = pd
                     Dim dialog As DialogResult = PrintDialog1.ShowDialog()
 
                     If dialog = DialogResult.OK Then
@@ -87,14 +88,17 @@ Public Class frmReprintV2
         Dim types As EnumeratedPrintQueueTypes() = New EnumeratedPrintQueueTypes() {EnumeratedPrintQueueTypes.Local, EnumeratedPrintQueueTypes.Connections}
 
         ' Create a local print server
-        Dim printServer As LocalPrintServer = New LocalPrintServer()
+        Using printServer As LocalPrintServer = New LocalPrintServer()
 
-        ' Seeded once from the system default queue when no printer has been stored yet.
-        If My.Settings.DefaultPrinter = "" Then
-            My.Settings.DefaultPrinter = printServer.DefaultPrintQueue.Name
-            My.Settings.Save()
-        End If
-        cmbSelectedPrinter.SelectedValue = My.Settings.DefaultPrinter
+            ' Seeded once from the system default queue when no printer has been stored yet.
+            If My.Settings.DefaultPrinter = "" Then
+                Using defaultQueue As PrintQueue = printServer.DefaultPrintQueue
+                    My.Settings.DefaultPrinter = defaultQueue.Name
+                End Using
+                My.Settings.Save()
+            End If
+        End Using
+        cmbSelectedPrinter.SelectedItem = My.Settings.DefaultPrinter
     End Sub
 
     Private Sub cmbSelectedPrinter_SelectedValueChanged(sender As System.Object, e As System.EventArgs) Handles cmbSelectedPrinter.SelectedValueChanged
@@ -106,7 +110,7 @@ Public Class frmReprintV2
         For i As Integer = 0 To Drawing.Printing.PrinterSettings.InstalledPrinters.Count - 1
             ' The match is case-sensitive.
             If Not System.Drawing.Printing.PrinterSettings.InstalledPrinters(i).Contains("MAT") Then
-                cmbSelectedPrinter.Items.Add(vbCrLf & System.Drawing.Printing.PrinterSettings.InstalledPrinters(i))
+                cmbSelectedPrinter.Items.Add(System.Drawing.Printing.PrinterSettings.InstalledPrinters(i))
             End If
         Next
     End Sub
