@@ -5,13 +5,13 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Selects the signing device the way ESDC.SignDocument does: proxy (type 3, the proxy serial),
-    ''' serial port (type 1, the last digit of the port name) or TCP (type 2). Idd is 0 for a plain
+    ''' serial port (type 1, the trailing digits of the port name) or TCP (type 2). Idd is 0 for a plain
     ''' select and IDD for the select that follows a licence check. Returns the device result: 0
     ''' selected, 6 the device asks for the licence, anything else an error, shown when
     ''' ShowMessages is set and device messages are on.
     ''' </summary>
     Private Function SelectDevice(ByVal Port As String, ByVal Proxy As Boolean, ByVal IpAddress As String, ByVal Serial As Boolean, ByVal ShowMessages As Boolean, ByVal Idd As Byte) As Short
-        Dim PortNumber As Byte = CByte(Val(Strings.Right(Strings.Trim(Port), 1)))
+        Dim PortNumber As Byte = CByte(Val(System.Text.RegularExpressions.Regex.Match(Strings.Trim(Port), "\d+$").Value))
         Dim Result As Short
         If Proxy Then
             Dim ProxySerial As String = "***********"
