@@ -21,8 +21,8 @@ Public Class EscToLaser
         End Using
     End Sub
 
-    Public Sub PrintPreview(ByVal PrinterName As String, ByVal data As Byte(), ByVal path As String, ByVal LoadEnglish As Boolean, ByVal cpgG As Integer, ByVal DocumentOnly As Boolean)
-        SetLanguage(LoadEnglish)
+    Public Sub PrintPreview(ByVal PrinterName As String, ByVal data As Byte(), ByVal path As String, ByVal LoadGreek As Boolean, ByVal cpgG As Integer, ByVal DocumentOnly As Boolean)
+        SetLanguage(LoadGreek)
         SetDataToPreview(PrinterName, data, path, cpgG)
         If Not DocumentOnly Then Show()
     End Sub

@@ -53,17 +53,17 @@ Public Class PrnPreview
     ''' <summary>
     ''' Only this constructor fills the font list and applies the labels.
     ''' </summary>
-    Public Sub New(ByVal LoadEnglish As Boolean)
+    Public Sub New(ByVal LoadGreek As Boolean)
         ' This call is required by the designer.
         InitializeComponent()
-        SetLanguage(LoadEnglish)
+        SetLanguage(LoadGreek)
         ' Add any initialization after InitializeComponent().
         For Each FontFamily As FontFamily In fontfamilies
             CmbFontFamily.Items.Add(FontFamily.Name)
         Next
     End Sub
-    Public Sub SetLanguage(ByVal LoadEnglish As Boolean)
-        If LoadEnglish = True Then
+    Public Sub SetLanguage(ByVal LoadGreek As Boolean)
+        If LoadGreek = True Then
             lblMagnification.Text = "Μεγέθυνση"
             lblPage.Text = "Σελίδα"
             grpText.Text = "Κείμενο"
