@@ -177,16 +177,16 @@ Point1:
                     O.vas_DocumentSequentialNr_13 = EE(5)
                     ' The amounts in the tax line use a dot and are read with the invariant
                     ' culture, so "12.50" reads as 12.5 whatever the current culture.
-                    O.Vat.KatharoA = Decimal.Parse(EE(6), Globalization.CultureInfo.InvariantCulture)
-                    O.Vat.KatharoB = Decimal.Parse(EE(7), Globalization.CultureInfo.InvariantCulture)
-                    O.Vat.KatharoC = Decimal.Parse(EE(8), Globalization.CultureInfo.InvariantCulture)
-                    O.Vat.KatharoD = Decimal.Parse(EE(9), Globalization.CultureInfo.InvariantCulture)
-                    O.Vat.KatharoE = Decimal.Parse(EE(10), Globalization.CultureInfo.InvariantCulture)
-                    O.Vat.FpaA = Decimal.Parse(EE(11), Globalization.CultureInfo.InvariantCulture)
-                    O.Vat.FpaB = Decimal.Parse(EE(12), Globalization.CultureInfo.InvariantCulture)
-                    O.Vat.FpaC = Decimal.Parse(EE(13), Globalization.CultureInfo.InvariantCulture)
-                    O.Vat.FpaD = Decimal.Parse(EE(14), Globalization.CultureInfo.InvariantCulture)
-                    O.GenikoSynoloForologikouStoixeiou = Decimal.Parse(EE(15), Globalization.CultureInfo.InvariantCulture)
+                    O.Vat.KatharoA = Decimal.Parse(EE(6), provider)
+                    O.Vat.KatharoB = Decimal.Parse(EE(7), provider)
+                    O.Vat.KatharoC = Decimal.Parse(EE(8), provider)
+                    O.Vat.KatharoD = Decimal.Parse(EE(9), provider)
+                    O.Vat.KatharoE = Decimal.Parse(EE(10), provider)
+                    O.Vat.FpaA = Decimal.Parse(EE(11), provider)
+                    O.Vat.FpaB = Decimal.Parse(EE(12), provider)
+                    O.Vat.FpaC = Decimal.Parse(EE(13), provider)
+                    O.Vat.FpaD = Decimal.Parse(EE(14), provider)
+                    O.GenikoSynoloForologikouStoixeiou = Decimal.Parse(EE(15), provider)
                     O.CurrencyCode = EE(16)
                 End If
 
@@ -245,13 +245,13 @@ Point1:
                 ' kept.
                 If O.InvoiceCode.Contains("#") And O.InvoiceCode.Contains("$") Then
                     O.ArithmosApallagis = O.InvoiceCode.Split("#")(1).Split("$")(0)
-                    O.PosoParakratisis = Decimal.Parse(O.InvoiceCode.Split("$")(1), Globalization.CultureInfo.InvariantCulture)
+                    O.PosoParakratisis = Decimal.Parse(O.InvoiceCode.Split("$")(1), provider)
                 ElseIf O.InvoiceCode.Contains("#") Then
                     O.ArithmosApallagis = O.InvoiceCode.Split("#")(1)
                     O.PosoParakratisis = 0
                 ElseIf O.InvoiceCode.Contains("$") Then
                     O.ArithmosApallagis = Nothing
-                    O.PosoParakratisis = Decimal.Parse(O.InvoiceCode.Split("$")(1), Globalization.CultureInfo.InvariantCulture)
+                    O.PosoParakratisis = Decimal.Parse(O.InvoiceCode.Split("$")(1), provider)
                 End If
                 If O.ArithmosApallagis Is Nothing Then O.ArithmosApallagis = ""
                 cmd.Parameters.Add("@ArithmosApallagis", OleDbType.VarChar).Value = O.ArithmosApallagis
