@@ -258,6 +258,14 @@ Module ESDC
     End Sub
 
     ''' <summary>
+    ''' The trailing digits of the port become the port number, e.g. "COM3" gives 3 and "COM12"
+    ''' gives 12. An empty port or a non-digit ending gives 0.
+    ''' </summary>
+    Public Function PortNumber(ByVal Port As String) As Integer
+        Return Val(System.Text.RegularExpressions.Regex.Match(Strings.Trim(Port), "\d+$").Value)
+    End Function
+
+    ''' <summary>
     ''' Returns the signature on success. It returns the error text on failure, which is empty
     ''' unless device messages are enabled, and "" when the customer is blacklisted.
     ''' </summary>
@@ -280,9 +288,7 @@ Module ESDC
         Dim VBinFile As String
         Dim TMPARR() As String
         Dim EL As String
-        ' The trailing digits of the port become the port number, e.g. "COM3" gives 3 and
-        ' "COM12" gives 12. An empty port or a non-digit ending gives 0.
-        PREV = Val(System.Text.RegularExpressions.Regex.Match(Strings.Trim(ESDPORT), "\d+$").Value)
+        PREV = PortNumber(ESDPORT)
         ' Releases any previously selected device before selecting again.
         j = CVB_FSL_ReleaseDevice()
 
@@ -558,7 +564,7 @@ lexit:
         Dim PREV As Integer
         Dim VBinFile As String
 
-        PREV = Val(System.Text.RegularExpressions.Regex.Match(Strings.Trim(ESDPORT), "\d+$").Value)
+        PREV = PortNumber(ESDPORT)
         VBinFile = file
 
 

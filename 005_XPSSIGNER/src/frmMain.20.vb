@@ -11,7 +11,7 @@ Partial Public Class frmMain
     ''' ShowMessages is set and device messages are on.
     ''' </summary>
     Private Function SelectDevice(ByVal Port As String, ByVal Proxy As Boolean, ByVal IpAddress As String, ByVal Serial As Boolean, ByVal ShowMessages As Boolean, ByVal Idd As Byte) As Short
-        Dim PortNumber As Byte = CByte(Val(System.Text.RegularExpressions.Regex.Match(Strings.Trim(Port), "\d+$").Value))
+        Dim PortNumber As Byte = CByte(ESDC.PortNumber(Port))
         Dim Result As Short
         If Proxy Then
             Dim ProxySerial As String = "***********"
