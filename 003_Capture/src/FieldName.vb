@@ -86,19 +86,19 @@ Public Class FieldName
 
     Public ana_TaxRegistryVATRegName_131 As String
     ''' <summary>
-    ''' This is an Integer, so the column is Number, not text.
+    ''' Text, as the other VAT numbers, so a leading zero is kept.
     ''' </summary>
-    Public ana_TaxRegistryVATVATNr_132 As Integer
+    Public ana_TaxRegistryVATVATNr_132 As String
     Public ana_TaxRegistryVATLocalTaxOfficeLocalTaxOfficeCode_134 As String
     Public ana_TaxRegistryMainActivityNameDescription_135 As String
 
     Public ent_TaxRegistryVATRegName_149 As String
-    Public ent_TaxRegistryVATVATNr_150 As Integer
+    Public ent_TaxRegistryVATVATNr_150 As String
     Public ent_TaxRegistryVATLocalTaxOfficeLocalTaxOfficeName_152 As String
     Public ent_TaxRegistryMainActivityNameDescription_153 As String
 
     Public apo_TaxRegistryVATRegName_166 As String
-    Public apo_TaxRegistryVATVATNr_167 As Integer
+    Public apo_TaxRegistryVATVATNr_167 As String
     Public apo_TaxRegistryVATLocalTaxOfficeLocalTaxOfficeName_169 As String
     Public apo_TaxRegistryMainActivityNameDescription_170 As String
 

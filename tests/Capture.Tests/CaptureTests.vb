@@ -27,7 +27,7 @@ Public Class CaptureTests
     ''' <summary>Line, column and length of each field a user marks, in the layout above.</summary>
     Private Shared ReadOnly Marks As New Dictionary(Of OC.EnumFields, Integer()) From {
         {OC.EnumFields.Keyword, Find(0, "ΤΙΜΟΛΟΓΙΟ")}, {OC.EnumFields.vas_DocumentSeriesNr_12, Find(0, "ΑΒ")},
-        {OC.EnumFields.vas_DocumentSequentialNr_13, Find(0, "1001")}, {OC.EnumFields.ago_TaxRegistryVATNumberDataVATNr_66, Find(1, "094014201")},
+        {OC.EnumFields.vas_DocumentSequentialNr_13, Find(0, "1001")}, {OC.EnumFields.ago_TaxRegistryVATNumberDataVATNr_66, Find(1, "094014201")}, {OC.EnumFields.ana_TaxRegistryVATNumberDataVATNr_132, Find(1, "094014201")},
         {OC.EnumFields.KartaSillogisApodeiksewn, Find(1, "00001234")}, {OC.EnumFields.ArithmosApallagis, Find(2, "ΑΠ77")},
         {OC.EnumFields.PosoParakratisis, Find(2, " 0,50")}, {OC.EnumFields.START_BLOCK, Find(3, "ΠΟΣ.")}, {OC.EnumFields.END_BLOCK, Find(6, "ΣΥΝΟΛΑ")},
         {OC.EnumFields.ItmQuantity, {4, 0, 4}}, {OC.EnumFields.ItmDescription, {4, 6, 18}}, {OC.EnumFields.ItmPrice, {4, 24, 7}},
@@ -153,6 +153,7 @@ Public Class CaptureTests
         End Using
         Assert.Equal("1002", Output.vas_DocumentSequentialNr_13)
         Assert.Equal("094014201", Output.ago_TaxRegistryVATVATNr_66)
+        Assert.Equal("094014201", Output.ana_TaxRegistryVATVATNr_132)
         Assert.Equal("161", Output.InvoiceCode)
         Assert.Equal({"ΚΑΦΕΣ ΦΙΛΤΡΟΥ", "ΓΑΛΑ"}, Output.DetailsList.Select(Function(D) D.ItmDescription))
         Assert.Equal(26D, Output.Vat.KatharoA)
