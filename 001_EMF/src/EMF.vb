@@ -237,6 +237,8 @@ Public Class EMF
         pd.DefaultPageSettings.PrinterResolution = prn.DefaultPageSettings.PrinterResolution
         pd.DefaultPageSettings.PrinterSettings = prn.DefaultPageSettings.PrinterSettings
         TrainingFl = Training
+        ' A new file starts with its keyword not yet found.
+        flKeyword = False
 
         If Not FilePath = "" Then
             EMFRecord = New EMFSpoolfileReader.EMFSpoolfileReader
@@ -268,8 +270,8 @@ Public Class EMF
                         ' last page.
                         SignaturePosition = frmatstr.ReturnedXX
                         ' When the keyword is in use and no page has matched it yet, 9999 is sent
-                        ' instead of the page index. flKeyword is only ever set True, so once one
-                        ' page has matched, every later page reports its own index.
+                        ' instead of the page index. Once one page of the file has matched, every
+                        ' later page reports its own index.
                         If SetKeyword Then
                             If flKeyword Then
                                 RaiseEvent DataForSign(strings(i), i)

@@ -37,6 +37,9 @@ Public Class EMFTests
         AddHandler emem.DataForSign, Sub(data, pos) got.Add(pos & ":" & data)
         emem.ProcessSPL(WriteSpl(), PdfQueue, PdfQueue, False)
         Assert.Equal({"9999:ΤΙΜΟΛΟΓΙΟ 001" & vbCrLf & "ΣΥΝΟΛΟ 12,40" & vbCrLf, "1:"}, got)
+        ' The next file starts again with the keyword not found.
+        emem.ProcessSPL(WriteSpl(), PdfQueue, PdfQueue, False)
+        Assert.Equal("9999:ΤΙΜΟΛΟΓΙΟ 001" & vbCrLf & "ΣΥΝΟΛΟ 12,40" & vbCrLf, got(2))
     End Sub
 
     <Fact>
