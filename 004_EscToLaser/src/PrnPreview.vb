@@ -127,7 +127,7 @@ Public Class PrnPreview
         ' This counts page breaks per line. Every position of a line ending in LF is tested
         ' against every code, and each "np" occurrence adds a page. The bytes of that line have
         ' already gone into StrBuild(TotPages), so the break line ends the old page and the next
-        ' byte starts the new one. StrBuild has slots 0 to 100.
+        ' byte starts the new one. StrBuild starts with slots 0 to 100 and grows with the pages.
         TotPages = 0
         Array.Clear(StrBuild, 0, StrBuild.Length)
         Dim ncntrls As Integer = UBound(ControlString, 1) 'Έλεγχος με ακρίβεια στα προωθητικά
@@ -142,6 +142,7 @@ Public Class PrnPreview
                         If sss = ControlString(j).Codex Then
                             If LCase(ControlString(j).Action) = "np" Then
                                 TotPages += 1
+                                If TotPages > UBound(StrBuild) Then ReDim Preserve StrBuild(TotPages)
                             End If
                         End If
                     Next
@@ -193,6 +194,7 @@ Public Class PrnPreview
                         If sss = ControlString(j).Codex Then
                             If LCase(ControlString(j).Action) = "np" Then
                                 TotPages += 1
+                                If TotPages > UBound(StrBuild) Then ReDim Preserve StrBuild(TotPages)
                             End If
                         End If
                     Next

@@ -25,6 +25,16 @@ Public Class EscToLaserTests
     End Sub
 
     <Fact>
+    Public Sub APreviewOfMoreThanAHundredPagesHoldsThemAll()
+        Dim escLaser As New EscToLaser.EscToLaser()
+        escLaser.PrintPreview(PdfQueue, Encoding.GetEncoding(1253).GetBytes(String.Concat(Enumerable.Repeat(Page1, 120)) & Page2), StartupPath, True, -1, True)
+        Dim preview As New System.Drawing.Printing.PreviewPrintController()
+        escLaser.Document.PrintController = preview
+        escLaser.Document.Print()
+        Assert.Equal(121, preview.GetPreviewPageInfo().Length)
+    End Sub
+
+    <Fact>
     Public Sub PreviewOfDosGreekBytesTakesCodePage737()
         Dim text = PrintPreviewed(Encoding.GetEncoding(737).GetBytes(Page1), 1253)
         Assert.Contains("ΤΙΜΟΛΟΓΙΟ ΠΩΛΗΣΗΣ", text)
