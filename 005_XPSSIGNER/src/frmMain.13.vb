@@ -185,8 +185,8 @@ Partial Public Class frmMain
     Private Sub TextBox1_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         ' Typed characters are upper-cased, so descriptions are stored in upper case.
         e.KeyChar = Char.ToUpper(e.KeyChar)
-        If e.KeyChar = vbCr Then
-            ' Enter key pressed
+        If e.KeyChar = vbCr AndAlso btnAddNode.Enabled Then
+            ' Enter key pressed, where the button could be clicked
             btnAddNode_Click(Nothing, Nothing)
         End If
     End Sub
@@ -260,6 +260,8 @@ Partial Public Class frmMain
                         TreeView1.SelectedNode.Parent.Checked = False
                         ClearDoublePrinting(TreeView1.SelectedNode.Parent.Text)
                     End If
+                    ' Its list entry goes too, as with the delete button (ORIGINAL has none).
+                    PrintListTv1.RemoveAll(Function(P) P.Description = Copy_Original)
                     TreeView1.SelectedNode.Remove()
                     ' Removing ORIGINAL clears the stored default printer.
                     If Copy_Original = "ΠΡΩΤΟΤΥΠΟ" Or Copy_Original = "ORIGINAL" Then

@@ -163,12 +163,24 @@ Public Class HandlerTests
         Main.TreeView1.SelectedNode = Node(Main.TreeView1, Root, "PDF", "COPY A")
         Main.TextBox1.Text = "COPY B"
         Click(Main.btnAddNode)
+        ' Enter in the emptied box of the Save mode: the disabled button saves nothing.
+        Main.TreeView1.SelectedNode = Node(Main.TreeView1, Root, "PDF", "COPY B")
+        Main.TextBox1.Text = ""
+        Raise(Main.TextBox1, "OnKeyUp", New KeyEventArgs(Keys.Back))
+        TypeKeys(Main.TextBox1, vbCr)
         Assert.Equal("PDF;COPY B;True;False", String.Join("|", Main.PrintListTv1.Select(Function(P) P.PrinterName & ";" & P.Description & ";" & P.SignIt & ";" & P.DoublePrinting)))
         Main.TreeView1.SelectedNode = Node(Main.TreeView1, Root, "PDF")
         Click(Main.btnSetDefault)
         Assert.Equal("PDF", XPS_SIGNER.My.MySettings.Default.txtDefaultPrinter)
         Main.TreeView1.SelectedNode = Node(Main.TreeView1, Root, "PDF", "COPY B")
         Act(Sub() Click(Main.btnDeleteNode))
+        Assert.Empty(Main.PrintListTv1)
+        ' Adding a description that is there already removes it, from the list too.
+        For Each Attempt In {1, 2}
+            Main.TreeView1.SelectedNode = Node(Main.TreeView1, Root, "PDF")
+            Main.TextBox1.Text = "COPY C"
+            Click(Main.btnAddNode)
+        Next
         Assert.Empty(Main.PrintListTv1)
         Assert.Equal({"ΠΡΩΤΟΤΥΠΟ"}, Node(Main.TreeView1, Root, "PDF").Nodes.Cast(Of TreeNode).Select(Function(N) N.Text))
     End Sub
