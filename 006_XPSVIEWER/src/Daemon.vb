@@ -96,7 +96,7 @@ Public Class Daemon
                 ' FileName is rebuilt from the FileID into the spool path as the window does, e.g.
                 ' FileID 42 gives "Un42.xps" under the spool folder, "42.SPL" "Emf\Un42.SPL".
                 Temp.FileName = ATs(My.Settings.txtSpoolPath) & If(Temp.FileName.EndsWith(".SPL"), "Emf\", "") & "Un" & Temp.FileName & If(Temp.FileName.EndsWith(".SPL") Or Temp.FileName.EndsWith(".pdf"), "", ".xps")
-                Dim tmp As Selected = GetAbFiles(Temp.Ypografi, Temp.FileName)
+                Dim tmp As Selected = GetAbFiles(Temp.Ypografi, Temp.FileName, Dt.Rows(i)("Z").ToString)
 
                 ' A document is queued only when all three files exist. Rows left out keep Sent =
                 ' 0 and are tried again on the next run.

@@ -31,7 +31,7 @@ Friend Module Filez
     ' Path of B file
     ' X Path to D:\"SerialNumber"                (from settings)
 
-    Function GetAbFiles(Ypografi As String, FileName As String) As Selected
+    Function GetAbFiles(Ypografi As String, FileName As String, Z As String) As Selected
         ' The dated folder is searched first. The Z folder is tried only when the dated folder
         ' does not exist, not when it holds no match.
         Dim TheSelFile As New Selected
@@ -40,12 +40,12 @@ Friend Module Filez
 
         Dim cPath As String = ATs(My.Settings.txtYpografes) & ATs(SplitData.SerialNumber) & ATs(GetDatePart(SplitData))
 
-        ' Stops Integer.Parse throwing on an empty Z. This writes back into the shared SelSig. A
+        ' Z is the document's own row's. Stops Integer.Parse throwing on an empty Z. A
         ' non-numeric Z still throws.
-        If SelSig.Z = "" Then SelSig.Z = "0"
+        If Z = "" Then Z = "0"
 
         ' Z "7" gives the folder suffix "Z-0007".
-        Dim cDiskPath = ATs(My.Settings.txtYpografes) & ATs(SplitData.SerialNumber) & "Z-" & Integer.Parse(SelSig.Z).ToString("0000")
+        Dim cDiskPath = ATs(My.Settings.txtYpografes) & ATs(SplitData.SerialNumber) & "Z-" & Integer.Parse(Z).ToString("0000")
         ' Collapses a doubled dash produced by joining the parts.
         cDiskPath = cDiskPath.Replace("--", "-")
 

@@ -342,16 +342,16 @@ Partial Public Class frmMain
                 SignDocName.Ypografi = DataRows(i)("Sign").ToString
                 If DataRows(i)("FileID").EndsWith(SPL_Extension) Then
                     SignDocName.FileName = ATs(My.Settings.txtSpoolPath) & "Emf\" & "Un" & DataRows(i)("FileID").ToString
-                    SelectedDocs.Add(GetAbFiles(SignDocName.Ypografi, SignDocName.FileName))
+                    SelectedDocs.Add(GetAbFiles(SignDocName.Ypografi, SignDocName.FileName, DataRows(i)("Z").ToString))
                 ElseIf DataRows(i)("FileID").EndsWith(PDF_Extension) Then
                     SignDocName.FileName = ATs(My.Settings.txtSpoolPath) & "Un" & DataRows(i)("FileID").ToString
-                    SelectedDocs.Add(GetAbFiles(SignDocName.Ypografi, SignDocName.FileName))
+                    SelectedDocs.Add(GetAbFiles(SignDocName.Ypografi, SignDocName.FileName, DataRows(i)("Z").ToString))
                 ElseIf DataRows(i)("FileID").EndsWith(TXT_Extention) Then
                     SignDocName.FileName = DataRows(i)("FileID")
                     SelectedDocs.Add(New Selected With {.FileA = SignDocName.FileName, .Ypografi = SignDocName.Ypografi})
                 Else
                     SignDocName.FileName = ATs(My.Settings.txtSpoolPath) & "Un" & DataRows(i)("FileID").ToString & XPS_Extension
-                    SelectedDocs.Add(GetAbFiles(SignDocName.Ypografi, SignDocName.FileName))
+                    SelectedDocs.Add(GetAbFiles(SignDocName.Ypografi, SignDocName.FileName, DataRows(i)("Z").ToString))
                 End If
             End If
 
