@@ -94,16 +94,6 @@ Public Class frmSettings
         ' runs, so they persist even when a check then stops the save.
         SaveEmailSettings()
 
-        ' These values enter My.Settings before validation. A failed check leaves them changed in
-        ' memory, and the next Save writes them.
-        My.Settings.txtYpografes = txtYpografes.Text
-        My.Settings.txtSpoolPath = txtSpoolPath.Text
-        My.Settings.txtSaveToDirectory = txtSaveToDirectory.Text
-        ' The selected indices are stored, not the item values. Reordering the radio items changes
-        ' the meaning of saved settings.
-        My.Settings.rdApostoliSelectedIndex = rdApostoli.SelectedIndex
-        My.Settings.rdTroposSelectedIndex = rdTropos.SelectedIndex
-        My.Settings.txtSentTo = txtSentTo.Text
         If txtYpografes.Text.Length = 0 Then
             txtYpografes.Focus()
             If frmMain.IsGreekLanguage Then
@@ -154,8 +144,16 @@ Public Class frmSettings
             Exit Sub
         End If
 
-        ' The database folder is the only path stored after every check passes. When a check
-        ' fails, its previous value stays.
+        ' The paths and the sending choice are stored only after every check passes. When a
+        ' check fails, their previous values stay.
+        My.Settings.txtYpografes = txtYpografes.Text
+        My.Settings.txtSpoolPath = txtSpoolPath.Text
+        My.Settings.txtSaveToDirectory = txtSaveToDirectory.Text
+        ' The selected indices are stored, not the item values. Reordering the radio items changes
+        ' the meaning of saved settings.
+        My.Settings.rdApostoliSelectedIndex = rdApostoli.SelectedIndex
+        My.Settings.rdTroposSelectedIndex = rdTropos.SelectedIndex
+        My.Settings.txtSentTo = txtSentTo.Text
         My.Settings.txtDBpath = txtDBPath.EditValue
 
         ' The Jet 4.0 OLE DB provider is available only to 32-bit processes.

@@ -151,6 +151,12 @@ Public Class XPSVIEWERTests
             Dim Mails = "/home/xpsmail/Maildir/new"
             WaitFor(Function() Directory.Exists(Mails) AndAlso Directory.GetFiles(Mails).Any(Function(f) File.GetLastWriteTime(f) >= Since AndAlso File.ReadAllText(f).Contains("From: viewer@localhost")))
             Assert.Contains(Directory.GetFiles(Mails), Function(f) File.GetLastWriteTime(f) >= Since AndAlso File.ReadAllText(f).Contains("Test email"))
+            ' Without the signatures folder the save stops, and nothing of the form is taken.
+            Dim Signatures = Dlg.Controls.Find("txtYpografes", True).Single()
+            Signatures.Text = ""
+            Answering(Main, Sub() Find(Of Button)(Dlg, "btnSave").PerformClick())
+            Assert.Equal({Dir & "/esd/", "0"}, {Settings("txtYpografes"), CStr(Settings("rdApostoliSelectedIndex"))})
+            Signatures.Text = Dir & "/esd/"
             Find(Of Button)(Dlg, "btnSave").PerformClick()
         End Using
         Settings.Reload()
@@ -185,6 +191,21 @@ Public Class XPSVIEWERTests
             Assert.Equal({Sign.Substring(0, 40) & ".xps", Serial}, {Zip.Entries(0).FileName, Zip.Entries(1).FileName.Substring(0, 11)})
         End Using
         Assert.NotEqual(0, CInt(Sql("SELECT Sent FROM SignData")))
+    End Sub
+
+    <Fact>
+    Public Sub TheDaemonFindsTheSignatureFilesInTheZFolderOfTheirOwnRow()
+        Dim Day = Directory.GetDirectories(Path.Combine(Dir, "esd", Serial)).Single()
+        Directory.Move(Day, Path.Combine(Dir, "esd", Serial, "Z-0007"))
+        Sql("UPDATE SignData SET Z = '7'")
+        Settings("rdApostoliSelectedIndex") = 3
+        Settings("rdTroposSelectedIndex") = 1
+        Using Main = Open()
+            WaitFor(Function() CInt(Sql("SELECT Sent FROM SignData")) <> 0)
+            Main.Close()
+        End Using
+        Settings("rdApostoliSelectedIndex") = 0
+        Assert.Single(Directory.GetFiles(Path.Combine(Dir, "save")))
     End Sub
 
     <Fact>
