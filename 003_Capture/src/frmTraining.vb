@@ -175,6 +175,7 @@ Public Class frmTraining : Implements System.Collections.IEnumerable
         Me._FileName = FileName
         _chkCheckCustomerVat = chkCheckCustomerVat
         _isRollo = IsRollo
+        chkFirstLine.Checked = ReadFromStream
         btnSave.Text = IIf(_Language = Language.Greek, "Αποθήκευση", "Save")
         lblDetailsLength.Text = IIf(_Language = Language.Greek, "Ελάχιστοι χαρακτήρες γραμμών πωλήσεων", "Minimum characters")
         txtRich.Text = Input
@@ -553,6 +554,10 @@ Public Class frmTraining : Implements System.Collections.IEnumerable
                             I.DocProperties._Invoice = TmpSender.InvoiceType
                             I.Img = My.Resources.ok
                             I.DocProperties._Invoice.Img = My.Resources.ok
+                            ' Copied to entry 0 as the wizard's picker does; Save names the
+                            ' template by its Code.
+                            _ListRequired(0).DocProperties._Invoice.Code = TmpSender.InvoiceType.Code
+                            _ListRequired(0).DocProperties._Invoice.Prosimo = TmpSender.InvoiceType.Prosimo
                             Exit For
                         End If
                     Next
@@ -844,11 +849,11 @@ Public Class frmTraining : Implements System.Collections.IEnumerable
         start = txtRich.SelectionStart
         startLine = txtRich.GetLineFromCharIndex(start)
         startPos = txtRich.GetPositionFromCharIndex(start)
-        ' Column of the selection start. The point at X = 0 on the same line gives the line's
-        ' first character, so a selection starting at 127 on a line that begins at 120 gives 7.
-        ' WordWrap is off, so a visual line is a text line.
+        ' Column of the selection start, counted from the line's first character (not the first
+        ' visible one when the box is scrolled), so a selection starting at 127 on a line that
+        ' begins at 120 gives 7. WordWrap is off, so a visual line is a text line.
         startPos.X = 0
-        startOS = start - txtRich.GetCharIndexFromPosition(startPos)
+        startOS = start - txtRich.GetFirstCharIndexFromLine(startLine)
         Return startOS
     End Function
 
@@ -969,7 +974,10 @@ Public Class frmTraining : Implements System.Collections.IEnumerable
                 If EachLine(N).Contains(ENDBLOCK_OC.Properties.SelectedText) Then
                     ENDBLOCK_OC.Properties.Row = N + 1
                     ENDBLOCK_OC.Properties.RowEnd = N + 1
-                    ENDBLOCK_OC.Properties.SelectionStart = txtRich.Text.IndexOf(ENDBLOCK_OC.Properties.SelectedText, STARTBLOCK_SEL_START + EachLine(N).Length)
+                    ' Searched from the start of line N (WordWrap is off, so a visual line is a
+                    ' text line).
+                    ENDBLOCK_OC.Properties.SelectionStart = txtRich.Text.IndexOf(ENDBLOCK_OC.Properties.SelectedText, txtRich.GetFirstCharIndexFromLine(N))
+                    ENDBLOCK_OC.Properties.SelectionEnd = ENDBLOCK_OC.Properties.SelectionStart + ENDBLOCK_OC.Properties.SelectionLength
                     Exit For
                 End If
             End If
@@ -1016,7 +1024,7 @@ Public Class frmTraining : Implements System.Collections.IEnumerable
                 If C.DebugOutput Is Nothing Then Exit Sub
                 txtOut.Text = C.DebugOutput
                 ' Setting these controls fires their change handlers, which update
-                ' _MinimumDetailsLength and _VatIncluded. The chkFirstLine handler also resets
+                ' _MinimumDetailsLength and _VatIncluded. The chkFirstLine handler also sets
                 ' _ReadFromStream and, when checked, turns the wizard off. A value outside the
                 ' NumericUpDown range throws, and the Catch below shows it.
                 spDetailsLength.Value = C.DocProperties._MinimumDetailsLength
@@ -1217,8 +1225,7 @@ Public Class frmTraining : Implements System.Collections.IEnumerable
     End Sub
 
     Private Sub chkFirstLine_CheckedChanged(sender As Object, e As EventArgs) Handles chkFirstLine.CheckedChanged
-        ' _ReadFromStream is reset on every change, whether the box is checked or not.
-        _ReadFromStream = False
+        _ReadFromStream = chkFirstLine.Checked
         spDetailsLength.Enabled = Not chkFirstLine.Checked
         lblDetailsLength.Enabled = Not chkFirstLine.Checked
         chkVatIncluded.Enabled = Not chkFirstLine.Checked
