@@ -479,8 +479,8 @@ Public Class Parser
 
             End If
         Catch ex As Exception
-            ' Output keeps whatever was filled before the exception, and DoNotUpload is left as it
-            ' was.
+            ' Output keeps whatever was filled before the exception, so it is not uploaded.
+            DoNotUpload = True
             MessageBox.Show(ex.Message, "Parser", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
 
