@@ -9,7 +9,7 @@ Public Class Training
 
     Public Sub New(ByVal TyposPar As String, ByVal ArithmosPar As String, ByVal Hmerominia As Integer, ByVal Start As String, ByVal StartIdx As Integer, ByVal PositionIdxStart As Integer, ByVal RepeatEvery As Integer, ByVal [Stop] As String, ByVal StopIdx As Integer,
                    ByVal CustomerName As String, ByVal CustomerVat As String, ByVal PositionIdxPriceLength As Integer, ByVal SplitChar As String, ByVal IsVATBlock As Boolean, ByVal VATBlockIdx As String, ByVal InvIncludesVAT As Boolean, ByVal SalesTaxRate As Double, ByVal PureVAT As Boolean,
-                   ByVal chkParseRight As Boolean, ByVal cmbVatRate As Boolean, ByVal INV_SelLength As Integer, ByVal INV_SelectedText As String)
+                   ByVal chkParseRight As Boolean, ByVal cmbVatRate As String, ByVal INV_SelLength As Integer, ByVal INV_SelectedText As String)
 
         _TyposPar = TyposPar
         _ArithmosPar = ArithmosPar
@@ -33,7 +33,7 @@ Public Class Training
         _PureVAT = PureVAT
 
         _chkParseRight = chkParseRight
-        _cmbVatRate = CStr(cmbVatRate)
+        _cmbVatRate = cmbVatRate
 
         _INV_SelLength = INV_SelLength
         _INV_SelectedText = INV_SelectedText

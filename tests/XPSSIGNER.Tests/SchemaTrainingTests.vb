@@ -146,6 +146,10 @@ Public Class SchemaTrainingTests
             Assert.Equal(0.26, T.VatBAmount, 2)
             Assert.Null(CallMain(Main, "Extra", "ΤΙΜΟΛΟΓΙΟ 7", False))
         End Using
+        ' A rule built whole, read from the right: the amount after Start goes to its rate's slot.
+        Dim Rule As New Training("", "", 0, "ΦΠΑ Γ", 0, 0, 0, "ΣΥΝΟΛΟ", 0, "", "", 0, " ", False, "", True, 0, False, True, "VAT C", 0, "") With {.TyposParIdx = "0-8"}
+        Rule = Training.ExportValues("ΑΠΟΔΕΙΞΗ" & vbLf & "ΦΠΑ Γ 2,40" & vbLf & "ΣΥΝΟΛΟ 12,40", Rule)
+        Assert.Equal({2.4, 12.4}, {Rule.VatCAmount, Rule.Synolo})
     End Sub
 
     ''' <summary>
