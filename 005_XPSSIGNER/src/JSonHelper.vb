@@ -70,7 +70,8 @@ Public Class JSonHelper
         Dim Serializer As New DataContractJsonSerializer(GetType(T))
 
         '' Create an in-memory stream that will be read by the deserializer, and populate it with the JSON string.
-        Using m As New MemoryStream(Encoding.GetEncoding(Codepage).GetBytes(jsonString))
+        '' The deserializer reads UTF-8, the encoding JsonSerializer's text came from.
+        Using m As New MemoryStream(Encoding.UTF8.GetBytes(jsonString))
             '' Deserialize the stream content and save the object instance.
             Dim obj As T = DirectCast(Serializer.ReadObject(m), T)
             Return obj

@@ -165,6 +165,7 @@ Public Class SendingTests
         Assert.Contains("DocAmount01=100.00", Record)
         Assert.Contains("DocVatAmount01=24.00", Record)
         Assert.Contains("ΠΕΛΑΤΗΣ ΑΕ", File.ReadAllText(Path.Combine(Sent(0), "INV_EFILE.js")))
+        Assert.Equal("ΠΕΛΑΤΗΣ ΑΕ", JSonHelper.JsonDeserialize(Of Capture.FieldName)(O.TJson, JSonHelper.Codepage.Windows1253).ago_TaxRegistryVATRegName_60)
     End Sub
 
     <Fact>
