@@ -167,11 +167,9 @@ Public Class Rs232MAT
     End Function
 
     ''' <summary>
-    ''' Under RequestToSend each character waits for CTS with no time limit. After 2000 spins in one
-    ''' wait, c becomes False and the remaining characters are not written, though the CTS wait
-    ''' still runs. The counter then cycles between 2005 and 5000, so it does not hit 2000 again
-    ''' until CTS resets it. Any exception sleeps 1 s and returns False, possibly after a partial
-    ''' write.
+    ''' Under RequestToSend each character waits for CTS. After 2000 spins in one wait, c becomes
+    ''' False, the wait ends and the remaining characters are not written, so False is returned.
+    ''' Any exception sleeps 1 s and returns False, possibly after a partial write.
     ''' </summary>
     Public Function SendData(ByVal s As String) As Boolean
         Dim i As Integer
@@ -193,6 +191,7 @@ Public Class Rs232MAT
                         End If
                         If (MessFL = 2000) Then
                             c = False
+                            Exit Do
                         End If
                     Loop While Not (m_Port.CtsHolding())
                     If (MessFL <> 0) Then
@@ -236,6 +235,7 @@ Public Class Rs232MAT
                         End If
                         If (MessFL1 = 2000) Then
                             c = False
+                            Exit Do
                         End If
                     Loop While Not (m_Port.CtsHolding())
                     If (MessFL1 <> 0) Then
