@@ -330,20 +330,20 @@ Partial Public Class frmMain
     End Function
 
     Public Sub LoadXpsDocument()
-        Using XpsDocument As New XpsDocument(FilePath, FileAccess.ReadWrite)
+        ' Left open: the package and reader kept in the fields read from it in LoadPage.
+        Dim XpsDocument As New XpsDocument(FilePath, FileAccess.ReadWrite)
 
-            'Open the XPS document for reading the xml contents through xps API
-            'Use PackageStore to get a System.IO.Packaging.Package object for the XpsDocument
-            PackageUri = New Uri(FilePath, UriKind.Absolute)
-            XpsPackage = System.IO.Packaging.PackageStore.GetPackage(PackageUri)
+        'Open the XPS document for reading the xml contents through xps API
+        'Use PackageStore to get a System.IO.Packaging.Package object for the XpsDocument
+        PackageUri = New Uri(FilePath, UriKind.Absolute)
+        XpsPackage = System.IO.Packaging.PackageStore.GetPackage(PackageUri)
 
-            Ixps = XpsDocument.FixedDocumentSequenceReader
+        Ixps = XpsDocument.FixedDocumentSequenceReader
 
-            'Number of pages in XPSFile
-            PagesInXPSFile = Ixps.FixedDocuments(0).FixedPages.Count
+        'Number of pages in XPSFile
+        PagesInXPSFile = Ixps.FixedDocuments(0).FixedPages.Count
 
-            IReader = Ixps.FixedDocuments(0)
-        End Using
+        IReader = Ixps.FixedDocuments(0)
     End Sub
     Private Sub LoadPage(PageNumber As Integer)
         'Load XmlReader and XDocument objects
