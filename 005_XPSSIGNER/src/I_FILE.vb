@@ -24,8 +24,7 @@ Module I_FILE
     End Function
 
     ''' <summary>
-    ''' File.Create also truncates an existing file, so the content is replaced even when OverWrite
-    ''' is False.
+    ''' With OverWrite False the text is added to the end of an existing file.
     ''' </summary>
     Public Sub WriteFile(Path As String, TextToWrite As String, Codepage As Integer, OverWrite As Boolean)
 
@@ -34,7 +33,7 @@ Module I_FILE
 
         End If
 
-        Dim fs As FileStream = File.Create(Path)
+        Dim fs As New FileStream(Path, FileMode.Append)
 
         AddText(fs, TextToWrite, Codepage)
         fs.Close()

@@ -22,8 +22,7 @@ Friend Module I_FILE
     End Function
 
     ''' <summary>
-    ''' File.Create truncates an existing file anyway, so even with OverWrite False an existing file
-    ''' is replaced.
+    ''' With OverWrite False the text is added to the end of an existing file.
     ''' </summary>
     Sub WriteFile(Path As String, TextToWrite As String, Codepage As Integer, OverWrite As Boolean)
         If OverWrite = True Then
@@ -31,7 +30,7 @@ Friend Module I_FILE
                 File.Delete(Path)
             End If
         End If
-        Using fs As FileStream = File.Create(Path)
+        Using fs As New FileStream(Path, FileMode.Append)
 
             ' Add text to the file
             AddText(fs, TextToWrite, Codepage)
