@@ -24,9 +24,10 @@ Public Class PrintXps
     Public Sub New(ByVal JobN As String, ByVal Doc As String, ByVal Printer As String, chkLandscape As Boolean)
         JobName = JobN
         Document = Doc
-        ' Printer must equal a queue's FullName exactly. If it does not, Nothing comes back and
-        ' the orientation line that follows throws.
+        ' Printer must equal a queue's FullName exactly. If it does not, Nothing comes back, as
+        ' in the signer's PrintXPSClass, and PrintXPS reports the failed print.
         defaultPrintQueue = GetForwardPrintQueue(Printer)
+        If defaultPrintQueue Is Nothing Then Exit Sub
         If chkLandscape Then defaultPrintQueue.CurrentJobSettings.CurrentPrintTicket.PageOrientation = PageOrientation.Landscape Else defaultPrintQueue.CurrentJobSettings.CurrentPrintTicket.PageOrientation = PageOrientation.Portrait
     End Sub
 
