@@ -845,14 +845,12 @@ Public Class frmTraining : Implements System.Collections.IEnumerable
     End Sub
 
     Private Function GetSelectionOffset() As Integer
-        Dim start As Integer, startLine As Integer, startPos As Point, startOS As Integer
+        Dim start As Integer, startLine As Integer, startOS As Integer
         start = txtRich.SelectionStart
         startLine = txtRich.GetLineFromCharIndex(start)
-        startPos = txtRich.GetPositionFromCharIndex(start)
         ' Column of the selection start, counted from the line's first character (not the first
         ' visible one when the box is scrolled), so a selection starting at 127 on a line that
         ' begins at 120 gives 7. WordWrap is off, so a visual line is a text line.
-        startPos.X = 0
         startOS = start - txtRich.GetFirstCharIndexFromLine(startLine)
         Return startOS
     End Function
@@ -946,15 +944,15 @@ Public Class frmTraining : Implements System.Collections.IEnumerable
     End Sub
 
     Private Sub PaintTextbox()
-        Dim STARTBLOCK_IDX As Integer, STARTBLOCK_SEL_START As Integer
+        Dim STARTBLOCK_IDX As Integer
         For Each L As OC In _List
-            ' START_BLOCK must come before END_BLOCK in _List, because its row and end are
-            ' captured in this same pass and used to relocate the end block.
-            If L.Enu = OC.EnumFields.START_BLOCK Then STARTBLOCK_IDX = L.Properties.Row : STARTBLOCK_SEL_START = L.Properties.SelectionEnd
+            ' START_BLOCK must come before END_BLOCK in _List, because its row is captured in
+            ' this same pass and used to relocate the end block.
+            If L.Enu = OC.EnumFields.START_BLOCK Then STARTBLOCK_IDX = L.Properties.Row
             If L.Enu = OC.EnumFields.END_BLOCK Then
                 ' On roll paper the end-block row can vary, so its position is searched again in
                 ' this text before painting.
-                If _isRollo Then GetEndBlockForROLLO(txtRich.Text.Split(New Char() {ChrW(10)}), STARTBLOCK_IDX, STARTBLOCK_SEL_START, L)
+                If _isRollo Then GetEndBlockForROLLO(txtRich.Text.Split(New Char() {ChrW(10)}), STARTBLOCK_IDX, L)
             End If
             txtRich.Select(L.Properties.SelectionStart, L.Properties.SelectionLength)
             txtRich.SelectionBackColor = L.Clr
@@ -966,7 +964,7 @@ Public Class frmTraining : Implements System.Collections.IEnumerable
         txtRich.Select(0, 0)
     End Sub
 
-    Private Sub GetEndBlockForROLLO(EachLine As String(), STARTBLOCK_IDX As Integer, STARTBLOCK_SEL_START As Integer, ByRef ENDBLOCK_OC As OC)
+    Private Sub GetEndBlockForROLLO(EachLine As String(), STARTBLOCK_IDX As Integer, ByRef ENDBLOCK_OC As OC)
         For N As Integer = 0 To EachLine.Length - 1
             If N > STARTBLOCK_IDX Then
                 ' Takes the first line with an index above STARTBLOCK_IDX that contains the stored

@@ -186,9 +186,6 @@ Public Class Rs232MAT
                     Do
 
                         MessFL += 1
-                        If (MessFL >= 5000) Then
-                            MessFL = 2005
-                        End If
                         If (MessFL = 2000) Then
                             c = False
                             Exit Do
@@ -230,9 +227,6 @@ Public Class Rs232MAT
                 If (m_Port.Handshake = IO.Ports.Handshake.RequestToSend) Then
                     Do
                         MessFL1 += 1
-                        If (MessFL1 >= 5000) Then
-                            MessFL1 = 2005
-                        End If
                         If (MessFL1 = 2000) Then
                             c = False
                             Exit Do
