@@ -120,6 +120,16 @@ Public Class CaptureTests
         End If
     End Sub
 
+    ''' <summary>Opens the training window on Input as 005 does (SignDB.mdb in Dir, templates in Dir/Training), while Tick plays the user.</summary>
+    Private Shared Sub Train(Input As String, Dir As String, Tick As Action, Optional IsRollo As Boolean = False)
+        Using T As New Timer With {.Interval = 250}
+            AddHandler T.Tick, Sub() Tick()
+            T.Start()
+            Using Cap As New Global.Capture.Capture(Input, NewOutput(), Global.Capture.Capture.Language.Greek, Path.Combine(Dir, "Training"), True, Nothing, Dir, "Veri.spl", IsSynevan:=IsRollo)
+            End Using
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TrainingSavesTheTemplateAndCompletesThePendingTraining()
         Dim Dir As String = NewDir()
@@ -128,12 +138,7 @@ Public Class CaptureTests
         Sql(Dir, "CREATE TABLE PendingTraining (ID INTEGER PRIMARY KEY AUTOINCREMENT, Filename TEXT(250), TrainingFileCaptured INTEGER, TrainingCompleted YESNO, InvoiceName TEXT(250), TrainingCompletedDate DATETIME)",
             "INSERT INTO PendingTraining (FileName, TrainingFileCaptured, TrainingCompleted) VALUES ('Veri.spl','1','0')")
         Dim Template As String = Path.Combine(TrainingDir, "161.xml")
-        Using T As New Timer With {.Interval = 250}
-            AddHandler T.Tick, Sub() PlayUser(Template)
-            T.Start()
-            Using Cap As New Global.Capture.Capture(Doc, NewOutput(), Global.Capture.Capture.Language.Greek, TrainingDir, True, Nothing, Dir, "Veri.spl")
-            End Using
-        End Using
+        Train(Doc, Dir, Sub() PlayUser(Template))
         Dim Saved As OC() = New XmlFileLoad(Template).List
         Assert.Equal("ΤΙΜΟΛΟΓΙΟ", Saved(0).Properties.SelectedText)
         Assert.Equal("   24", Saved.First(Function(O) O.Enu = OC.EnumFields.VatPercent).Properties.SelectedText)
@@ -146,21 +151,16 @@ Public Class CaptureTests
         Dim Dir As String = NewDir()
         Dim Template As String = Path.Combine(Dir, "Training", "161.xml")
         Sql(Dir, "CREATE TABLE PendingTraining (Filename TEXT(250), TrainingCompleted YESNO, InvoiceName TEXT(250), TrainingCompletedDate DATETIME)")
-        Using T As New Timer With {.Interval = 250}
-            AddHandler T.Tick, Sub()
-                                   Dim Training As frmTraining = Application.OpenForms.OfType(Of frmTraining).FirstOrDefault
-                                   ' Once the keyword is marked, the type is picked from the menu, the box is ticked and the template saved.
-                                   If Training IsNot Nothing AndAlso Directory.GetFiles(Path.GetDirectoryName(Template)).Any Then Training.Close() : Return
-                                   If Training Is Nothing OrElse Marking OrElse Training.Current.Enu = OC.EnumFields.Keyword Then PlayUser(Template) : Return
-                                   Dim Menu = CType(GetType(frmTraining).GetProperty("Menu", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Training), ContextMenuStrip)
-                                   Menu.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(I) I.DropDownItems.OfType(Of ToolStripMenuItem)).SelectMany(Function(I) I.DropDownItems.OfType(Of frmTraining.ToolStripMenuItemExtended)).First(Function(I) I.InvoiceType.Code = 161).PerformClick()
-                                   CType(Training.Controls.Find("chkFirstLine", True)(0), CheckBox).Checked = True
-                                   CType(Training.Controls.Find("btnSave", True)(0), Button).PerformClick()
-                               End Sub
-            T.Start()
-            Using Cap As New Global.Capture.Capture(Doc, NewOutput(), Global.Capture.Capture.Language.Greek, Path.Combine(Dir, "Training"), True, Nothing, Dir, "Veri.spl")
-            End Using
-        End Using
+        Train(Doc, Dir, Sub()
+            Dim Training As frmTraining = Application.OpenForms.OfType(Of frmTraining).FirstOrDefault
+            ' Once the keyword is marked, the type is picked from the menu, the box is ticked and the template saved.
+            If Training IsNot Nothing AndAlso Directory.GetFiles(Path.GetDirectoryName(Template)).Any Then Training.Close() : Return
+            If Training Is Nothing OrElse Marking OrElse Training.Current.Enu = OC.EnumFields.Keyword Then PlayUser(Template) : Return
+            Dim Menu = CType(GetType(frmTraining).GetProperty("Menu", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Training), ContextMenuStrip)
+            Menu.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(I) I.DropDownItems.OfType(Of ToolStripMenuItem)).SelectMany(Function(I) I.DropDownItems.OfType(Of frmTraining.ToolStripMenuItemExtended)).First(Function(I) I.InvoiceType.Code = 161).PerformClick()
+            CType(Training.Controls.Find("chkFirstLine", True)(0), CheckBox).Checked = True
+            CType(Training.Controls.Find("btnSave", True)(0), Button).PerformClick()
+        End Sub)
         Assert.True(New XmlFileLoad(Template).List(0).DocProperties._ReadFromStream)
     End Sub
 
@@ -170,19 +170,14 @@ Public Class CaptureTests
         SaveTemplate(Path.Combine(Dir, "Training"), 161)
         Dim Longer As String = Doc.Replace("ΣΥΝΟΛΑ", Item(3, "ΓΑΛΑ", "2,00", "1,44") & vbCrLf & "ΣΥΝΟΛΑ")
         Dim EndBlock As OC = Nothing, Text As String = Nothing
-        Using T As New Timer With {.Interval = 250}
-            AddHandler T.Tick, Sub()
-                                   Dim Training As frmTraining = Application.OpenForms.OfType(Of frmTraining).FirstOrDefault
-                                   If Training Is Nothing OrElse Not Training.Visible Then Return
-                                   Dim List = CType(GetType(frmTraining).GetField("_List", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Training), OC())
-                                   EndBlock = List.First(Function(O) O.Enu = OC.EnumFields.END_BLOCK)
-                                   Text = CType(Training.Controls.Find("txtRich", True)(0), RichTextBox).Text
-                                   Training.Close()
-                               End Sub
-            T.Start()
-            Using Cap As New Global.Capture.Capture(Longer, NewOutput(), Global.Capture.Capture.Language.Greek, Path.Combine(Dir, "Training"), True, Nothing, Dir, "Veri.spl", IsSynevan:=True)
-            End Using
-        End Using
+        Train(Longer, Dir, Sub()
+            Dim Training As frmTraining = Application.OpenForms.OfType(Of frmTraining).FirstOrDefault
+            If Training Is Nothing OrElse Not Training.Visible Then Return
+            Dim List = CType(GetType(frmTraining).GetField("_List", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Training), OC())
+            EndBlock = List.First(Function(O) O.Enu = OC.EnumFields.END_BLOCK)
+            Text = CType(Training.Controls.Find("txtRich", True)(0), RichTextBox).Text
+            Training.Close()
+        End Sub, IsRollo:=True)
         Assert.Equal({8, Text.IndexOf("ΣΥΝΟΛΑ"), Text.IndexOf("ΣΥΝΟΛΑ") + 6}, {EndBlock.Properties.Row, EndBlock.Properties.SelectionStart, EndBlock.Properties.SelectionEnd})
     End Sub
 

@@ -178,8 +178,8 @@ Public Class XPSVIEWERTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub DaemonAtStartupZipsTheUnsentOriginalWithItsSignatureIntoTheSaveFolder()
+    ''' <summary>Starts the viewer with sending at startup to the save folder, until the document is sent.</summary>
+    Private Sub RunDaemonAtStartup()
         Settings("rdApostoliSelectedIndex") = 3
         Settings("rdTroposSelectedIndex") = 1
         Using Main = Open()
@@ -187,6 +187,11 @@ Public Class XPSVIEWERTests
             Main.Close()
         End Using
         Settings("rdApostoliSelectedIndex") = 0
+    End Sub
+
+    <Fact>
+    Public Sub DaemonAtStartupZipsTheUnsentOriginalWithItsSignatureIntoTheSaveFolder()
+        RunDaemonAtStartup()
         Using Zip = Ionic.Zip.ZipFile.Read(Directory.GetFiles(Path.Combine(Dir, "save")).Single())
             Assert.Equal({Sign.Substring(0, 40) & ".xps", Serial}, {Zip.Entries(0).FileName, Zip.Entries(1).FileName.Substring(0, 11)})
         End Using
@@ -198,13 +203,7 @@ Public Class XPSVIEWERTests
         Dim Day = Directory.GetDirectories(Path.Combine(Dir, "esd", Serial)).Single()
         Directory.Move(Day, Path.Combine(Dir, "esd", Serial, "Z-0007"))
         Sql("UPDATE SignData SET Z = '7'")
-        Settings("rdApostoliSelectedIndex") = 3
-        Settings("rdTroposSelectedIndex") = 1
-        Using Main = Open()
-            WaitFor(Function() CInt(Sql("SELECT Sent FROM SignData")) <> 0)
-            Main.Close()
-        End Using
-        Settings("rdApostoliSelectedIndex") = 0
+        RunDaemonAtStartup()
         Assert.Single(Directory.GetFiles(Path.Combine(Dir, "save")))
     End Sub
 
